@@ -1,0 +1,5 @@
+''' <summary>
+''' Public, unlike the Friend classes beside it, and declares no members.
+''' </summary>
+Public Class colDataLogBindableList
+End Class

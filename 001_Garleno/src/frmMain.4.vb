@@ -1,0 +1,657 @@
+Imports System.ComponentModel
+Imports Infragistics.Win
+Imports Infragistics.Win.Misc
+Imports Infragistics.Win.UltraWinEditors
+Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinTabControl
+Imports Infragistics.Win.UltraWinToolbars
+Imports Infragistics.Win.UltraWinToolTip
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region " Controls "
+
+    Friend WithEvents tlbMain As UltraToolbarsManager
+    Friend WithEvents grdO2Sensors As UltraGrid
+    Friend WithEvents btnO2SensorTestRead As UltraButton
+    Friend WithEvents cboO2Sensor As UltraComboEditor
+
+#End Region
+
+#Region " Properties "
+
+#End Region
+
+#Region " Tab Page Methods "
+
+    ''' <summary>
+    ''' If tb or gauge is Nothing, or an exception is logged, no Return is reached and the
+    ''' default Point (0,0) comes back.
+    ''' </summary>
+    Private Function NextFreeGaugePosition(ByVal tb As UltraTabPageControl, ByVal gauge As ChartGaugeEnabledBase) As Point
+        Try
+            Dim i As Integer = 0
+            Dim c As Control
+            If tb IsNot Nothing Then
+                If gauge IsNot Nothing Then
+                    Dim tmp As Point
+                    For Each c In tb.Controls
+                        tmp = c.Location
+                        ' Only controls placed on the diagonal at a multiple of 20 (20,20),
+                        ' (40,40)... count. The mod checks make the divisions exact.
+                        If (tmp.X Mod 20 = 0) AndAlso (tmp.Y Mod 20 = 0) AndAlso (tmp.X / 20 = tmp.Y / 20) AndAlso (tmp.X / 20 > i) Then
+                            i = tmp.X / 20
+                        End If
+                    Next
+                    ' Returns the next free diagonal slot. With controls at (20,20) and
+                    ' (40,40), i is 2 and the result is (60,60). On an empty tab the result is
+                    ' (20,20).
+                    i = i + 1
+                    Dim p As New Point(i * 20, i * 20)
+                    Return p
+                End If
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.31", True)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A mouse-up on the bare tab page drops the selection. The selection control is removed,
+    ''' and the gauge and chart menu items are disabled.
+    ''' </summary>
+    Private Sub OnPanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tpMainGauges.MouseUp, tpMainCharts.MouseUp
+        Me.RemoveSelectedGauge(sender)
+    End Sub
+
+    Private Sub RemoveSelectedGauge(ByVal Sender As Object)
+        Try
+            ' Does nothing unless the sender is a control that currently hosts DeviceAdapter.
+            If Sender IsNot Nothing AndAlso TypeOf Sender Is Control AndAlso DirectCast(Sender, Control).Controls.Contains(DeviceAdapter) Then
+                DirectCast(Sender, Control).Controls.Remove(DeviceAdapter)
+                DeviceAdapter.ClearTargetControl()
+
+                With Me.tlbMain.Tools
+                    .Item("mnuRemoveGauge").SharedProps.Enabled = False
+                    .Item("mnuGaugeProperties").SharedProps.Enabled = False
+                    .Item("mnuGaugePrint").SharedProps.Enabled = False
+                    .Item("mnuGaugeSaveAsImage").SharedProps.Enabled = False
+
+                    .Item("mnuRemoveChart").SharedProps.Enabled = False
+                    .Item("mnuChartProperties").SharedProps.Enabled = False
+                    .Item("mnuChartPrint").SharedProps.Enabled = False
+                    .Item("mnuChartSaveAsImage").SharedProps.Enabled = False
+
+                End With
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.32", True)
+        End Try
+    End Sub
+
+    Private Sub AddGauge()
+        Me.g_AddDesignerControlToTab(tpMainGauges, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
+    End Sub
+
+    Private Sub ReplaceGaugeWithEdited(ByVal gauge As ucGauge)
+
+        Try
+            ' Favourites state is saved before the editor opens. The template is saved only
+            ' after an OK.
+            Me.SaveFavoritesState()
+            Using frm As New ChartGaugePreferencesForm(gauge)
+                ' A form that already holds Abort right after construction is never shown, and
+                ' the gauge stays as it is.
+                If frm.DialogResult <> Windows.Forms.DialogResult.Abort Then
+                    With frm
+                        If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                            ' Dock is cleared so the copied Location takes effect. A docked
+                            ' control ignores its Location.
+                            .outputControl.Dock = DockStyle.None
+                            .outputControl.Location = gauge.Location
+                            ' The edited control is added before the old one is removed, so it
+                            ' takes the same spot on the same parent. It is a new control, so
+                            ' the right-click handler has to be attached again.
+                            gauge.Parent.Controls.Add(.outputControl)
+                            gauge.Parent.Controls.Remove(gauge)
+                            Me.AssignRightClickEvent(.outputControl)
+                            DirectCast(.outputControl, ucGauge).Appearance.Invalidate()
+                            frm.UserFavorites.SaveTemplate()
+                        End If
+                    End With
+                End If
+
+            End Using
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.33", True)
+        End Try
+    End Sub
+
+    Private Sub AddChart()
+        Me.g_AddDesignerControlToTab(tpMainCharts, frmChartGaugeAdd.ShowForTemplate("ucChart"))
+    End Sub
+
+    Private Sub ReplaceChartWithEdited(ByVal chart As ucChart)
+
+        Try
+            Me.SaveFavoritesState()
+            Using frm As New ChartGaugePreferencesForm(chart)
+                With frm
+
+                    If .ShowDialog = DialogResult.OK Then
+                        .outputControl.Dock = DockStyle.None
+                        .outputControl.Location = chart.Location
+
+                        If chart.Appearance.Series(0).Points.Count = 0 Then
+                            chart.Appearance.Series(0).Points.Clear()
+                        End If
+
+                        chart.Parent.Controls.Add(.outputControl)
+                        chart.Parent.Controls.Remove(chart)
+                        Me.AssignRightClickEvent(.outputControl)
+                        DirectCast(.outputControl, ucChart).Appearance.Series(0).Points.Clear()
+                        DirectCast(.outputControl, ucChart).Appearance.Invalidate()
+                        frm.UserFavorites.SaveTemplate()
+                    End If
+
+                End With
+            End Using
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.34", True)
+        End Try
+
+    End Sub
+
+#End Region
+
+#Region " Trouble Codes Methods "
+
+    ''' <summary>
+    ''' Handles the current-codes refresh button.
+    ''' </summary>
+    Private Sub OnAddGaugeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTroubleCodesDTCRefresh.Click
+        ReadTroubleCodes()
+    End Sub
+
+    Private Sub ReadTroubleCodes()
+        ' Nothing happens when no reader is open. The status text and cursor are restored in
+        ' Finally even if the read fails.
+        If AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
+            Cursor.Current = Cursors.WaitCursor
+            Dim previousStatus As String = StatusText
+            StatusText = "Checking DTC Data"
+            Try
+                Dim ret As List(Of PidCode)
+                ' The reader is shared with the background O2 worker, so every request goes
+                ' through a lock on it. The cache is cleared so codes are read fresh from the
+                ' ECU.
+                SyncLock AppUtilities.ActiveReader
+                    With AppUtilities.ActiveReader
+                        .ClearCache()
+                        ret = .ReadMalfunctionReports(EcuDataLock.ScanCommand.RequestCurrentDiagnosticData)
+                    End With
+                End SyncLock
+                FillTroubleCodeGrid(grdTroubleCodesCurrent, ret)
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "19.35", True)
+            Finally
+                StatusText = previousStatus
+                Cursor.Current = Cursors.Default
+            End Try
+        End If
+    End Sub
+
+    Private Sub OnClearDtcClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTroubleCodesDTCClear.Click
+
+        Try
+            Using frm As New frmDTCClear
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    SyncLock AppUtilities.ActiveReader
+                        AppUtilities.ActiveReader.ClearTroubleCodes()
+                    End SyncLock
+                    ' Both lists are read again after clearing, so the grids and the tab icon
+                    ' show the new state.
+                    ReadTroubleCodes()
+                    ReadPendingTroubleCodes()
+                End If
+            End Using
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.36", True)
+        End Try
+
+    End Sub
+
+    Private Sub OnPendingTabClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTroubleCodesPendingDTCRefresh.Click
+        ReadPendingTroubleCodes()
+    End Sub
+
+    Private Sub ReadPendingTroubleCodes()
+        If AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
+            Cursor.Current = Cursors.WaitCursor
+            Dim previousStatus As String = StatusText
+            StatusText = "Checking for pending DTCs"
+            Try
+                Dim ret As List(Of PidCode)
+                SyncLock AppUtilities.ActiveReader
+                    With AppUtilities.ActiveReader
+                        .ClearCache()
+                        ret = .ReadMalfunctionReports(EcuDataLock.ScanCommand.Show_Pending_Trouble_Codes)
+                    End With
+                End SyncLock
+                ' A Nothing result is shown as a count of "0".
+                If ret Is Nothing Then
+                    Me.txtTroubleCodesPendingDTCCount.Text = "0"
+                Else
+                    Me.txtTroubleCodesPendingDTCCount.Text = ret.Count
+                End If
+                FillTroubleCodeGrid(grdTroubleCodesPending, ret)
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "19.37", False)
+            Finally
+                StatusText = previousStatus
+                Cursor.Current = Cursors.Default
+            End Try
+        End If
+    End Sub
+
+    Private Sub FillTroubleCodeGrid(ByRef Grid As UltraGrid, ByRef Malf As List(Of PidCode))
+        Dim dt As DataTable
+        ' The grid must already be bound to a DataTable. Its rows are replaced, and a Nothing
+        ' list leaves the grid empty.
+        dt = Grid.DataSource
+        dt.Rows.Clear()
+        If Not Malf Is Nothing Then
+            For Each m As PidCode In Malf
+                ' The same DTC code fills all three columns.
+                dt.Rows.Add(New Object() {m.DTC_Code, m.DTC_Code, m.DTC_Code})
+            Next
+        End If
+        Grid.DataSource = dt
+        dt = Nothing
+        ' The tab icon reflects both grids whichever one was just filled. Current codes take
+        ' priority over pending codes, and the icon is cleared only when both grids are empty.
+        If grdTroubleCodesCurrent.Rows.Count > 0 Then
+            tcMain.Tabs("TroubleCodes").Appearance.Image = My.Resources.AppImages.MIL_Status_Light_16
+            tcMain.Tabs("TroubleCodes").ToolTipText = "Trouble Codes Found"
+        ElseIf grdTroubleCodesPending.Rows.Count > 0 Then
+            tcMain.Tabs("TroubleCodes").Appearance.Image = My.Resources.AppImages.MIL_Status_Light_16
+            tcMain.Tabs("TroubleCodes").ToolTipText = "Pending Trouble Codes Found"
+        Else
+            tcMain.Tabs("TroubleCodes").Appearance.Image = Nothing
+            tcMain.Tabs("TroubleCodes").ToolTipText = "Trouble Codes"
+        End If
+    End Sub
+
+    Private Sub SetMilStatus(ByVal mil_on As Boolean, ByVal dtc_count As Byte)
+        ' Called from a worker thread. Invoke runs ApplyMilStatus on the UI thread and waits
+        ' for it to finish.
+        If Me.InvokeRequired Then
+            Dim d As New TroubleCodeHandler(AddressOf ApplyMilStatus)
+            Me.Invoke(d, New Object() {mil_on, dtc_count})
+        Else
+            ApplyMilStatus(mil_on, dtc_count)
+        End If
+    End Sub
+
+    Private Sub ApplyMilStatus(ByVal mil_on As Boolean, ByVal dtc_count As Byte)
+        If mil_on Then
+            Me.picTroubleCodesMIL.Image = My.Resources.AppImages.MIL_Status_Light_16
+            UltraToolTipManager1.SetUltraToolTip(picTroubleCodesMIL, New UltraToolTipInfo("Malfunction Indicator Lamp is On", ToolTipImage.Warning, "MIL Status", DefaultableBoolean.True))
+        Else
+            Me.picTroubleCodesMIL.Image = My.Resources.AppImages.BLANK_RAW_50_50
+            UltraToolTipManager1.SetUltraToolTip(picTroubleCodesMIL, New UltraToolTipInfo("Malfunction Indicator Lamp is Off", ToolTipImage.Info, "MIL Status", DefaultableBoolean.True))
+        End If
+        Me.txtTroubleCodesDTCCount.Text = dtc_count
+    End Sub
+
+#End Region
+
+#Region " Miscellaneous Test Methods "
+
+#Region " GRID Methods "
+
+    Private Sub SetTestRowValues(ByRef row As UltraGridRow, ByVal supportedBy As Boolean, ByVal completedBy As Boolean)
+        If supportedBy = True Then
+            row.Cells(0).Value = "Yes"
+            If completedBy = True Then
+                row.Cells(1).Value = "No"
+            Else
+                row.Cells(1).Value = "Yes"
+            End If
+        Else
+            row.Cells(0).Value = "No"
+            row.Cells(1).Value = "N/A"
+        End If
+    End Sub
+
+#End Region
+
+#Region " Testing Tab Methods "
+
+    Private Sub RefreshTestGrids(ByVal STID As Byte)
+        ' Same marshalling as SetMilStatus, so the grids are only touched on the UI thread.
+        If Me.InvokeRequired Then
+            Dim d As New PidByteHandler(AddressOf UpdateTestGrids)
+            Me.Invoke(d, New Object() {STID})
+        Else
+            UpdateTestGrids(STID)
+        End If
+    End Sub
+
+    Private Sub UpdateTestGrids(ByVal STID As Byte)
+        ' Row order is fixed. Continuous rows 0 to 2 and non-continuous rows 0 to 7 must exist
+        ' in the order filled here.
+        With CType(AppUtilities.ActiveReader.STID01PID01(STID), MonitorStatusPid)
+            Me.SetTestRowValues(grdTestingContinuous.Rows(0), .Misfire_Monitoring_Supported, .Misfire_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingContinuous.Rows(1), .Fuel_System_Monitoring_Supported, .Fuel_System_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingContinuous.Rows(2), .Components_Monitoring_Supported, .Components_Monitoring_Completed)
+            Me.grdTestingContinuous.Refresh()
+
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(0), .Catalyst_Monitoring_Supported, .Catalyst_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(1), .Heated_Catalyst_Monitoring_Supported, .Heated_Catalyst_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(2), .Evaporative_System_Monitoring_Supported, .Evaporative_System_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(3), .Secondary_Air_System_Monitoring_Supported, .Secondary_Air_System_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(4), .AC_System_Refrigerant_Monitoring_Supported, .AC_System_Refrigerant_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(5), .Oxygen_Sensor_Monitoring_Supported, .Oxygen_Sensor_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(6), .Oxygen_Sensor_Heater_Monitoring_Supported, .Oxygen_Sensor_Heater_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(7), .EGR_System_Monitoring_Supported, .EGR_System_Monitoring_Completed)
+            Me.grdTestingNonContinuous.Refresh()
+        End With
+    End Sub
+
+    Private Sub OnMonitorStatusSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestingRefresh.Click
+        ApplyMonitorStatus()
+    End Sub
+
+    Private Function ApplyMonitorStatus() As Boolean
+
+        ' Returns True only when a supported selector 1 or 65 was acted on. With no open
+        ' reader or a non-numeric value, it returns False without a message.
+        If Not (AppUtilities.ActiveReader Is Nothing OrElse Not AppUtilities.ActiveReader.IsOpen) Then
+            If IsNumeric(cboMonitorStatus.Value) Then
+                Dim monitorStatus As Byte
+                Try
+                    monitorStatus = Byte.Parse(cboMonitorStatus.Value)
+                    If AppUtilities.ActiveReader.STID01PID01(monitorStatus).IsEnabled Then
+                        ' Selector 1 re-reads the current trouble codes. Selector 65 asks the
+                        ' reader to refresh that monitor status.
+                        Select Case monitorStatus
+                            Case 1
+                                ReadTroubleCodes()
+                                Return True
+                            Case 65
+                                RequestMonitorStatus(monitorStatus)
+                                Return True
+                            Case Else
+                                AppUtilities.LogMessage(String.Format("Invalid monitor status value '{0}'", monitorStatus), "19.38.1", True)
+                        End Select
+                    Else
+                        MsgBox(String.Format("Monitor Status of '{0}' is not supported by this vehicle.", cboMonitorStatus.Text))
+                        ' Falls back to selector 1 only if the vehicle supports it. Otherwise
+                        ' the unsupported choice stays selected.
+                        If AppUtilities.ActiveReader.STID01PID01(1).IsEnabled Then
+                            cboMonitorStatus.Value = 1
+                            cboMonitorStatus.CloseUp()
+                        End If
+                    End If
+                Catch except As Exception
+                    AppUtilities.LogException(except, "19.38.2", True)
+                End Try
+            End If
+        End If
+        Return False
+    End Function
+
+    Private Sub RequestMonitorStatus(ByVal selector As Byte)
+        If Not AppUtilities.ActiveReader Is Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
+            SyncLock AppUtilities.ActiveReader
+                AppUtilities.ActiveReader.UpdateSTID01PID01(selector)
+            End SyncLock
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Setting cboMonitorStatus.Value in code also raises this event, so resetting the combo to
+    ''' 1 after an unsupported choice re-enters ApplyMonitorStatus with 1.
+    ''' </summary>
+    Private Sub OnMonitorStatusChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMonitorStatus.ValueChanged
+        ApplyMonitorStatus()
+    End Sub
+
+#End Region
+
+#Region " O2 Sensor Methods "
+
+    Private Sub OnO2SensorReadClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnO2SensorTestRead.Click
+        Me.ReadO2SensorResults()
+    End Sub
+
+    Private Sub ReadO2SensorResults()
+
+        Try
+
+            btnO2SensorTestRead.Enabled = False
+
+            ' The button caption holds the state. "Read" starts a test run, and any other
+            ' caption, set to "Cancel" once a run starts, asks the running worker to stop.
+            If btnO2SensorTestRead.Text = "Read" Then
+
+                If AppUtilities.ActiveReader Is Nothing Then
+                    MsgBox("You must connect your scan tool to display oxygen sensor results.")
+                    Exit Sub
+                End If
+                Select Case AppUtilities.ActiveReader.OBD2Protocol
+
+                    Case EcuDataLock.ObdProtocol.None
+                        MsgBox("This function cannot be performed with out a protocol detected.")
+                        Exit Sub
+
+                    ' All four CAN variants are rejected before any request is sent.
+                    Case EcuDataLock.ObdProtocol.CAN11_500, EcuDataLock.ObdProtocol.CAN29_500, EcuDataLock.ObdProtocol.CAN11_250, EcuDataLock.ObdProtocol.CAN29_250
+                        MsgBox("CAN protocols are not currently supported by this function.  Please check next release for CAN support.  Sorry for the inconvenience.")
+                        Exit Sub
+
+                End Select
+
+                If cboO2Sensor.SelectedIndex >= 0 Then
+
+                    Dim bool As Boolean
+
+                    SyncLock AppUtilities.ActiveReader
+                        ' Monitor status since DTCs were cleared is read fresh here, so the
+                        ' check below does not use a cached status.
+                        AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.STID01PID01(EcuDataLock.MonitorId.MonitorStatusSinceDTCsCleared), EcuDataLock.ScanCommand.RequestCurrentDiagnosticData, 0)
+                    End SyncLock
+
+                    bool = False
+                    With CType(AppUtilities.ActiveReader.STID01PID01(1), MonitorStatusPid)
+
+                        If Not (.Oxygen_Sensor_Monitoring_Supported) Then
+                            bool = (MsgBox("ECU reports that O2 Sensor testing is not supported.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
+                        ElseIf .Oxygen_Sensor_Monitoring_Completed Then
+                            bool = (MsgBox("ECU reports that O2 Sensor testing is not complete.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
+                        Else
+                            bool = True
+                        End If
+                    End With
+
+                    If bool Then
+
+                        Dim arry As Boolean()
+
+                        SyncLock AppUtilities.ActiveReader
+                            arry = AppUtilities.ActiveReader.ReadSTID05PID1d(cboO2Sensor.Value)
+                        End SyncLock
+
+                        bool = False
+                        ' At least 10 flags are needed to fill the 10 test rows. A shorter or
+                        ' missing array leaves bool False, which leads to the prompt below.
+                        If (arry IsNot Nothing) AndAlso (arry.Length > 9) Then
+                            For i As Integer = 0 To 9
+                                grdO2Sensors.Rows(i).Cells("Supported").Value = arry(i)
+                                ' bool ends True if the ECU reports any test as supported.
+                                bool = bool Or arry(i)
+                            Next
+                        End If
+
+                        If Not (bool) Then
+                            bool = (MsgBox("ECU does not respond to request for supported Tests.  Do you wish to select all Tests and continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
+
+                            ' If the user accepts, every test is marked supported so that all
+                            ' ten are tried.
+                            If bool Then
+                                For i As Integer = 0 To 9
+                                    grdO2Sensors.Rows(i).Cells("Supported").Value = True
+                                Next
+                            End If
+                        End If
+
+                        If (bool) AndAlso g_ReadAllO2Sensors() Then
+                            AddHandler LoggingWorker.DoWork, AddressOf OnO2WorkDoWork
+                            AddHandler LoggingWorker.RunWorkerCompleted, AddressOf OnO2WorkCompleted
+
+                            ' Set before RunWorkerAsync because RunO2SensorTests checks this
+                            ' state on every loop pass and stops reading once it changes.
+                            m_Application_Status = AppUtilities.AppState.O2SensorTesting
+                            SET_STATUS(True)
+                            LoggingWorker.RunWorkerAsync()
+                            Me.btnO2SensorTestRead.Text = "Cancel"
+                        End If
+                    End If
+                Else
+                    MsgBox("You must select test results for an oxygen sensor.")
+                    Exit Sub
+                End If
+
+            Else
+                LoggingWorker.CancelAsync()
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.39", True)
+        Finally
+            ' Runs on every path, including each Exit Sub inside the Try, so the button is
+            ' never left disabled.
+            btnO2SensorTestRead.Enabled = True
+        End Try
+
+    End Sub
+
+    Private Sub OnO2WorkDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Try
+            Dim bw As BackgroundWorker = sender
+            RunO2SensorTests(bw, e)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.40", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Clears the testing state first, so a worker loop that is still checking sees the change.
+    ''' The caption is restored in Finally so the button can start a new run even if resetting
+    ''' the state fails.
+    ''' </summary>
+    Private Sub OnO2WorkCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        Try
+            m_Application_Status = AppUtilities.AppState.Ready
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.41", True)
+        Finally
+            Me.btnO2SensorTestRead.Text = "Read"
+        End Try
+
+    End Sub
+
+    Private Sub RunO2SensorTests(ByVal bw As BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs)
+
+        Try
+            Cursor.Current = Cursors.WaitCursor
+
+            ' Test numbers 1 to 10 map to grid rows 0 to 9. Rows not marked Supported, and
+            ' rows reached after a cancel or a state change, keep their old values.
+            For index As Byte = 1 To 10
+
+                If (m_Application_Status = AppUtilities.AppState.O2SensorTesting) AndAlso Not bw.CancellationPending Then
+
+                    ' The grid is read and written from the worker thread here.
+                    Dim row As UltraGridRow = grdO2Sensors.Rows(index - 1)
+
+                    If CBool(row.Cells("Supported").Value) Then
+                        Dim o2Sensor As EcuDataLock.TestResult
+
+                        SyncLock AppUtilities.ActiveReader
+                            o2Sensor = AppUtilities.ActiveReader.ReadSensor01hData(index, cboO2Sensor.Value)
+                        End SyncLock
+
+                        ' An empty or missing unit is taken as no result, so the value is
+                        ' blanked and the limits show "NA".
+                        If (o2Sensor.Value_Unit IsNot Nothing) AndAlso (o2Sensor.Value_Unit.Length > 0) Then
+                            Me.g_o2SensorUpdateValue(row.Cells("Value"), CStr(o2Sensor.Value_Frame))
+                            ' When both limits are zero only the unit is shown. Otherwise the
+                            ' cell reads min, max and unit, e.g. 0.1, 0.9 and "V" give "0.1 /
+                            ' 0.9 V".
+                            If (o2Sensor.Test_Min_Val = 0D) And (o2Sensor.Test_Max_Val = 0D) Then
+                                Me.g_o2SensorUpdateValue(row.Cells("MinMaxLimits"), o2Sensor.Value_Unit)
+                            Else
+                                Me.g_o2SensorUpdateValue(row.Cells("MinMaxLimits"), String.Format("{0} / {1} {2}", o2Sensor.Test_Min_Val, o2Sensor.Test_Max_Val, o2Sensor.Value_Unit))
+                            End If
+
+                        Else
+                            Me.g_o2SensorUpdateValue(row.Cells("Value"), "")
+                            Me.g_o2SensorUpdateValue(row.Cells("MinMaxLimits"), "NA")
+                        End If
+
+                    End If
+
+                End If
+
+            Next
+
+            ' Setting e.Cancel lets the completed handler see the run as cancelled rather than
+            ' finished.
+            If bw.CancellationPending Then
+                e.Cancel = True
+            End If
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.42", True)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+
+    End Sub
+
+    Private Sub LoadO2SensorList()
+
+        Try
+            ' Items are cleared first so a reload does not duplicate entries. A Nothing sensor
+            ' map leaves the list empty.
+            cboO2Sensor.Items.Clear()
+            cboO2Sensor.Clear()
+
+            If AppUtilities.ActiveReader.STID05SIDto01PIDS IsNot Nothing Then
+                ' Only recognised sensors are listed. PID1d is the item value passed to the
+                ' sensor reads, and Code is the text shown.
+                For Each sensor As OxygenSensor In AppUtilities.ActiveReader.STID05SIDto01PIDS.Values
+                    If sensor.Recognized Then
+                        Me.cboO2Sensor.Items.Add(sensor.PID1d, sensor.Code)
+                    End If
+                Next
+            End If
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.43", True)
+        End Try
+
+    End Sub
+
+    Private Sub OnDiagnosticsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFreezeFrameRead.Click
+        ReadFreezeFrame()
+    End Sub
+
+#End Region
+
+#End Region
+
+End Class

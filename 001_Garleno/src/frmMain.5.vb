@@ -1,0 +1,971 @@
+Option Explicit On
+
+Imports System.ComponentModel
+Imports System.Drawing.Printing
+Imports System.IO
+Imports System.Threading
+Imports Dundas.Charting.WinControl
+Imports Dundas.Gauges.WinControl
+Imports Infragistics.Win
+Imports Infragistics.Win.Misc
+Imports Infragistics.Win.UltraWinEditors
+Imports Infragistics.Win.UltraWinGrid
+
+''' <content>
+''' Contains methods and properties related to the main
+''' Garleno form.
+''' </content>
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region " Controls "
+
+    Friend WithEvents grdDataLog As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents chkDataLogDirectFile As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cboDataLogTimeStamp As Infragistics.Win.UltraWinEditors.UltraComboEditor
+
+#End Region
+
+#Region " Private Fields "
+
+#End Region
+
+#Region " Private Methods - Event Handlers "
+
+    ''' <summary>
+    '''   Occurs when the quarter mile run has finished.
+    ''' </summary>
+    '''
+    Private Sub QuarterMileWorkerCompleted(ByVal _Sender As System.Object, ByVal _Event As System.ComponentModel.RunWorkerCompletedEventArgs)
+
+        ' RunWorkerCompleted is raised on the thread that started the worker, so the labels are
+        ' set directly here without Invoke_Update.
+        Try
+
+            ProgramStatus = AppUtilities.AppState.Ready
+            If _Event.Cancelled = True Then
+                lblQuarterMile4Time.Text = "Cancelled"
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.61", True)
+        Finally
+            ' In Finally so the button leaves its "Cancel" state even when the status update
+            ' throws.
+            btnQuarterMileStart.Text = "Start"
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Performs the quarter mile run.
+    ''' </summary>
+    '''
+    Private Sub QuarterMileWork(ByVal _Worker As BackgroundWorker, ByVal _Event As System.ComponentModel.DoWorkEventArgs)
+
+        Try
+
+            'Reset quarter mile display
+            ResetQuarterMileDisplays()
+
+            'Setup variables for quarter mile run
+            Dim lStopwatch As New Stopwatch
+            ' Accumulated from speed and elapsed time; the loop stops at 1320, and the eighth mark
+            ' below uses 660, half of it (a quarter and an eighth of a mile in feet).
+            Dim lVehicleDistance As Single = 0
+            Dim lPidData As ScaledPid = Nothing
+            Dim lVehicleSpeed As Single = 0
+            Dim lVehicleSpeedOffset As Integer = 0
+            Dim lTimeOffset As Integer = 0
+            Dim l60Recorded As Boolean = False
+            ' These flags make each split be written once, on the first sample that crosses its
+            ' threshold.
+            Dim l1_8MRecorded As Boolean = False
+
+            'Start quarter mile run
+            Do While ProgramStatus = AppUtilities.AppState.QuarterMile _
+                  AndAlso _Worker.CancellationPending = False _
+                  AndAlso lVehicleDistance < 1320.0F
+
+                'Service the request
+                SyncLock AppUtilities.ActiveReader
+                    lPidData = CType(AppUtilities.ActiveReader.GetCommand(13S), ScaledPid)
+                    lVehicleSpeed = UnitConverter.ConvertValue(lPidData.Metric, CSng(CType(lPidData, ObdRequest).Value), lPidData.MeasureType)
+                End SyncLock
+
+                'Start the stop watch immediately upon the vehicle moving
+                If lStopwatch.IsRunning = False AndAlso _
+                   lVehicleSpeed > 1.0F Then
+
+                    ' Until this runs, ElapsedMilliseconds stays 0. The interval below is then 0
+                    ' and no distance accrues, so time and distance both count from the first
+                    ' sample above 1.0.
+                    lStopwatch.Start()
+
+                End If
+
+                'Determine the ellapsed time since the last given program
+                'cycle.
+                lVehicleSpeedOffset = lStopwatch.ElapsedMilliseconds - lTimeOffset
+
+                'Log the time-offset 
+                lTimeOffset = lStopwatch.ElapsedMilliseconds
+
+                'Accumulate the distance traveled. The accuracy of the quarter mile
+                'timer will improve with more accurate speed PID readings from the
+                'ECU.
+                lVehicleDistance += UnitConverter.ConvertDistance(lVehicleSpeed, lPidData.Metric, lVehicleSpeedOffset)
+
+                'Determine if a speed of 60 was reached
+                If l60Recorded = False AndAlso _
+                   lVehicleSpeed >= 60.0F Then
+
+                    ' "/" is floating-point division in VB, so 1234 ms becomes 1.234 and formats
+                    ' as "01.234".
+                    Invoke_Update(lblQuarterMile60Time, Format(lTimeOffset / 1000, "00.000"))
+                    l60Recorded = True
+                End If
+
+                'Determine if the 1/8 mile has been reached
+                If l1_8MRecorded = False AndAlso _
+                   lVehicleDistance >= 660.0F Then
+
+                    Invoke_Update(lblQuarterMile8Time, Format(lTimeOffset / 1000, "00.000"))
+                    Invoke_Update(lblQuarterMile8Speed, _
+                                  String.Format("{0:0.00} {1}", lVehicleSpeed, UnitConverter.UnitLabel(lPidData.Metric, UnitConverter.MeasureKind.Speed)))
+                    l1_8MRecorded = True
+                End If
+
+                'Adjust the quarter mile timer's digit mask if necessary
+                If lTimeOffset >= 100000 Then
+
+                    ' 100000 ms is 100 s, the point where the time gains a third whole-second
+                    ' digit (99.999 to 100.000). ResetQuarterMileDisplays puts the mask back to 5.
+                    gcQuarterMileTime.NumericIndicators(0).Digits = 6
+                End If
+
+                'Display the elapsed time and speed
+                Invoke_Update(gcQuarterMileTime, 0, lTimeOffset / 1000)
+                Invoke_Update(gcQuarterMileSpeed, 0, lVehicleSpeed)
+
+                Invoke_Update(lblQuarterMileCurrentSpeed, _
+                              String.Format("{0:0.00} {1}", lVehicleSpeed, _
+                              UnitConverter.UnitLabel(lPidData.Metric, UnitConverter.MeasureKind.Speed)))
+            Loop
+
+            'Stop the stop watch
+            lStopwatch.Stop()
+
+            'Determine the reason for lopp exit and end the
+            'background worker.
+            If _Worker.CancellationPending = True Then
+
+                ' Setting Cancel makes the completed handler see Cancelled = True and show
+                ' "Cancelled".
+                _Event.Cancel = True
+            Else
+
+                'Display final quarter mile numbers
+                Invoke_Update(gcQuarterMileSpeed, 0, lVehicleSpeed)
+                ' Reached when the distance hits 1320 or ProgramStatus leaves QuarterMile. The
+                ' last sample's time and speed are shown as the final figures.
+                Invoke_Update(gcQuarterMileTime, 0, lTimeOffset / 1000)
+                Invoke_Update(lblQuarterMile4Time, Format(lTimeOffset / 1000, "00.000"))
+                Invoke_Update(lblQuarterMile4Speed, _
+                              String.Format("{0:0.00} {1}", lVehicleSpeed, _
+                              UnitConverter.UnitLabel(lPidData.Metric, UnitConverter.MeasureKind.Speed)))
+
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.62", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Resets the <see cref="QUARTER MILE">quarter mile</see> group.
+    ''' </summary>
+    '''
+    Private Sub ResetQuarterMileDisplays()
+
+        Invoke_Update(lblQuarterMile60Time, String.Empty)
+        Invoke_Update(lblQuarterMile4Speed, String.Empty)
+        Invoke_Update(lblQuarterMile4Time, String.Empty)
+        Invoke_Update(lblQuarterMile8Speed, String.Empty)
+        Invoke_Update(lblQuarterMile8Time, String.Empty)
+        Invoke_Update(lblQuarterMileCurrentSpeed, String.Empty)
+        ' Back to 5 digits, which QuarterMileWork raises to 6 once a run passes 100 seconds.
+        gcQuarterMileTime.NumericIndicators(0).Digits = 5
+        Invoke_Update(gcQuarterMileTime, 0, 0)
+        Invoke_Update(gcQuarterMileSpeed, 0, 0)
+
+    End Sub
+
+    ''' <summary>
+    ''' Bound to btnDynoStart; each click either starts a dyno run or cancels the running one.
+    ''' </summary>
+    Private Sub OnQuarterMileStartClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnDynoStart.Click
+
+        ToggleDynoTest()
+
+    End Sub
+
+    ''' <summary>
+    ''' The button text is the state: "Start" means idle, anything else means a run is in progress.
+    ''' </summary>
+    Private Sub ToggleDynoTest()
+
+        Try
+
+            ' Disabled while the click is handled. The Finally block re-enables it, and it also
+            ' runs for the Exit Sub on a validation failure.
+            btnDynoStart.Enabled = False
+            If btnDynoStart.Text = "Start" Then
+
+                'Ensure the user has entered the basic dyno information
+                If neDynoWeight.Value Is Nothing OrElse _
+                   CInt(neDynoWeight.Value) < 1 Then
+
+                    MsgBox("Vehicle weight required.", MsgBoxStyle.Exclamation, "Dyno data required")
+                    Exit Sub
+                End If
+
+                ' CInt rounds first, so a value such as 0.4 becomes 0 and is rejected.
+                If Not IsNumeric(txtDynoTireWidth.Text) OrElse _
+                   CInt(txtDynoTireWidth.Text) < 1 Then
+
+                    MsgBox("Vehicle tire width required.", MsgBoxStyle.Exclamation, "Dyno data required")
+                    Exit Sub
+                End If
+
+                If Not IsNumeric(txtDynoAspectRatio.Text) OrElse _
+                   CInt(txtDynoAspectRatio.Text) < 1 Then
+
+                    MsgBox("Tire aspect ration required.", MsgBoxStyle.Exclamation, "Dyno data required")
+                    Exit Sub
+                End If
+
+                If Not IsNumeric(txtDynoWheelDiameter.Text) OrElse _
+                   CInt(txtDynoWheelDiameter.Text) < 1 Then
+
+                    MsgBox("Tire diameter required.", MsgBoxStyle.Exclamation, "Dyno data required")
+                    Exit Sub
+                End If
+
+                'Only start the dyno run is there is a valid OBD connection
+                If ConnectToInterface() = True Then
+
+                    ' These handlers are added on every start that gets a connection.
+                    AddHandler LoggingWorker.DoWork, AddressOf DynoWorkHandler
+                    AddHandler LoggingWorker.RunWorkerCompleted, AddressOf DynoWorkerCompleted
+                    ' Must be set before RunWorkerAsync: both dyno loops keep running only while
+                    ' the status is Dyno and would otherwise end at once.
+                    ProgramStatus = AppUtilities.AppState.Dyno
+                    EnableRealTimeDataAcquisition(True)
+                    LoggingWorker.RunWorkerAsync()
+                    btnDynoStart.Text = "Cancel"
+                End If
+            Else
+
+                ' CancelAsync only sets CancellationPending. The worker loops check it, and
+                ' DynoWorkerCompleted resets the button text.
+                LoggingWorker.CancelAsync()
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.63", True)
+        Finally
+            btnDynoStart.Enabled = True
+        End Try
+    End Sub
+
+    Private Sub DynoWorkHandler(ByVal _Sender As System.Object, ByVal _Event As System.ComponentModel.DoWorkEventArgs)
+
+        Try
+
+            ' The sender of DoWork is the worker that raised it, which RunDynoTest polls for
+            ' cancellation.
+            Dim lBw As BackgroundWorker = CType(_Sender, BackgroundWorker)
+            RunDynoTest(lBw, _Event)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.64", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Occurs when the dyno run has finished.
+    ''' </summary>
+    '''
+    Private Sub DynoWorkerCompleted(ByVal _Sender As System.Object, ByVal _Event As System.ComponentModel.RunWorkerCompletedEventArgs)
+
+        Try
+
+            ProgramStatus = AppUtilities.AppState.Ready
+            ' Cancelled reflects the _Event.Cancel set by RunDynoTest when CancellationPending was
+            ' seen.
+            If _Event.Cancelled = True Then
+                lblDynoTorque.Text = "Cancelled"
+                lblDynoHorsepower.Text = "Cancelled"
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.65", True)
+        Finally
+            btnDynoStart.Text = "Start"
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the worker thread. Waits for the vehicle to move, then plots a point for each sample
+    ''' until speed drops, cancel is requested or the status leaves Dyno.
+    ''' </summary>
+    Private Sub RunDynoTest(ByVal _Worker As BackgroundWorker, ByVal _Event As System.ComponentModel.DoWorkEventArgs)
+
+        Dim lStopwatch As New Stopwatch
+        Dim lVehicleHorsepowerOffset As Single = 0
+        Dim lHorsepowerOffset As Integer
+        Dim lTimeOffset As Integer = 0
+        Dim lVehicleHorsepower As Single = 0
+        Dim lEngineRpm As Double
+        Dim lRecordedEngineRpm As Double = 0
+        Dim lVehicleSpeedMeasurements As UnitConverter.UnitSystem
+        Dim lVehicleWeight As Single
+        Dim lVehicleSpeed As Single = 0
+        Dim lTireWidthInMillimeters As Single
+        Dim lTireAspectRatio As Single
+        Dim lTireDiameterInInches As Single
+        Dim lPeakTorque As Double
+        Dim lPeakHorsepower As Double
+        Dim lNewRpm As Boolean
+
+        'Fetch vehicle data
+        lVehicleSpeed = 0
+        ' These reads sit outside the Try. A non-numeric text box makes the implicit Single
+        ' conversion throw, and that is caught by DynoWorkHandler instead.
+        lVehicleSpeedMeasurements = CType(AppUtilities.ActiveReader.CommandList(13S), ScaledPid).Metric
+        lVehicleWeight = neDynoWeight.Value
+        lTireWidthInMillimeters = txtDynoTireWidth.Text
+        lTireAspectRatio = txtDynoAspectRatio.Text
+        lTireDiameterInInches = txtDynoWheelDiameter.Text
+        lPeakHorsepower = 0
+        lPeakTorque = 0
+
+        Try
+
+            'Start with a clean slate
+            ResetDynoDisplays()
+
+            'Wait for the vehicle to start moving
+            Do
+
+                SyncLock AppUtilities.ActiveReader
+
+                    ' Only compared with zero, so the raw value is used without unit conversion.
+                    lVehicleSpeed = CSng(CType(AppUtilities.ActiveReader.GetCommand(13S), ObdRequest).Value)
+                End SyncLock
+
+                If lVehicleSpeed = 0 Then
+
+                    ' Polls about once per millisecond while stationary.
+                    Application.DoEvents()
+
+                    System.Threading.Thread.Sleep(1)
+
+                End If
+            Loop While ProgramStatus = AppUtilities.AppState.Dyno _
+                      AndAlso _Worker.CancellationPending = False _
+                      AndAlso lVehicleSpeed <= 0F
+
+            'Start dyno run
+            If ProgramStatus = AppUtilities.AppState.Dyno AndAlso _
+               _Worker.CancellationPending = False AndAlso _
+               lVehicleSpeed > 0F Then
+
+                'Enable the stopwatch
+                lStopwatch.Start()
+
+                lNewRpm = False
+                Do
+
+                    'Service the request
+                    SyncLock AppUtilities.ActiveReader
+
+                        lEngineRpm = CDbl(CType(AppUtilities.ActiveReader.GetCommand(12S), ObdRequest).Value)
+                    End SyncLock
+
+                    ' lRecordedEngineRpm only ever rises. A zero or lower reading keeps the
+                    ' previous highest RPM, so the X value sent to the chart never goes backward.
+                    If lEngineRpm > 0 AndAlso lEngineRpm > lRecordedEngineRpm Then
+
+                        lRecordedEngineRpm = lEngineRpm
+                        lNewRpm = True
+                    End If
+
+
+                    'Service the request
+                    SyncLock AppUtilities.ActiveReader
+
+                        lVehicleSpeed = UnitConverter.ConvertValue(UnitConverter.UnitSystem.Standard, CSng(CType(AppUtilities.ActiveReader.GetCommand(13S), ObdRequest).Value), UnitConverter.MeasureKind.Speed)
+                    End SyncLock
+
+                    ' A sample is used only if speed has not dropped below the last accepted one.
+                    ' Equal speed continues, and any drop sets speed to 0, which ends the loop.
+                    If lVehicleSpeed >= lVehicleHorsepowerOffset Then
+
+                        'Determine the ellapsed time since the last given program
+                        'cycle.
+                        lHorsepowerOffset = lStopwatch.ElapsedMilliseconds - lTimeOffset
+
+                        'Log the time-offset 
+                        lTimeOffset = lStopwatch.ElapsedMilliseconds
+
+                        'Update last speed measurement
+                        lVehicleHorsepowerOffset = lVehicleSpeed
+
+                        'Accumulate the distance traveled.
+                        lVehicleHorsepower += UnitConverter.ConvertDistance(lVehicleSpeed, lVehicleSpeedMeasurements, lHorsepowerOffset)
+
+                        'Calculate dyno measurement
+                        Dim lDyno As UnitConverter.TorqueResult = UnitConverter.CalculateTorque(lVehicleHorsepower, _
+                                                                                        lTimeOffset / 1000, _
+                                                                                        lVehicleWeight, _
+                                                                                        lTireWidthInMillimeters, _
+                                                                                        lTireAspectRatio, _
+                                                                                        lTireDiameterInInches, _
+                                                                                        lVehicleSpeed, _
+                                                                                        lRecordedEngineRpm)
+                        'Display dyno values
+                        PlotDynoPoint(lDyno.Torque, lDyno.Torque, lRecordedEngineRpm)
+
+                        If lDyno.Torque > lPeakHorsepower Then
+
+                            lPeakHorsepower = lDyno.Torque
+                            ' CInt rounds the peak and RPM to whole numbers for display, e.g.
+                            ' 187.6 @ 4499.5 shows as "188 @ 4500" (VB rounds .5 to even).
+                            Invoke_Update(lblDynoHorsepower, _
+                                          String.Format("{0} @ {1} RPM", _
+                                                        CInt(lPeakHorsepower), _
+                                                        CInt(lRecordedEngineRpm)))
+                        End If
+
+                        If lDyno.Torque > lPeakTorque Then
+
+                            lPeakTorque = lDyno.Torque
+                            Invoke_Update(lblDynoTorque, _
+                                          String.Format("{0} @ {1} RPM", _
+                                                        CInt(lPeakTorque), _
+                                                        CInt(lRecordedEngineRpm)))
+                        End If
+                    Else
+
+                        lVehicleSpeed = 0F
+
+                    End If
+
+                Loop While ProgramStatus = AppUtilities.AppState.Dyno AndAlso _
+                           _Worker.CancellationPending = False AndAlso _
+                           lVehicleSpeed <> 0F
+
+            End If
+
+            'Determine the reason for lopp exit and end the
+            'background worker.
+            If _Worker.CancellationPending = True Then
+
+                _Event.Cancel = True
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.66", True)
+        End Try
+
+    End Sub
+
+    Private Sub ResetDynoDisplays()
+
+        ' Series 0 and 1 are the same indexes PlotDynoPoint writes torque (0) and horsepower (1)
+        ' to.
+        Invoke_Update(DynoChart, 0)
+        Invoke_Update(DynoChart, 1)
+        Invoke_Update(lblDynoHorsepower, "0 @ 0 RPM")
+        Invoke_Update(lblDynoTorque, "0 @ 0 RPM")
+
+    End Sub
+
+
+    Private Sub PlotDynoPoint(ByVal _Horsepower As Double, ByVal _Torque As Double, ByVal _EngineRpm As Double)
+
+        Invoke_Update(DynoChart, 1, _EngineRpm, _Horsepower)
+        Invoke_Update(DynoChart, 0, _EngineRpm, _Torque)
+
+    End Sub
+
+    ''' <summary>
+    '''   Binds the dyno data.
+    ''' </summary>
+    ''' 
+    Private Sub LoadVehicleData()
+
+        ' Without a loaded profile the dyno fields keep their current values.
+        If SessionInfo IsNot Nothing Then
+
+            neDynoWeight.Value = SessionInfo.VehicleWeight
+            cboDynoWeightMeasurement.Text = SessionInfo.VehicleWeightMeasurement
+            txtDynoTireWidth.Text = CStr(SessionInfo.VehicleTireWidth)
+            txtDynoAspectRatio.Text = CStr(SessionInfo.VehicleAspectRatio)
+            txtDynoWheelDiameter.Text = CStr(SessionInfo.VehicleTireDiameter)
+        End If
+
+    End Sub
+
+    ''' <summary>
+    '''   Saves the vehicle weight.
+    ''' </summary>
+    '''
+    Private Sub OnDynoWeightChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles neDynoWeight.Validated
+
+        Try
+
+            ' CInt of an empty editor (Nothing) gives 0, so clearing the field saves a weight of
+            ' 0.
+            SessionInfo.VehicleWeight = CInt(neDynoWeight.Value)
+            SessionInfo.SaveToXml()
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.67", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Saves the vehicle weight measurement.
+    ''' </summary>
+    '''
+    Private Sub OnDynoWeightUnitChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles cboDynoWeightMeasurement.Validated
+
+        Try
+
+            SessionInfo.VehicleWeightMeasurement = cboDynoWeightMeasurement.Text
+            SessionInfo.SaveToXml()
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.68", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Saves the tire width.
+    ''' </summary>
+    '''
+    Private Sub OnTireWidthChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles txtDynoTireWidth.Validated
+
+        Try
+
+            ' Passing the property ByRef makes VB copy TryParse's result back. A failed parse
+            ' therefore also sets VehicleTireWidth to 0, but that value is not saved here.
+            If Integer.TryParse(txtDynoTireWidth.Text, SessionInfo.VehicleTireWidth) = True Then
+
+                'Save new tire width settings
+                SessionInfo.SaveToXml()
+            Else
+
+                'Ignore entry and set to default
+                txtDynoTireWidth.Text = 0
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.69", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Saves the tire aspect ratio.
+    ''' </summary>
+    '''
+    Private Sub OnAspectRatioChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles txtDynoAspectRatio.Validated
+
+        Try
+
+            ' As with tire width, a failed parse leaves VehicleAspectRatio at 0 in memory,
+            ' unsaved.
+            If Integer.TryParse(txtDynoAspectRatio.Text, SessionInfo.VehicleAspectRatio) = True Then
+
+                'Save new tire Ratio settings
+                SessionInfo.SaveToXml()
+            Else
+
+                'Ignore entry and set to default
+                txtDynoAspectRatio.Text = 0
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.70", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Saves the wheel diameter.
+    ''' </summary>
+    '''
+    Private Sub OnWheelDiameterChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles txtDynoWheelDiameter.Validated
+
+        Try
+
+            ' As with tire width, a failed parse leaves VehicleTireDiameter at 0 in memory,
+            ' unsaved.
+            If Integer.TryParse(txtDynoWheelDiameter.Text, SessionInfo.VehicleTireDiameter) = True Then
+
+                'Save new tire diameter settings
+                SessionInfo.SaveToXml()
+            Else
+
+                'Ignore entry and set to default
+                txtDynoWheelDiameter.Text = 0
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.71", True)
+        End Try
+
+    End Sub
+
+#Region " Print Chart Event Handlers "
+
+    ''' <summary>
+    '''   Shows the page setup and a print preview of the dyno chart.
+    ''' </summary>
+    '''
+    Private Sub PrintDynoChart()
+
+        Try
+
+            'Create a page setup dialog for the user
+            Dim pageSetupDialog As New PageSetupDialog
+
+            'Grab a reference to the applications page setting
+            Dim printerDocument As PrintDocument = DynoChart.Printing.PrintDocument
+
+            'Assign the document
+            pageSetupDialog.Document = printerDocument
+
+            'Display the page setup dialog
+            If pageSetupDialog.ShowDialog(Me) = DialogResult.OK Then
+
+                'Save the current 
+                Dim lHeight As Integer = DynoChart.Height
+                ' The on-screen size is kept so it can be restored after the preview.
+                Dim lWidth As Integer = DynoChart.Width
+
+                'Resize the charts to fit the output printer
+                DynoChart.Height = printerDocument.DefaultPageSettings.PaperSize.Height
+                ' PaperSize is in hundredths of an inch and is used here as pixels; Letter gives
+                ' 850 x 1100.
+                DynoChart.Width = printerDocument.DefaultPageSettings.PaperSize.Width
+
+                'Preview print output
+                DynoChart.Printing.PrintPreview()
+
+                'Reset chart dimentions
+                DynoChart.Height = lHeight
+                ' Restored only after PrintPreview returns.
+                DynoChart.Width = lWidth
+            End If
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.72", True)
+        End Try
+
+    End Sub
+
+#End Region
+
+#Region " Data Log Event Handlers "
+
+    ''' <summary>
+    '''   Saves the data log to a file.
+    ''' </summary>
+    '''
+    Private Sub OnExportDataLogClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnDataLogSave.Click
+
+        ExportDataLogToFile()
+
+    End Sub
+
+    Private Sub ExportDataLogToFile()
+
+        Try
+
+            Dim lFileName As String = PromptDataLogFileName()
+            ' An empty name means the dialog was cancelled or failed, and nothing is written.
+            If lFileName.Length > 0 Then
+
+                'open file for writing and write the data-log
+                Using lStreamW As New StreamWriter(lFileName)
+                    Dim lRow As DataRow
+                    For Each lRow In LogTable.Rows
+
+                        ' Only the query is quoted. A row comes out like "Q", 1500, False, 3.25. A
+                        ' query containing a quote or the other fields containing commas will
+                        ' split into extra CSV columns.
+                        lStreamW.Write(String.Format("""{0}"", {1}, {2}, {3}{4}", _
+                                                     lRow("Query"), _
+                                                     lRow("Value"), _
+                                                     lRow("Metric"), _
+                                                     lRow("TimeStamp"), _
+                                                     vbNewLine))
+                    Next
+
+                    'Close the stream
+                    lStreamW.Close()
+                End Using
+            End If
+
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.73", True)
+        End Try
+
+    End Sub
+
+    Private Sub OnClearDataLogClick(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles btnDataLogClear.Click
+
+        ClearDataLog()
+
+    End Sub
+
+    Private Sub ClearDataLog()
+
+        Try
+
+            LogTable.Clear()
+
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.74", True)
+        End Try
+
+    End Sub
+
+    Private Sub AppendDataLogRow(ByVal _Query As String, ByVal _Value As String)
+
+        Try
+
+            Dim lTs As DateTime
+            Dim lTicks As Long
+            Dim lTimeStamp As String
+
+            ' Index 1 gives the raw file time, 2 the file-time ticks since ElapsedTicks, and 3 the
+            ' same interval in seconds. Any other index gives the local date/time text.
+            Select Case cboDataLogTimeStamp.SelectedIndex
+
+                Case 1
+
+                    lTs = Now
+                    lTicks = lTs.ToFileTime
+                    lTimeStamp = lTicks.ToString
+                    Exit Select
+
+                Case 2
+
+                    lTs = Now
+                    lTimeStamp = CStr(lTs.ToFileTime - ElapsedTicks)
+                    Exit Select
+
+                Case 3
+
+                    'File times are measured in 100-nanosecond intervals.
+                    'This equates to 1/10,000,000th of one second 
+                    lTs = Now
+                    ' For example, a difference of 25,000,000 ticks is written as 2.5.
+                    lTimeStamp = CStr((lTs.ToFileTime - ElapsedTicks) / 10000000.0)
+                    Exit Select
+
+                Case Else
+
+                    lTs = Now
+                    lTimeStamp = lTs.ToString
+                    Exit Select
+
+            End Select
+
+            ' In direct mode rows go straight to the file and never reach LogTable, so grid
+            ' export, clear and print do not see them.
+            If chkDataLogDirectFile.Checked = True Then
+
+                'Write the data directly to the selected file
+                If LogWriter Is Nothing Then
+
+                    'Open a stream to the file
+                    ConnectToDataLog()
+                End If
+
+                ' Inside the argument list "=" compares rather than assigns, so the third field is
+                ' True when speed units are metric and False otherwise.
+                LogWriter.WriteLine(String.Format("""{0}"", {1}, {2}, {3}", _Query, _Value, (mUnitSpeed = UnitConverter.UnitSystem.Metric), lTimeStamp))
+            Else
+
+                'Save the data to a temp store
+                LogTable.Rows.Add(_Query, _Value, (mUnitSpeed = UnitConverter.UnitSystem.Metric), lTimeStamp)
+                ' Marks the new row Unchanged so the table holds no pending changes.
+                LogTable.AcceptChanges()
+            End If
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.75", True)
+        End Try
+
+    End Sub
+
+
+#Region " Sub-Methods "
+
+    ''' <summary>
+    '''   Stores whether the data log is written directly to a file.
+    ''' </summary>
+    '''
+    Private Sub OnDataLogDirectFileChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles chkDataLogDirectFile.CheckedChanged
+
+        DataLogging = chkDataLogDirectFile.Checked
+
+    End Sub
+
+    ''' <summary>
+    '''   Stores the selected data log time stamp mode.
+    ''' </summary>
+    '''
+    Private Sub OnDataLogTimeStampChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles cboDataLogTimeStamp.ValueChanged
+
+        ' The combo value is converted to Short and then to TimeStampMode.
+        DataLogTime = CType(CShort(cboDataLogTimeStamp.Value), UnitConverter.TimeStampMode)
+
+    End Sub
+
+    ''' <summary>
+    '''   Opens store file location.
+    ''' </summary>
+    ''' 
+    Private Function PromptDataLogFileName() As String
+
+        ' Stays empty when the dialog is cancelled or throws; callers test Length to detect this.
+        Dim lAns As String = String.Empty
+
+        Try
+
+            Using lSaveFileDialog As New SaveFileDialog
+
+                'Set the default file to use for data-logging
+                With lSaveFileDialog
+                    .DefaultExt = ".csv"
+                    .Filter = String.Format("Data Logs (*{0})|*{0}", ".csv")
+                    .InitialDirectory = AppUtilities.GetDataPath("DataLogs", "")
+
+                    If .ShowDialog() = DialogResult.OK Then
+                        'Connect to the selected store file
+                        lAns = .FileName
+                    End If
+
+                End With
+            End Using
+
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.76", True)
+        End Try
+
+        Return lAns
+
+    End Function
+
+    ''' <summary>
+    '''   Prints the data log
+    ''' </summary>
+    ''' 
+    Private Sub PrintDataLog()
+
+        Try
+
+            'Define the print document object
+            Dim lPrintDocument As New System.Drawing.Printing.PrintDocument
+            Dim lPageSetup As New PageSetupDialog
+            lPageSetup.Document = lPrintDocument
+            If lPageSetup.ShowDialog(Me) = DialogResult.OK Then
+
+                'Setup print preview page setup
+                grdDataLog.PrintPreview(grdDataLog.DisplayLayout, lPrintDocument)
+            End If
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.77", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Configures the print preview of the data log.
+    ''' </summary>
+    '''
+    Private Sub DataLogPrintPreviewSetup(ByVal _Sender As Object, ByVal _Event As CancelablePrintPreviewEventArgs) Handles grdDataLog.InitializePrintPreview
+
+        Try
+
+            'Set the print preview form's state and location
+            _Event.PrintPreviewSettings.Zoom = 1.0
+            ' WorkingArea excludes the taskbar, so the preview fills the usable desktop.
+            _Event.PrintPreviewSettings.DialogLeft = SystemInformation.WorkingArea.X
+            _Event.PrintPreviewSettings.DialogTop = SystemInformation.WorkingArea.Y
+            _Event.PrintPreviewSettings.DialogWidth = SystemInformation.WorkingArea.Width
+            _Event.PrintPreviewSettings.DialogHeight = SystemInformation.WorkingArea.Height
+
+            'Configure the print preview settings for the Data-log
+            _Event.DefaultLogicalPageLayoutInfo.FitWidthToPages = 1
+            _Event.DefaultLogicalPageLayoutInfo.PageHeader = "Garleno Data Log"
+            _Event.DefaultLogicalPageLayoutInfo.PageHeaderHeight = 40
+            _Event.DefaultLogicalPageLayoutInfo.PageHeaderAppearance.FontData.SizeInPoints = 14
+            _Event.DefaultLogicalPageLayoutInfo.PageHeaderAppearance.TextHAlign = Infragistics.Win.HAlign.Center
+            _Event.DefaultLogicalPageLayoutInfo.PageHeaderBorderStyle = Infragistics.Win.UIElementBorderStyle.Solid
+            _Event.DefaultLogicalPageLayoutInfo.PageFooter = "Page <#>"
+            _Event.DefaultLogicalPageLayoutInfo.PageFooterHeight = 20
+            _Event.DefaultLogicalPageLayoutInfo.PageFooterAppearance.TextHAlign = Infragistics.Win.HAlign.Right
+            _Event.DefaultLogicalPageLayoutInfo.PageFooterAppearance.FontData.Italic = Infragistics.Win.DefaultableBoolean.True
+            _Event.DefaultLogicalPageLayoutInfo.PageFooterBorderStyle = Infragistics.Win.UIElementBorderStyle.Solid
+            _Event.DefaultLogicalPageLayoutInfo.ClippingOverride = Infragistics.Win.UltraWinGrid.ClippingOverride.Yes
+            _Event.PrintDocument.DocumentName = "Garleno Data Log"
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.78", True)
+        End Try
+
+    End Sub
+
+#End Region
+
+#End Region
+
+#End Region
+
+#Region " Private Delegates "
+
+    ''' <summary>
+    ''' Signatures for invoking work across threads. The control, gauge and chart ones match the
+    ''' argument lists passed to Invoke_Update from the worker routines in this file.
+    ''' </summary>
+    Private Delegate Sub OpenStateHandler(ByVal _Open As Boolean)
+    Private Delegate Sub PidByteHandler(ByVal _PID As Byte)
+    Private Delegate Sub ShowMessageHandler(ByVal _Message As String, ByVal _Location As String, ByVal _Owner As Form)
+    Private Delegate Sub ShowExceptionHandler(ByVal _Ex As Exception, ByVal _Location As String, ByVal _Owner As Form)
+    Private Delegate Sub ActionHandler()
+    Private Delegate Sub StringHandler(ByVal _String As String)
+    Private Delegate Sub TextEditorRefHandler(ByRef _InfragisticsTextBox As UltraTextEditor)
+    Private Delegate Sub TroubleCodeHandler(ByVal _TroubleCodeMILOn As Boolean, ByVal _TroubleCodeCount As Byte)
+    Private Delegate Function GetPidListHandler() As List(Of PidCode)
+    Private Delegate Sub IntValueHandler(ByVal _NewValue As Integer)
+    Private Delegate Sub ShortPidHandler(ByVal _PID As Short)
+    Private Delegate Sub ShortPidNotifier(ByVal _PID As Short)
+    Private Delegate Sub SetProgramStatusHandler(ByVal _SetProgramStatus As AppUtilities.AppState)
+    Private Delegate Sub VoidActionHandler()
+    Private Delegate Sub ControlTextHandler(ByVal _Control As System.Windows.Forms.Control, ByVal _Text As String)
+    Private Delegate Sub GaugeValueHandler(ByVal _Control As Dundas.Gauges.WinControl.GaugeContainer, ByVal _Index As Integer, ByVal _Value As Double)
+    Private Delegate Sub ChartPointHandler(ByVal _Control As Dundas.Charting.WinControl.Chart, ByVal _Series As Integer, ByVal _ValueX As Double, ByVal _ValueY As Double)
+    Private Delegate Sub ChartSeriesHandler(ByVal _Control As Dundas.Charting.WinControl.Chart, ByVal _Series As Integer)
+    Private Delegate Sub GridCellTextHandler(ByVal _Cell As Infragistics.Win.UltraWinGrid.UltraGridCell, ByVal _Value As String)
+    Private Delegate Sub GridCellBoolHandler(ByVal _Cell As Infragistics.Win.UltraWinGrid.UltraGridCell, ByVal _Value As Boolean)
+
+#End Region
+
+End Class
