@@ -1,0 +1,10 @@
+#!/bin/bash
+# Builds the solution and runs every test under Mono, in a virtual X display for the tests that
+# open windows. Extra arguments go to the xunit console runner (for example -method Name).
+set -e
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+dotnet build Garleno.sln -nologo -v q -clp:ErrorsOnly
+packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+    tests/Garleno.Tests/bin/Debug/net48/Garleno.Tests.dll -noshadow "$@"
