@@ -6,5 +6,7 @@ cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build Garleno.sln -nologo -v q -clp:ErrorsOnly
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+# The OBD device stand-in's port is a pseudo-terminal: Mono's SerialPort opens it with this wrapper.
+ptyioctl=$(bash stubs/ObdDevice/start.sh lib)
+xvfb-run -a -s "-screen 0 1280x1024x24" env LD_PRELOAD="$ptyioctl" mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
     tests/Garleno.Tests/bin/Debug/net48/Garleno.Tests.dll -noshadow "$@"
