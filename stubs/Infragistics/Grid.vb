@@ -11,7 +11,7 @@ Namespace UltraWinGrid
         Inherits Control
         Implements ISupportInitialize
 
-        Private WithEvents _view As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False,
+        Private WithEvents _view As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AutoGenerateColumns = False,
             .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .BackgroundColor = SystemColors.Window}
         Private _dataSource As Object
         Private _printInfo As LogicalPageLayoutInfo
@@ -31,9 +31,11 @@ Namespace UltraWinGrid
                 Return _dataSource
             End Get
             Set(ByVal value As Object)
-                _dataSource = value
+                If value IsNot _dataSource Then
+                    _dataSource = value
+                    ShowColumns()
+                End If
                 _view.DataSource = value
-                ApplyLayout()
             End Set
         End Property
 
@@ -91,7 +93,7 @@ Namespace UltraWinGrid
             Dim area As Rectangle = e.MarginBounds
             Dim lineHeight As Integer = CInt(Math.Ceiling(Font.GetHeight(e.Graphics))) + 4
             Dim columns As List(Of DataGridViewColumn) = _view.Columns.Cast(Of DataGridViewColumn)().
-                Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+                Where(Function(c) c.Visible).ToList()
             Dim width As Single = CSng(area.Width / Math.Max(columns.Count, 1))
             Dim top As Integer = area.Top
             Dim footerTop As Integer = area.Bottom - Math.Max(_printInfo.PageFooterHeight, lineHeight)
@@ -126,24 +128,25 @@ Namespace UltraWinGrid
             Next
         End Sub
 
-        ''' <summary>Applies band 0's Hidden, Caption, VisiblePosition and CellActivation to the shown columns.</summary>
-        Private Sub ApplyLayout()
+        ''' <summary>
+        ''' Shows the table's columns in band 0's VisiblePosition order (columns with none keep the
+        ''' table's order, last), with its Hidden, Caption and CellActivation.
+        ''' </summary>
+        Private Sub ShowColumns()
+            _view.Columns.Clear()
+            Dim table As DataTable = TryCast(_dataSource, DataTable)
+            If table Is Nothing Then Return
             Dim band As UltraGridBand = DisplayLayout.Bands(0)
-            For Each shown As DataGridViewColumn In _view.Columns
-                Dim column As UltraGridColumn = band.Columns(shown.DataPropertyName)
+            For Each source As DataColumn In table.Columns.Cast(Of DataColumn)().OrderBy(Function(c) band.Columns(c.ColumnName).Header.VisiblePosition)
+                Dim column As UltraGridColumn = band.Columns(source.ColumnName)
+                Dim shown As DataGridViewColumn = If(source.DataType Is GetType(Boolean), New DataGridViewCheckBoxColumn, DirectCast(New DataGridViewTextBoxColumn, DataGridViewColumn))
+                shown.Name = source.ColumnName
+                shown.DataPropertyName = source.ColumnName
+                shown.HeaderText = If(column.Header.Caption, source.ColumnName)
                 shown.Visible = Not column.Hidden
-                If column.Header.Caption IsNot Nothing Then shown.HeaderText = column.Header.Caption
                 shown.ReadOnly = (column.CellActivation = Activation.Disabled)
+                _view.Columns.Add(shown)
             Next
-            Dim ordered As List(Of DataGridViewColumn) = _view.Columns.Cast(Of DataGridViewColumn)().
-                OrderBy(Function(c) band.Columns(c.DataPropertyName).Header.VisiblePosition).ThenBy(Function(c) c.Index).ToList()
-            For i As Integer = 0 To ordered.Count - 1
-                ordered(i).DisplayIndex = i
-            Next
-        End Sub
-
-        Private Sub OnDataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles _view.DataBindingComplete
-            ApplyLayout()
         End Sub
 
         ''' <summary>An edit is committed when the grid loses focus.</summary>
