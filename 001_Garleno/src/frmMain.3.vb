@@ -139,7 +139,7 @@ Partial Public Class frmMain
 
                     ' Controls are written only on change, so a saved value equal to the field's
                     ' initial value leaves both combos as they were.
-                    DataLogTimeStampCombo.Value = CShort(value)
+                    cboDataLogTimeStamp.Value = CShort(value)
                     DirectCast(ToolbarsManager.Tools.Item("mnuDataLogTimeStamp"), ComboBoxTool).Value = CShort(value)
                 End If
             Catch ex As Exception

@@ -72,7 +72,7 @@ Partial Public Class frmMain
                 DirectCast(Sender, Control).Controls.Remove(DeviceAdapter)
                 DeviceAdapter.ClearTargetControl()
 
-                With Me.tlbMain.Tools
+                With Me.ToolbarsManager.Tools
                     .Item("mnuRemoveGauge").SharedProps.Enabled = False
                     .Item("mnuGaugeProperties").SharedProps.Enabled = False
                     .Item("mnuGaugePrint").SharedProps.Enabled = False
@@ -646,7 +646,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnDiagnosticsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFreezeFrameRead.Click
+    Private Sub OnDiagnosticsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFrameReadButton.Click
         ReadFreezeFrame()
     End Sub
 

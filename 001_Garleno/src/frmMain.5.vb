@@ -723,7 +723,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnClearDataLogClick(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles btnDataLogClear.Click
+    Private Sub OnClearDataLogClick(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles DataLogClearButton.Click
 
         ClearDataLog()
 
