@@ -185,6 +185,53 @@ Partial Public Class frmMain
         End Set
     End Property
 
+    Private Property ShowUnits() As Boolean
+        Get
+            Return My.Settings.ShowUnitsOfMeasure
+        End Get
+        Set(ByVal value As Boolean)
+            My.Settings.ShowUnitsOfMeasure = value
+            DirectCast(ToolbarsManager.Tools.Item("mnuShowUnits"), StateButtonTool).Checked = value
+        End Set
+    End Property
+
+    Private Property AutoConnect() As Boolean
+        Get
+            Return My.Settings.AutoConnect
+        End Get
+        Set(ByVal value As Boolean)
+            My.Settings.AutoConnect = value
+            DirectCast(ToolbarsManager.Tools.Item("mnuAutoConnect"), StateButtonTool).Checked = value
+        End Set
+    End Property
+
+    Private Property AutoCheckDTCs() As Boolean
+        Get
+            Return My.Settings.AutoCheckDTCs
+        End Get
+        Set(ByVal value As Boolean)
+            My.Settings.AutoCheckDTCs = value
+            DirectCast(ToolbarsManager.Tools.Item("mnuAutoCheckDTCs"), StateButtonTool).Checked = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' A change lists the PIDs of an open reader again, with or without those the vehicle does not
+    ''' support.
+    ''' </summary>
+    Private Property ShowNotSupportedPIDs() As Boolean
+        Get
+            Return My.Settings.ShowNotSupportedPIDs
+        End Get
+        Set(ByVal value As Boolean)
+            Dim changed As Boolean = (My.Settings.ShowNotSupportedPIDs <> value)
+            My.Settings.ShowNotSupportedPIDs = value
+            chkMainShowNotSupported.Checked = value
+            DirectCast(ToolbarsManager.Tools.Item("mnuTabMainShowNotSupported"), StateButtonTool).Checked = value
+            If changed AndAlso AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then LoadSupportedPids()
+        End Set
+    End Property
+
 #End Region
 
 #Region "Form Events"
@@ -226,6 +273,13 @@ Partial Public Class frmMain
 
             luDigiPot = New ElmAdapter
             AppUtilities._readersByKey.Add(luDigiPot.Key, luDigiPot)
+
+            ' The readers' notifications are shown on the Terminal tab.
+            For Each luReader As ObdDevice In AppUtilities._readersByKey.Values
+                AddHandler luReader.DataSent, AddressOf ShowTerminalText
+                AddHandler luReader.DataReceived, AddressOf ShowTerminalText
+                AddHandler luReader.ErrorOccurred, AddressOf ShowTerminalError
+            Next
 
             InitializeScanWorker()
 
@@ -302,6 +356,133 @@ Partial Public Class frmMain
         Catch Ex As Exception
             LogException(Ex, "19.5", False)
         End Try
+    End Sub
+    ''' <summary>
+    ''' The menu and toolbar tools, by key. A state tool's Checked has already been toggled.
+    ''' </summary>
+    Private Sub OnToolClick(ByVal sender As Object, ByVal e As ToolClickEventArgs) Handles ToolbarsManager.ToolClick
+        Try
+            Select Case e.Tool.Key
+                Case "mnuConnect"
+                    Connect()
+                Case "mnuDisconnect"
+                    Disconnect()
+                Case "mnuReaderSettings"
+                    ShowAdvancedSettingsForm()
+                Case "mnuExit"
+                    Me.Close()
+                Case "mnuTabMainCheckAllSupported"
+                    AllSupportedChecked = DirectCast(e.Tool, StateButtonTool).Checked
+                Case "mnuTabMainShowNotSupported"
+                    ShowNotSupportedPIDs = DirectCast(e.Tool, StateButtonTool).Checked
+                Case "mnuDataLogSave"
+                    ExportDataLogToFile()
+                Case "mnuDataLogClear"
+                    ClearDataLog()
+                Case "mnuDataLogPrint"
+                    PrintDataLog()
+                Case "mnuAddGauge"
+                    AddGauge()
+                Case "mnuAddChart"
+                    AddChart()
+                Case "mnuDynoPrint"
+                    PrintDynoChart()
+                Case "mnuShowUnits"
+                    ShowUnits = DirectCast(e.Tool, StateButtonTool).Checked
+                Case "mnuAutoConnect"
+                    AutoConnect = DirectCast(e.Tool, StateButtonTool).Checked
+                Case "mnuAutoCheckDTCs"
+                    AutoCheckDTCs = DirectCast(e.Tool, StateButtonTool).Checked
+                Case "mnuViewGauges", "mnuViewCharts", "mnuViewDataLog", "mnuViewTroubleCodes", "mnuViewFreezeFrame", "mnuViewTesting", _
+                     "mnuViewO2Sensors", "mnuViewQuarterMile", "mnuViewDyno", "mnuViewTerminal"
+                    SetTabVisible(e.Tool.Key.Substring("mnuView".Length), DirectCast(e.Tool, StateButtonTool).Checked)
+            End Select
+        Catch ex As Exception
+            LogException(ex, "19.7", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The option combos of the menu: the choice goes to its property, which saves it.
+    ''' </summary>
+    Private Sub OnToolValueChanged(ByVal sender As Object, ByVal e As ToolClickEventArgs) Handles ToolbarsManager.ToolValueChanged
+        Try
+            Select Case e.Tool.Key
+                Case "mnuMeasurement"
+                    PrimaryMeasurementType = CType(CByte(DirectCast(e.Tool, ComboBoxTool).Value), UnitConverter.UnitSystem)
+                Case "mnuStyle"
+                    Style = CStr(DirectCast(e.Tool, ComboBoxTool).Value)
+                Case "mnuToolDisplayStyle"
+                    ToolDisplayStyle = CType(CInt(DirectCast(e.Tool, ComboBoxTool).Value), ToolDisplayStyle)
+                Case "mnuDataLogTimeStamp"
+                    DataLogTimeStamp = CType(CShort(DirectCast(e.Tool, ComboBoxTool).Value), UnitConverter.TimeStampMode)
+            End Select
+        Catch ex As Exception
+            LogException(ex, "19.8", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A gauge or chart selected on the Gauges or Charts tab is let go when another tab is chosen.
+    ''' </summary>
+    Private Sub OnMainTabChanged(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs) Handles tcMain.SelectedTabChanged
+        For Each page As UltraTabPageControl In OpenTabPages
+            RemoveSelectedGauge(page)
+        Next
+    End Sub
+
+    Private Sub OnShowNotSupportedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkMainShowNotSupported.CheckedChanged
+        ShowNotSupportedPIDs = chkMainShowNotSupported.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Ticks, or clears, every PID listed on the Main tab.
+    ''' </summary>
+    Private Sub OnAllSupportedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkMainAllSupported.CheckedChanged
+        Try
+            AllSupportedChecked = chkMainAllSupported.Checked
+            For Each lrowPID As UltraGridRow In MainPidGrid.Rows
+                lrowPID.Cells("Selected").Value = chkMainAllSupported.Checked
+            Next
+        Catch ex As Exception
+            LogException(ex, "19.10", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sends the bytes typed in hex ("01 0C") to the open adapter and shows them and its answer.
+    ''' </summary>
+    Private Sub OnTerminalSendClick(ByVal sender As Object, ByVal e As EventArgs) Handles TerminalSendButton.Click
+        Try
+            If AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
+                Dim request As Byte() = ParseHexString(TerminalSendTextBox.Text.Trim)
+                If request IsNot Nothing Then
+                    Dim reply As Byte()
+                    ShowTerminalText("> " & UnitConverter.FormatHexBytes(request, False))
+                    SyncLock AppUtilities.ActiveReader
+                        reply = AppUtilities.ActiveReader.ExecuteCommand(request, 0)
+                    End SyncLock
+                    ShowTerminalText("< " & UnitConverter.FormatHexBytes(reply, False))
+                End If
+            End If
+        Catch ex As Exception
+            LogException(ex, "19.15", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows a reader's notification in the terminal box; raised on any thread.
+    ''' </summary>
+    Private Sub ShowTerminalText(ByVal _Message As String)
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New StringHandler(AddressOf ShowTerminalText), _Message)
+        Else
+            txtTerminal.AppendText(_Message & vbCrLf)
+        End If
+    End Sub
+
+    Private Sub ShowTerminalError(ByVal _Message As String)
+        ShowTerminalText("ERROR: " & _Message)
     End Sub
 #End Region
 
@@ -409,6 +590,153 @@ Partial Public Class frmMain
             ' Settings are saved even when a step above throws; size and location are assigned
             ' first, so they persist even if a layout store or the PID scan fails.
             My.Settings.Save()
+        End Try
+    End Sub
+
+    Private Sub InitializeIconImageList()
+        tcMain.Tabs("Gauges").Appearance.Image = My.Resources.AppImages.ImageGauge.ToBitmap
+        tcMain.Tabs("Charts").Appearance.Image = My.Resources.AppImages.ucChart.ToBitmap
+    End Sub
+
+    Private Sub SetTabVisible(ByVal key As String, ByVal visible As Boolean)
+        Try
+            tcMain.Tabs(key).Visible = visible
+            DirectCast(ToolbarsManager.Tools.Item("mnuView" & key), StateButtonTool).Checked = visible
+            If visible Then tcMain.SelectedTab = tcMain.Tabs(key)
+        Catch ex As Exception
+            LogException(ex, "19.11", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The tools that need an open reader are enabled only while it is open.
+    ''' </summary>
+    Private Sub UpdateConnectionControls(ByVal connected As Boolean)
+        With ToolbarsManager.Tools
+            .Item("mnuConnect").SharedProps.Enabled = Not connected
+            .Item("mnuDisconnect").SharedProps.Enabled = connected
+            .Item("mnuScanStart").SharedProps.Enabled = connected
+            .Item("mnuScanPause").SharedProps.Enabled = connected
+            .Item("mnuScanStop").SharedProps.Enabled = connected
+            .Item("mnuDataLogStart").SharedProps.Enabled = connected
+            .Item("mnuDataLogPause").SharedProps.Enabled = connected
+            .Item("mnuDataLogStop").SharedProps.Enabled = connected
+        End With
+        TerminalSendButton.Enabled = connected
+    End Sub
+
+    ''' <summary>
+    ''' The gauges and charts show their values in the chosen unit system.
+    ''' </summary>
+    Private Sub ShowMeasurementType()
+        For Each page As UltraTabPageControl In OpenTabPages
+            For Each item As Control In page.Controls
+                If TypeOf item Is ChartGaugeEnabledBase Then DirectCast(item, ChartGaugeEnabledBase).MeasurementType = PrimaryMeasurementType
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Lets the user pick the adapter and its port; the choice is saved and given to the adapter.
+    ''' </summary>
+    Private Sub ShowAdvancedSettingsForm()
+        Try
+            Using frm As New ReaderSettingsForm
+                If frm.ShowDialog(Me) = DialogResult.OK AndAlso frm.ReaderKey IsNot Nothing AndAlso frm.PortName.Length > 0 Then
+                    Disconnect()
+                    My.Settings.ReaderKey = frm.ReaderKey
+                    My.Settings.ReaderSettings = New Specialized.StringCollection
+                    My.Settings.ReaderSettings.Add("PortName=" & frm.PortName)
+                    ApplyReaderSettings()
+                    My.Settings.ReaderSettings = AppUtilities.ActiveReader.PersistSettings
+                End If
+            End Using
+        Catch ex As Exception
+            LogException(ex, "19.79.1", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opens the chosen reader, lists the PIDs the vehicle supports with the saved ones ticked,
+    ''' loads the O2 sensors and, when asked for, reads the trouble codes.
+    ''' </summary>
+    Private Sub Connect()
+        Try
+            If AppUtilities.ActiveReader Is Nothing Then ShowAdvancedSettingsForm()
+            If AppUtilities.ActiveReader Is Nothing OrElse AppUtilities.ActiveReader.IsOpen Then Exit Sub
+
+            ProgramStatus = AppState.ReaderConnecting
+            Cursor.Current = Cursors.WaitCursor
+            Dim opened As Boolean
+            SyncLock AppUtilities.ActiveReader
+                opened = AppUtilities.ActiveReader.Open()
+            End SyncLock
+            UpdateConnectionControls(opened)
+            ProgramStatus = AppState.Ready
+
+            If opened Then
+                LoadSupportedPids()
+                LoadO2SensorList()
+                If AutoCheckDTCs Then
+                    ReadTroubleCodes()
+                    ReadPendingTroubleCodes()
+                End If
+                ProgramStatusText = String.Format("Connected: {0}, {1}", AppUtilities.ActiveReader.DisplayName, AppUtilities.ActiveReader.OBD2ProtocolName)
+            Else
+                LogMessage(String.Format("Could not connect to the {0} reader.", My.Settings.ReaderKey), "19.80", True)
+            End If
+        Catch ex As Exception
+            LogException(ex, "19.80", True)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+    End Sub
+
+    Private Sub Disconnect()
+        Try
+            If AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
+                ProgramStatus = AppState.ReaderDisconnecting
+                SyncLock AppUtilities.ActiveReader
+                    AppUtilities.ActiveReader.Close()
+                End SyncLock
+                ProgramStatus = AppState.Ready
+            End If
+            UpdateConnectionControls(False)
+        Catch ex As Exception
+            LogException(ex, "19.81", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Connects when no reader is open yet; True when one is open.
+    ''' </summary>
+    Private Function ConnectToInterface() As Boolean
+        If AppUtilities.ActiveReader Is Nothing OrElse Not AppUtilities.ActiveReader.IsOpen Then Connect()
+        Return AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen
+    End Function
+
+    ''' <summary>
+    ''' Lists the reader's PIDs on the Main tab. The PIDs ticked in the list stay ticked; a new list
+    ''' ticks those saved at the last exit.
+    ''' </summary>
+    Private Sub LoadSupportedPids()
+        Try
+            Dim table As DataTable = DirectCast(MainPidGrid.DataSource, DataTable)
+            Dim selected As New List(Of String)
+            For Each row As DataRow In table.Rows
+                If CBool(row("Selected")) Then selected.Add(CStr(row("PID")))
+            Next
+            If table.Rows.Count = 0 AndAlso My.Settings.PIDsSelected IsNot Nothing Then selected.AddRange(My.Settings.PIDsSelected.Cast(Of String))
+
+            table.Rows.Clear()
+            SyncLock AppUtilities.ActiveReader
+                AppUtilities.ActiveReader.LoadSupportedPIDsIntoDataTable(table, ShowNotSupportedPIDs, Nothing)
+            End SyncLock
+            For Each row As DataRow In table.Rows
+                row("Selected") = selected.Contains(CStr(row("PID")))
+            Next
+        Catch ex As Exception
+            LogException(ex, "19.82", True)
         End Try
     End Sub
 
