@@ -36,6 +36,7 @@ Module AppUtilities
     Friend Enum ErrorReportMode
         ExceptionOnly
         Detailed
+        None
     End Enum
 
     Friend Property LogLevelState() As ErrorReportMode = ErrorReportMode.ExceptionOnly
@@ -44,7 +45,7 @@ Module AppUtilities
     ''' Keyed by My.Settings.ReaderKey; the reader properties look up the entry for the current key
     ''' on each read.
     ''' </summary>
-    Friend _readersByKey As New Dictionary(Of String, ConnectionBase)
+    Friend _readersByKey As New Dictionary(Of String, ObdDevice)
 
     Friend ReadOnly Property USBReader() As ObdDevice
         Get
@@ -64,7 +65,7 @@ Module AppUtilities
         End Get
     End Property
 
-    Friend ReadOnly Property ActiveReader() As ConnectionBase
+    Friend ReadOnly Property ActiveReader() As ObdDevice
         Get
             Try
                 ' Unlike USBReader, returns the entry whatever its connection type.

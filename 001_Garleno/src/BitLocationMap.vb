@@ -141,7 +141,7 @@ Friend Class BitLocationMap
     Friend Function IsRowActive(ByVal _SensorNumber As Byte) As Boolean
         ' A bank counts as active only if its position 1 sensor is present. A bank number
         ' above LocationByteCount has no key and returns False.
-        If Not Me.ContainsKey(c_SupportedIDPrefix & _SensorNumber & "1") OrElse Me(c_SupportedIDPrefix & _SensorNumber & "1").IsSupported = False Then
+        If Not Me.ContainsKey(c_SupportedIDPrefix & _SensorNumber & "1") OrElse Me(c_SupportedIDPrefix & _SensorNumber & "1").IsPresent = False Then
             Return False
         Else
             Return True

@@ -9,7 +9,7 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 ''' <remarks></remarks>
 Friend Class ElmAdapter
-  Inherits EcuDataLock
+  Inherits ObdDevice
   Implements IGaugePort
 
   Private Const mSourceID As String = "114"
@@ -215,7 +215,7 @@ Friend Class ElmAdapter
       ' one.
       mCanNotInitITextFound = String.Empty
       Try
-        If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", "114.4.1", False)
+        If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", "114.4.1", False)
         RaiseDataReceived("Initializing " & DisplayName & "...")
         If m_SerialReader Is Nothing Then
           If Not InitialiseSerialReader() Then
@@ -224,7 +224,7 @@ Friend Class ElmAdapter
             Return False
           End If
         End If
-        If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting HardwareResetAll", "114.4.2", False)
+        If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting HardwareResetAll", "114.4.2", False)
         m_SerialReader.ClearBuffer(True)
 
         ' The reset reply is not checked. Only the identify request below decides whether a chip
@@ -232,13 +232,13 @@ Friend Class ElmAdapter
         LoadELMCommand(ElmCommand.HardwareResetAll, True)
         System.Threading.Thread.Sleep(100)
 
-        If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting IdentifyVerisionID", "114.4.2", False)
+        If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting IdentifyVerisionID", "114.4.2", False)
         ' Identification uses a fixed 3 s timeout instead of the reader's current one.
         If LoadELMCommand(ElmCommand.IdentifyVerisionID, New TimeSpan(0, 0, 3), False) Then
           ' VersionID is upper-cased, so the chip text matches whatever its case.
           If Me.VersionID.Contains("ELM") OrElse Me.VersionID.Contains("CAR-PAL") Then
             mIsELM = True
-            If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("VerisionID: " & mVersionID, "114.4.3", False)
+            If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("VerisionID: " & mVersionID, "114.4.3", False)
 
             AppUtilities.LogMessage("Before SetupElm", "114.4", False)
             SetupELM()
@@ -246,10 +246,10 @@ Friend Class ElmAdapter
             ' AGV4000 is handled the same way as an ELM327, which reports its own protocol.
             If Me.VersionID.Contains("ELM327") OrElse Me.VersionID.Contains("AGV4000") Then
               mName = "ELM327"
-              If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 327", "114.4.4", False)
-              If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocol", "114.4.5", False)
+              If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 327", "114.4.4", False)
+              If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocol", "114.4.5", False)
               Me.LoadELMCommand(ElmCommand.DescribeProtocol, True)
-              If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocolByNumber", "114.4.6", False)
+              If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocolByNumber", "114.4.6", False)
               Me.LoadELMCommand(ElmCommand.DescribeProtocolByNumber, True)
             Else
               ' Older chips are accepted only after a 0100 request returns data. With an offset
@@ -257,7 +257,7 @@ Friend Class ElmAdapter
               If ExecuteCommand(New Byte() {1, 0}, 4) IsNot Nothing Then             ' 0100
                 If VersionID.Contains("ELM320") Then
                   mName = "ELM320"
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 320", "114.4.7", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 320", "114.4.7", False)
                   ' These chips support a single protocol, so the description is passed in as if
                   ' it were the reply. That goes to the String overload, not the Boolean one.
                   LoadELMCommand(ElmCommand.DescribeProtocol, "- PWM")
@@ -266,24 +266,24 @@ Friend Class ElmAdapter
                   LoadELMCommand(ElmCommand.DescribeProtocolByNumber, "A" & 1)
                 ElseIf VersionID.Contains("ELM322") Then
                   mName = "ELM322"
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 322", "114.4.8", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 322", "114.4.8", False)
                   LoadELMCommand(ElmCommand.DescribeProtocol, "- VPW")
                   LoadELMCommand(ElmCommand.DescribeProtocolByNumber, "A" & 2)
                 ElseIf VersionID.Contains("ELM323") Then
                   mName = "ELM323"
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 323", "114.4.9", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 323", "114.4.9", False)
                   LoadELMCommand(ElmCommand.DescribeProtocol, "- ISO")
                   LoadELMCommand(ElmCommand.DescribeProtocolByNumber, "A" & 3)
                 ElseIf VersionID.Contains("CAR-PAL") Then
                   mName = "Car-Pal"
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found Car-Pal", "114.4.4", False)
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocol", "114.4.5", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found Car-Pal", "114.4.4", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocol", "114.4.5", False)
                   LoadELMCommand(ElmCommand.DescribeProtocol, True)
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocolByNumber", "114.4.6", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocolByNumber", "114.4.6", False)
                   LoadELMCommand(ElmCommand.DescribeProtocolByNumber, True)
                   ' Car-Pal may not report a protocol number, so work it out from the protocol description.
                   If OBD2Protocol = ObdProtocol.None AndAlso mProtocolReponse IsNot Nothing AndAlso mProtocolReponse.Length > 0 Then
-                    If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Calculating Protocol", "114.4.6", False)
+                    If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Calculating Protocol", "114.4.6", False)
                     ' Spaces are removed and the text is upper-cased before matching. For
                     ' example, "ISO 15765-4 (CAN 11/500)" becomes "ISO15765-4(CAN11/500)", which
                     ' contains "CAN11" and "500" and gives 6. Any CAN description without "500"
@@ -334,11 +334,11 @@ Friend Class ElmAdapter
                   End If
                 Else
                   ODBReaderELMProtocol = ObdProtocol.None
-                  If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.10", False)
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.10", False)
                 End If
               Else
                 ODBReaderELMProtocol = ObdProtocol.None
-                If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.11", False)
+                If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.11", False)
               End If
 
             End If
@@ -350,7 +350,7 @@ Friend Class ElmAdapter
               RaiseReady()
               ConnectionAttemptSuccessful = True
             Else
-              If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.12", False)
+              If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.12", False)
               If mIsELM Then
                 ' This text is built before Close, because Close resets DisplayName to the base
                 ' name and clears VersionID.
@@ -360,7 +360,7 @@ Friend Class ElmAdapter
 
             End If
           Else
-            If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Unknown response to IdentifyVerisionID - Returned: " & mVersionID, "114.4.13", False)
+            If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Unknown response to IdentifyVerisionID - Returned: " & mVersionID, "114.4.13", False)
             If mIsELM Then
               mCanNotInitITextFound = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT ECU Response *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
             End If
@@ -368,7 +368,7 @@ Friend Class ElmAdapter
 
           End If
         Else
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Unknown response to IdentifyVerisionID - Returned: " & mVersionID, "114.4.13", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Unknown response to IdentifyVerisionID - Returned: " & mVersionID, "114.4.13", False)
           If mIsELM Then
             mCanNotInitITextFound = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT ECU Response *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
           End If
@@ -387,7 +387,7 @@ Friend Class ElmAdapter
       End Try
       mERLInitialising = False
     Else
-      If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", "114.4.15", False)
+      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", "114.4.15", False)
     End If
     Return ConnectionAttemptSuccessful
   End Function
@@ -436,28 +436,28 @@ Friend Class ElmAdapter
   Friend Overrides Function HardwareHandshake() As Boolean
     Try
       Dim portName As String = String.Format("{0} on {1}.", DisplayName, CommunicationSettings)
-      If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Hardware Handshake", "114.6.1", False)
+      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Hardware Handshake", "114.6.1", False)
       ' Only identifies the chip; it sets no protocol. Every failure is thrown so it reaches the
       ' shared cleanup below.
       If InitialiseSerialReader() Then
-        If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Reader Initilized", "114.6.2", False)
+        If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Reader Initilized", "114.6.2", False)
         If Not m_SerialReader.IsOpen Then
           If Not m_SerialReader.OpenPort() Then
             Throw New Exception("Can NOT Open serial reader " & portName)
           End If
         End If
 
-        If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Identify Version", "114.6.3", False)
+        If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Identify Version", "114.6.3", False)
         If Me.LoadELMCommand(ElmCommand.IdentifyVerisionID, True) Then
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM VersionID: " & mVersionID, "114.6.4", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM VersionID: " & mVersionID, "114.6.4", False)
           ConnectionState = ConnectionState.Ready
           Return True
         Else
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Request Identify Version Failed", "114.6.5", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Request Identify Version Failed", "114.6.5", False)
           Throw New Exception("Can NOT communicate to " & portName)
         End If
       Else
-        If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initilize reader failed ", "114.6.6", False)
+        If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initilize reader failed ", "114.6.6", False)
         Throw New Exception("Could not initilize serial reader on " & portName)
       End If
     Catch ex As Exception
@@ -550,14 +550,14 @@ Friend Class ElmAdapter
           ' Each byte takes two hex digits plus a separating space, and the last byte has no
           ' trailing space, so N bytes need N*3-1 characters. With a header offset of 2 and 4
           ' expected bytes, the line must be at least (2+4)*3-1 = 17 characters long.
-          If buffer.Length >= CByte(HeaderIDOffset + _ExpectedDataBytes) * 3 - 1 Then
+          If buffer.Length >= CByte(ResponseHeaderLength + _ExpectedDataBytes) * 3 - 1 Then
             requiredBytes = New Byte(_ExpectedDataBytes - 1) {}
             ' The byte index skips the header groups and then the echoed mode/PID groups. With a
             ' header offset of 2 and a PID offset of 2, data byte 1 is group 5 and data byte 4
             ' is group 8.
             For byteValue As Integer = 1 To _ExpectedDataBytes
               ' Skip the header bytes and the echoed mode/PID bytes.
-              requiredBytes(byteValue - 1) = ConvertLineStringToByte(buffer, byteValue + HeaderIDOffset + _PIDOffsetZB)
+              requiredBytes(byteValue - 1) = ConvertLineStringToByte(buffer, byteValue + ResponseHeaderLength + _PIDOffsetZB)
             Next
             m_SerialReader.ErrorCode = SerialStatus.Successful
           End If
@@ -661,11 +661,11 @@ Friend Class ElmAdapter
     Dim prev As AppUtilities.ErrorReportMode
     ' The logging mode is switched for this check only. The Finally restores it on every path,
     ' including the early Return.
-    prev = AppUtilities.ActiveReader
-    AppUtilities.ActiveReader = _LoggingDetail
+    prev = AppUtilities.LogLevelState
+    AppUtilities.LogLevelState = _LoggingDetail
 
     Try
-      If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), "114.8.1", False)
+      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), "114.8.1", False)
 
       ' An open connection is closed only if the user answers Yes. Any other answer leaves it
       ' open and returns an empty string.
@@ -692,7 +692,7 @@ Friend Class ElmAdapter
     Catch ex As Exception
       AppUtilities.LogException(ex, "114.8.2", True)
     Finally
-      AppUtilities.ActiveReader = prev
+      AppUtilities.LogLevelState = prev
     End Try
     Return result
   End Function
@@ -907,7 +907,7 @@ Friend Class ElmAdapter
     ' Return true to indicate success
     Try
       If Buffer IsNot Nothing AndAlso Buffer.Length > 0 Then
-        If AppUtilities.ActiveReader Then AppUtilities.LogMessage(String.Format("Command: {0}  -  Returned: {1}", _Command, Buffer), "114.12", False)
+        If AppUtilities.LogLevelState Then AppUtilities.LogMessage(String.Format("Command: {0}  -  Returned: {1}", _Command, Buffer), "114.12", False)
 
 
         Select Case _Command
@@ -1004,19 +1004,19 @@ Friend Class ElmAdapter
 #End Region
 
 #Region "Protocol Error Handlers"
-  Private Sub CycleInternalState()
+  Private Sub CycleInternalState() Handles m_SerialReader.ConnectionTimeout
     Try
       ConnectionState = ConnectionState.TimeoutCommunication
-      If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("   *** Connection TIMEOUT ", "114.21.1", False)
+      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("   *** Connection TIMEOUT ", "114.21.1", False)
       RaiseDataSent("   *** Connection TIMEOUT ")
     Catch ex As Exception
       AppUtilities.LogException(ex, "114.21.1", False)
     End Try
   End Sub
-  Private Sub AsynchronousData(ByVal Buffer As String)
+  Private Sub AsynchronousData(ByVal Buffer As String) Handles m_SerialReader.UnexpectedData
     Try
       Dim ErrorString As String = "   *** Unexpected bytes received: " & AppUtilities.ToStringOrDefault(Buffer, "", True)
-      If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(ErrorString, "114.20.1", False)
+      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(ErrorString, "114.20.1", False)
       RaiseDataSent(ErrorString)
     Catch ex As Exception
       AppUtilities.LogMessage(String.Format("{0}.  Buffer: {1}", ex.ToString, AppUtilities.ToStringOrDefault(Buffer, "", True)), "114.20.2", False)
@@ -1032,14 +1032,14 @@ Friend Class ElmAdapter
     Try
       Try
         If mIsELM Then
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting SetEchoOff", "114.14.1", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting SetEchoOff", "114.14.1", False)
           LoadELMCommand(ElmCommand.SetEchoOff)     ' ATE0
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting HeadersOn", "114.14.2", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting HeadersOn", "114.14.2", False)
           ' With headers on, each reply starts with header bytes, which ParsePacket skips by the
           ' header offset. The results of these two commands are not checked.
           LoadELMCommand(ElmCommand.HeadersOn)     ' ATH1
           Thread.Sleep(4000)
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting 0100", "114.14.3", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting 0100", "114.14.3", False)
           ' 0100 is sent only after a 4 s pause.
           Dim response As Byte() = ExecuteCommand(New Byte() {1, 0}, 4)        ' 0100
 
@@ -1053,12 +1053,12 @@ Friend Class ElmAdapter
             ' The timeout grows by 15 s with each retry.
             m_SerialReader.Timeout = New TimeSpan(0, 0, 15 * counter)
             Thread.Sleep(4000)
-            If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Returned: '{0}'", UnitConverter.FormatHexBytes(response, True)), "114.14.5", False)
+            If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Returned: '{0}'", UnitConverter.FormatHexBytes(response, True)), "114.14.5", False)
             response = ExecuteCommand(New Byte() {1, 0}, 4)        ' 0100
           End While
           ' The timeout is restored even when all retries return Nothing.
           m_SerialReader.Timeout = prevTimeout
-          If AppUtilities.ActiveReader = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Returned: '{0}'", UnitConverter.FormatHexBytes(response, True)), "114.14.6", False)
+          If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Returned: '{0}'", UnitConverter.FormatHexBytes(response, True)), "114.14.6", False)
         End If
       Catch ex As Exception
         AppUtilities.LogException(ex, "114.14.4", True)

@@ -13,6 +13,24 @@ Partial Friend Class FuelSystemStatusPid
 #End Region
 
 
+#Region "Constructors"
+    ''' <summary>
+    ''' PID $03: fuel system 1 status in byte A, fuel system 2 in byte B. Entry n of the texts is
+    ''' bit n - 1 of the status byte, as SAE J1979 defines them.
+    ''' </summary>
+    Friend Sub New()
+        MyBase.New(&H3, "FUELSYS", "Fuel System Status", "", _
+        ObdPid.PidSource.Sae, ObdPid.PidType.Generic, ObdPid.PidCategory.Fuel, 2, True)
+
+        FuelStatusStrings = New String() {"N/A", _
+                                          "Open loop - has not yet satisfied conditions to go closed loop", _
+                                          "Closed loop - using oxygen sensor(s) as feedback for fuel control", _
+                                          "Open loop due to driving conditions", _
+                                          "Open loop due to detected system fault", _
+                                          "Closed loop, but fault with at least one oxygen sensor"}
+    End Sub
+#End Region
+
 #Region "Methods"
     Private Function GetFuelStatus(ByVal b As Byte) As String
         Dim myReturn As String = Convert.ToString(b, 2).PadLeft(8, "0")

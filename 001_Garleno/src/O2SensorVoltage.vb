@@ -101,7 +101,7 @@ Friend Class O2SensorVoltage
                      False, True)
         ' A nonzero LinkedPID makes ProcessReturnValue skip decoding and makes the name helpers
         ' choose the trim wording.
-        MyBase.LinkedPID = _PIDLinked
+        MyBase.PIDLinked = _PIDLinked
         _BankNumber = _Bank
         _SensorNumber = _Sensor
 
@@ -158,9 +158,9 @@ Friend Class O2SensorVoltage
         _BankNumber = bank
         _SensorNumber = sensor
         ' Uses LinkedPID so a renamed request keeps the variant chosen at construction.
-        RequestCode = GetCodeFromBankSensor(LinkedPID, bank, sensor)
-        RequestName = GetNameFromBankSensor(LinkedPID, bank, sensor)
-        RequestDescr = GetDescrFromBankSensor(LinkedPID, bank, sensor)
+        PIDCode = GetCodeFromBankSensor(PIDLinked, bank, sensor)
+        PIDName = GetNameFromBankSensor(PIDLinked, bank, sensor)
+        PIDDescription = GetDescrFromBankSensor(PIDLinked, bank, sensor)
     End Sub
 
     Friend Overrides Function ProcessReturnValue(ByVal _Value() As Byte) As String
@@ -172,7 +172,7 @@ Friend Class O2SensorVoltage
         Try
             ' Only the voltage instance decodes. A linked instance just returns whatever Value it
             ' already holds.
-            If LinkedPID = 0 Then
+            If PIDLinked = 0 Then
                 ' A reply of the wrong length throws here and ends as "NO DATA" in the catch
                 ' below.
                 If _Value.Length <> ReturnByteLength Then

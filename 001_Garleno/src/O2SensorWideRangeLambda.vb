@@ -102,7 +102,7 @@ Friend Class O2SensorWideRangeLambda
                   127.996F, _
                   False, True)
         ' A nonzero LinkedPID marks the current half. Only the ratio instance writes its Value.
-        MyBase.LinkedPID = _PIDLinked
+        MyBase.PIDLinked = _PIDLinked
 
         _BankNumber = _Bank
         _SensorNumber = _Sensor
@@ -161,9 +161,9 @@ Friend Class O2SensorWideRangeLambda
         _SensorNumber = sensor
         ' Uses LinkedPID so the ratio or current wording chosen at construction is kept after a
         ' rename.
-        RequestCode = GetCodeFromBankSensor(LinkedPID, bank, sensor)
-        RequestName = GetNameFromBankSensor(LinkedPID, bank, sensor)
-        RequestDescr = GetDescrFromBankSensor(LinkedPID, bank, sensor)
+        PIDCode = GetCodeFromBankSensor(PIDLinked, bank, sensor)
+        PIDName = GetNameFromBankSensor(PIDLinked, bank, sensor)
+        PIDDescription = GetDescrFromBankSensor(PIDLinked, bank, sensor)
     End Sub
 
     Friend Overrides Function ProcessReturnValue(ByVal _Value() As Byte) As String
@@ -174,7 +174,7 @@ Friend Class O2SensorWideRangeLambda
         Dim s As String
         Try
             ' A linked instance skips decoding and returns its existing Value.
-            If Me.LinkedPID = 0 Then
+            If Me.PIDLinked = 0 Then
                 ' A reply that is not exactly ReturnByteLength bytes throws and is reported as "NO
                 ' DATA".
                 If _Value.Length <> ReturnByteLength Then
@@ -182,7 +182,7 @@ Friend Class O2SensorWideRangeLambda
                 End If
                 ' The combined value of bytes 0-1 times 0.0000305. 32768 gives about 0.999, and
                 ' 65535 gives about 1.999.
-                Value = CSng(ByteMath.CombineBytes(_Value(0), _Value(1)) * 0.0000305)
+                Value = CSng(UnitConverter.CombineBytes(_Value(0), _Value(1)) * 0.0000305)
                 If MyBase._linkedPids IsNot Nothing AndAlso MyBase._linkedPids.Count > 0 Then
                     For Each ep As ObdRequest In MyBase._linkedPids.Values
                         ' There is no sentinel check here, unlike the conventional sensor; every
@@ -190,7 +190,7 @@ Friend Class O2SensorWideRangeLambda
                         If TypeOf ep Is ScaledPid Then
                             ' 1/256 mA per count, offset by 128. 32768 gives 0 mA, 0 gives -128
                             ' mA, and 65535 gives 127.996 mA.
-                            LinkedValueI = CSng((ByteMath.CombineBytes(_Value(2), _Value(3)) * 0.00390625) - 128.0)
+                            LinkedValueI = CSng((UnitConverter.CombineBytes(_Value(2), _Value(3)) * 0.00390625) - 128.0)
                             ep.Value = LinkedValueI
                         End If
                     Next

@@ -99,7 +99,7 @@ Friend Class O2SensorWideRangeVoltage
               7.999F, False, True)
         ' A nonzero LinkedPID marks the voltage half, which ProcessReturnValue does not decode
         ' itself.
-        MyBase.LinkedPID = _PIDLinked
+        MyBase.PIDLinked = _PIDLinked
 
         _BankNumber = _Bank
         _SensorNumber = _Sensor
@@ -155,9 +155,9 @@ Friend Class O2SensorWideRangeVoltage
         _BankNumber = bank
         _SensorNumber = sensor
         ' Uses LinkedPID so the ratio or voltage wording survives a rename.
-        RequestCode = GetCodeFromBankSensor(LinkedPID, bank, sensor)
-        RequestName = GetNameFromBankSensor(LinkedPID, bank, sensor)
-        RequestDescr = GetDescrFromBankSensor(LinkedPID, bank, sensor)
+        PIDCode = GetCodeFromBankSensor(PIDLinked, bank, sensor)
+        PIDName = GetNameFromBankSensor(PIDLinked, bank, sensor)
+        PIDDescription = GetDescrFromBankSensor(PIDLinked, bank, sensor)
     End Sub
 
     Friend Overrides Function ProcessReturnValue(ByVal _Value() As Byte) As String
@@ -169,18 +169,18 @@ Friend Class O2SensorWideRangeVoltage
         Try
             ' Only the unlinked ratio instance reads the reply; a linked instance reports its
             ' existing Value.
-            If Me.LinkedPID = 0 Then
+            If Me.PIDLinked = 0 Then
                 If _Value.Length <> ReturnByteLength Then
                     Throw New Exception(String.Format("{0} passed invalid data paramenters (expected: {1} returned: {2}  Values {3}", "clsOBD2PID_O2S_WideRangeVoltage" & "." & ProcName, ReturnByteLength, _Value.Length, _Value.ToString))
                 End If
                 ' The combined value of bytes 0-1 times 0.0000305. 32768 gives about 0.999.
-                Value = CSng(ByteMath.CombineBytes(_Value(0), _Value(1)) * 0.0000305)
+                Value = CSng(UnitConverter.CombineBytes(_Value(0), _Value(1)) * 0.0000305)
                 If MyBase._linkedPids IsNot Nothing AndAlso MyBase._linkedPids.Count > 0 Then
                     For Each ep As ObdRequest In MyBase._linkedPids.Values
                         If TypeOf ep Is ScaledPid Then
                             ' 0.000122 V per count. 32768 gives about 3.998 V, and 65535 gives
                             ' about 7.995 V.
-                            LinkedValueV = CSng(ByteMath.CombineBytes(_Value(2), _Value(3)) * 0.000122)
+                            LinkedValueV = CSng(UnitConverter.CombineBytes(_Value(2), _Value(3)) * 0.000122)
                             ep.Value = LinkedValueV
 
                         End If

@@ -6,7 +6,7 @@ Imports System.IO.Ports
 ''' matching read command, and Close sets them back to -1.
 ''' </summary>
 Class ObdAdapter
-       Inherits EcuDataLock
+       Inherits ObdDevice
        Implements IGaugePort
 
        'Constants:
@@ -365,7 +365,7 @@ Class ObdAdapter
                mstrFoundAt = String.Empty
 
                Try
-                   If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", colModule & ".3.1", False)
+                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", colModule & ".3.1", False)
                    RaiseDataReceived(String.Concat("Initializing ", DisplayName, "..."))
 
                    If Me.CheckSerialReader = False Then
@@ -377,7 +377,7 @@ Class ObdAdapter
 
                    End If
 
-                   If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_chip_ident_of_mOByDic", colModule & ".3.2", False)
+                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_chip_ident_of_mOByDic", colModule & ".3.2", False)
 
 
                    ' The order is fixed: the chip ident confirms the adapter, then the protocol
@@ -387,7 +387,7 @@ Class ObdAdapter
                    If Me.WriteCommand(CommandCode.Read_chip_ident_of_mOByDic) Then
 
 
-                       If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_found_protocol", colModule & ".3.3", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_found_protocol", colModule & ".3.3", False)
                        Me.WriteCommand(CommandCode.Read_found_protocol)
 
 
@@ -395,20 +395,20 @@ Class ObdAdapter
                        ' found, and the port is closed.
                        If OBD2Protocol <> ObdProtocol.None Then
 
-                           If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_version_of_mOByDic", colModule & ".3.4", False)
+                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_version_of_mOByDic", colModule & ".3.4", False)
                            Me.WriteCommand(CommandCode.Read_version_of_mOByDic)
 
                            m_ReaderState = ConnectionState.Ready
 
                            RaiseReady()
 
-                           If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found mOByDic", colModule & ".3.5", False)
+                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found mOByDic", colModule & ".3.5", False)
 						blnReturn = True
 
 
                        Else
                            'We found something but NO Protocol found...
-                           If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found no mOByDic Protocol", colModule & ".3.6", False)
+                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found no mOByDic Protocol", colModule & ".3.6", False)
                            ' Built before Close, because Close resets the chip fields this text
                            ' reports.
                            mstrFoundAt = String.Format("Found Name: {1}{0}Chip: {2}{0}Version: {3}{0}    ***** WITHOUT Protocol *****{0}", _
@@ -418,7 +418,7 @@ Class ObdAdapter
 
                    Else
                        'Not found
-                       If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("No response to Read_chip_ident_of_mOByDic", colModule & ".3.7", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("No response to Read_chip_ident_of_mOByDic", colModule & ".3.7", False)
                        Me.Close()
                    End If
 
@@ -443,7 +443,7 @@ Class ObdAdapter
 
                Return blnReturn
            Else
-               If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", colModule & ".3.9", False)
+               If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", colModule & ".3.9", False)
            End If
        End Function
 
@@ -710,10 +710,10 @@ Class ObdAdapter
        Friend Function ExistsOnPort(ByVal _PortName As String, ByVal _OwnerForm As System.Windows.Forms.Form, _
                                     ByVal _LoggingDetail As AppUtilities.ErrorReportMode) As String Implements IGaugePort.ExistsOnPort
            Dim strReturn As String = String.Empty
-           Dim SavedLoggingDetail As AppUtilities.ErrorReportMode = AppUtilities.LoggingDetail
+           Dim SavedLoggingDetail As AppUtilities.ErrorReportMode = AppUtilities.LogLevelState
            ' Overrides the application-wide logging level for the probe. The Finally block
            ' restores it on every exit path, including the early return.
-           AppUtilities.LoggingDetail = _LoggingDetail
+           AppUtilities.LogLevelState = _LoggingDetail
            Try
 
                ' When the port is already open, the user must confirm closing it. The default
@@ -729,9 +729,9 @@ Class ObdAdapter
                                                            Windows.Forms.MessageBoxIcon.Question, _
                                                            Windows.Forms.MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                        m_SerialReader.Close()
-                       If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were closed", colModule & ".10.3", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were closed", colModule & ".10.3", False)
                    Else
-                       If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were cancelled, function terminated.", colModule & ".10.4", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were cancelled, function terminated.", colModule & ".10.4", False)
                        Return String.Empty 'Leave function ending...
                    End If
                End If
@@ -739,7 +739,7 @@ Class ObdAdapter
 
                m_SerialReader.PortName = _PortName
 
-               If AppUtilities.LoggingDetail = AppUtilities.ErrorReportMode.Detailed Then _
+               If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then _
                        AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), colModule & ".10.1", False)
 
                If Open() Then
@@ -759,7 +759,7 @@ Class ObdAdapter
            Catch ex As Exception
                AppUtilities.LogException(ex, colModule & ".10.2", True)
            Finally
-               AppUtilities.LoggingDetail = SavedLoggingDetail
+               AppUtilities.LogLevelState = SavedLoggingDetail
            End Try
 
            Return strReturn
@@ -884,7 +884,7 @@ Class ObdAdapter
                'If connection is open...  Lets look at b1:
                If Not b1 Is Nothing Then
                    ' Every reply is logged unless logging is off entirely.
-                   If AppUtilities.LoggingDetail <> AppUtilities.ErrorReportMode.None Then AppUtilities.LogMessage(String.Format("Command: {0}  -  Returned: {1}", b, UnitConverter.FormatHexBytes(b1, True)), colModule & ".9.1", False)
+                   If AppUtilities.LogLevelState <> AppUtilities.ErrorReportMode.None Then AppUtilities.LogMessage(String.Format("Command: {0}  -  Returned: {1}", b, UnitConverter.FormatHexBytes(b1, True)), colModule & ".9.1", False)
                    Select Case b
 
                        '=======================================================
@@ -895,14 +895,14 @@ Class ObdAdapter
                        Case CommandCode.Read_serial_number_of_mOByDic
                            ' The three-byte reply carries the value in bytes 1 and 2. Byte 0 is
                            ' not checked here.
-                           Me.mintChipSerial = SerialPortReader.GetIntFromTwoBytes(b1(1), _
+                           Me.mintChipSerial = UnitConverter.CombineBytes(b1(1), _
                                                                   b1(2))
                            Me.RaiseDataSent(String.Concat(DisplayName, " Serial Number: ", ChipSerial))
                            m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
                            Return True
 
                        Case CommandCode.Read_version_of_mOByDic
-                           Me.mintChipVersion = SerialPortReader.GetIntFromTwoBytes(b1(1), _
+                           Me.mintChipVersion = UnitConverter.CombineBytes(b1(1), _
                                                                       b1(2))
                            ' Reading the version also refreshes the detected protocol from the
                            ' current protocol word.
@@ -913,7 +913,7 @@ Class ObdAdapter
 
 
                        Case CommandCode.Read_found_protocol
-                           Me.mintOBD2Protocol = SerialPortReader.GetIntFromTwoBytes(b1(1), _
+                           Me.mintOBD2Protocol = UnitConverter.CombineBytes(b1(1), _
                                                                        b1(2))
                            Me.m_odb2protocolDetected = Me.OBD2Protocol
                            Me.RaiseDataSent(String.Concat(DisplayName, " Protocol: ", ChipProtocolName))
@@ -921,7 +921,7 @@ Class ObdAdapter
                            Return True
 
                        Case CommandCode.Read_chip_ident_of_mOByDic
-                           Me.mintChipIdent = SerialPortReader.GetIntFromTwoBytes(b1(1), _
+                           Me.mintChipIdent = UnitConverter.CombineBytes(b1(1), _
                                                                     b1(2))
                            Me.RaiseDataSent(String.Concat(DisplayName, " Chip Ident: ", ChipName))
                            m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
@@ -995,7 +995,7 @@ Class ObdAdapter
 #End Region
 
 #Region " Serial Handlers...."
-       Private Sub HandleConnectionTimeout()
+       Private Sub HandleConnectionTimeout() Handles m_SerialReader.ConnectionTimeout
            Try
                'OBD set an error...
                m_ReaderState = ConnectionState.TimeoutCommunication
@@ -1009,7 +1009,7 @@ Class ObdAdapter
            End Try
        End Sub
 
-       Private Sub HandleShowBytes(ByVal _Message As String)
+       Private Sub HandleShowBytes(ByVal _Message As String) Handles m_SerialReader.UnexpectedData
            Try
                ' A null message is shown as an empty string.
                Dim strMessage As String = "   *** Unexpected bytes received: " & AppUtilities.ToStringOrDefault(_Message, "", True)
@@ -1048,6 +1048,22 @@ Class ObdAdapter
            End Get
            Set(ByVal Value As Integer)
                mintNumber = Value
+           End Set
+       End Property
+       Friend Property Bank() As Integer
+           Get
+               Return mintBank
+           End Get
+           Set(ByVal Value As Integer)
+               mintBank = Value
+           End Set
+       End Property
+       Friend Property Sensor() As Integer
+           Get
+               Return mintSensor
+           End Get
+           Set(ByVal Value As Integer)
+               mintSensor = Value
            End Set
        End Property
        Friend Property IsPresent() As Boolean

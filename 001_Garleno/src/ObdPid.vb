@@ -167,7 +167,7 @@ Friend MustInherit Class ObdPid
                 Case 2
                     ' ScaledPid's formulas treat this result as (256 * A) + B, with A the first
                     ' byte.
-                    Return ByteMath.MakeInt16(b(0), b(1))
+                    Return UnitConverter.CombineBytes(b(0), b(1))
                 ' Lengths other than 1 and 2 throw even after the length check passed. The 4-byte
                 ' monitor status reply therefore reads its bytes itself.
                 Case Else

@@ -16,7 +16,7 @@ Friend Class ScaledPid
     Private _MinValue As Single
     ''' <summary>
     ''' Index 0 is read as Metric while the setter indexes by the UnitSystem value. The two agree
-    ''' only while Metric converts to 0 and English to 1.
+    ''' only while Metric converts to 0 and Standard to 1.
     ''' </summary>
     Private _FormatStrings(1) As String
     Private _ConcatUnitOfMeasure As Boolean
@@ -43,7 +43,7 @@ Friend Class ScaledPid
         ' Display in Metric
         Me.FormatString(UnitConverter.UnitSystem.Metric) = _FormatString
         ' Can display in Imperial
-        Me.FormatString(UnitConverter.UnitSystem.English) = _FormatStringEnglish
+        Me.FormatString(UnitConverter.UnitSystem.Standard) = _FormatStringEnglish
 
         ' Range / scale of possible values (used for dial/gauge display)
         Me.MaxValue = _RangeMinSuggested

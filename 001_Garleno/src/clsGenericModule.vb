@@ -129,3 +129,10 @@ Friend Class DefaultLogger
     Inherits LoggerBase
 
 End Class
+
+''' <summary>
+''' Base of the loggers; it holds nothing yet.
+''' </summary>
+Friend Class LoggerBase
+
+End Class

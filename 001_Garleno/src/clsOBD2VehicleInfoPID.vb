@@ -190,7 +190,7 @@ Friend MustInherit Class VehicleInfoBase
         If NumberOfReturnValues > 0 Then
             ' Asks for the frame count with a one-byte reply. Anything other than exactly one byte
             ' throws.
-            i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ServiceMode.Request_Vehicle_Information, CByte(NumberOfReturnValues), 1)
+            i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ScanCommand.Request_Vehicle_Information, CByte(NumberOfReturnValues), 1)
             If i IsNot Nothing AndAlso i.Length = 1 Then
                 NumberOfReturnValues = i(0)
             Else
@@ -203,7 +203,7 @@ Friend MustInherit Class VehicleInfoBase
         End If
 
         ' The first data frame must be exactly ReturnByteLength bytes long, or the request fails.
-        i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ServiceMode.Request_Vehicle_Information, RequestID, ReturnByteLength)
+        i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ScanCommand.Request_Vehicle_Information, PID, ReturnByteLength)
         If i IsNot Nothing AndAlso i.Length = ReturnByteLength Then
             StoreMessage(i)
         Else

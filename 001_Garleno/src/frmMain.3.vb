@@ -211,7 +211,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub HandleLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Dim luDigiPot As ConnectionBase
+        Dim luDigiPot As ObdDevice
         Dim lintTab As Integer
 
         Try

@@ -190,7 +190,7 @@ Partial Public Class frmMain
                 SyncLock AppUtilities.ActiveReader
                     With AppUtilities.ActiveReader
                         .ClearCache()
-                        ret = .ReadMalfunctionReports(EcuDataLock.ScanCommand.RequestCurrentDiagnosticData)
+                        ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.RequestCurrentDiagnosticData)
                     End With
                 End SyncLock
                 FillTroubleCodeGrid(grdTroubleCodesCurrent, ret)
@@ -237,7 +237,7 @@ Partial Public Class frmMain
                 SyncLock AppUtilities.ActiveReader
                     With AppUtilities.ActiveReader
                         .ClearCache()
-                        ret = .ReadMalfunctionReports(EcuDataLock.ScanCommand.Show_Pending_Trouble_Codes)
+                        ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.Show_Pending_Trouble_Codes)
                     End With
                 End SyncLock
                 ' A Nothing result is shown as a count of "0".
@@ -344,19 +344,19 @@ Partial Public Class frmMain
         ' Row order is fixed. Continuous rows 0 to 2 and non-continuous rows 0 to 7 must exist
         ' in the order filled here.
         With CType(AppUtilities.ActiveReader.STID01PID01(STID), MonitorStatusPid)
-            Me.SetTestRowValues(grdTestingContinuous.Rows(0), .Misfire_Monitoring_Supported, .Misfire_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingContinuous.Rows(1), .Fuel_System_Monitoring_Supported, .Fuel_System_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingContinuous.Rows(2), .Components_Monitoring_Supported, .Components_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingContinuous.Rows(0), .Misfire_Monitoring, .Misfire_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingContinuous.Rows(1), .Fuel_System_Monitoring, .Fuel_System_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingContinuous.Rows(2), .Components_Monitoring, .Components_Monitoring_Not_Complete)
             Me.grdTestingContinuous.Refresh()
 
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(0), .Catalyst_Monitoring_Supported, .Catalyst_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(1), .Heated_Catalyst_Monitoring_Supported, .Heated_Catalyst_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(2), .Evaporative_System_Monitoring_Supported, .Evaporative_System_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(3), .Secondary_Air_System_Monitoring_Supported, .Secondary_Air_System_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(4), .AC_System_Refrigerant_Monitoring_Supported, .AC_System_Refrigerant_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(5), .Oxygen_Sensor_Monitoring_Supported, .Oxygen_Sensor_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(6), .Oxygen_Sensor_Heater_Monitoring_Supported, .Oxygen_Sensor_Heater_Monitoring_Completed)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(7), .EGR_System_Monitoring_Supported, .EGR_System_Monitoring_Completed)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(0), .Catalyst_Monitoring, .Catalyst_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(1), .Heated_Catalyst_Monitoring, .Heated_Catalyst_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(2), .EVAP_System_Monitoring, .EVAP_System_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(3), .Secondary_Air_Monitoring, .Secondary_Air_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(4), .AC_Refigerant_Monitoring, .AC_Refigerant_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(5), .Oxygen_Sensor_Monitoring, .Oxygen_Sensor_Monitoring_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(6), .Oxygen_Sensor_Monitoring_Heater, .Oxygen_Sensor_Monitoring_Heater_Not_Complete)
+            Me.SetTestRowValues(grdTestingNonContinuous.Rows(7), .Egr_Monitoring, .Egr_Monitoring_Not_Complete)
             Me.grdTestingNonContinuous.Refresh()
         End With
     End Sub
@@ -444,12 +444,12 @@ Partial Public Class frmMain
                 End If
                 Select Case AppUtilities.ActiveReader.OBD2Protocol
 
-                    Case EcuDataLock.ObdProtocol.None
+                    Case ObdDevice.ObdProtocol.None
                         MsgBox("This function cannot be performed with out a protocol detected.")
                         Exit Sub
 
                     ' All four CAN variants are rejected before any request is sent.
-                    Case EcuDataLock.ObdProtocol.CAN11_500, EcuDataLock.ObdProtocol.CAN29_500, EcuDataLock.ObdProtocol.CAN11_250, EcuDataLock.ObdProtocol.CAN29_250
+                    Case ObdDevice.ObdProtocol.CAN11_500, ObdDevice.ObdProtocol.CAN29_500, ObdDevice.ObdProtocol.CAN11_250, ObdDevice.ObdProtocol.CAN29_250
                         MsgBox("CAN protocols are not currently supported by this function.  Please check next release for CAN support.  Sorry for the inconvenience.")
                         Exit Sub
 
@@ -462,15 +462,15 @@ Partial Public Class frmMain
                     SyncLock AppUtilities.ActiveReader
                         ' Monitor status since DTCs were cleared is read fresh here, so the
                         ' check below does not use a cached status.
-                        AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.STID01PID01(EcuDataLock.MonitorId.MonitorStatusSinceDTCsCleared), EcuDataLock.ScanCommand.RequestCurrentDiagnosticData, 0)
+                        AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.STID01PID01(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
                     End SyncLock
 
                     bool = False
                     With CType(AppUtilities.ActiveReader.STID01PID01(1), MonitorStatusPid)
 
-                        If Not (.Oxygen_Sensor_Monitoring_Supported) Then
+                        If Not (.Oxygen_Sensor_Monitoring) Then
                             bool = (MsgBox("ECU reports that O2 Sensor testing is not supported.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
-                        ElseIf .Oxygen_Sensor_Monitoring_Completed Then
+                        ElseIf .Oxygen_Sensor_Monitoring_Not_Complete Then
                             bool = (MsgBox("ECU reports that O2 Sensor testing is not complete.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
                         Else
                             bool = True
@@ -578,7 +578,7 @@ Partial Public Class frmMain
                     Dim row As UltraGridRow = grdO2Sensors.Rows(index - 1)
 
                     If CBool(row.Cells("Supported").Value) Then
-                        Dim o2Sensor As EcuDataLock.TestResult
+                        Dim o2Sensor As ObdDevice.TestResult
 
                         SyncLock AppUtilities.ActiveReader
                             o2Sensor = AppUtilities.ActiveReader.ReadSensor01hData(index, cboO2Sensor.Value)
@@ -634,8 +634,8 @@ Partial Public Class frmMain
                 ' Only recognised sensors are listed. PID1d is the item value passed to the
                 ' sensor reads, and Code is the text shown.
                 For Each sensor As OxygenSensor In AppUtilities.ActiveReader.STID05SIDto01PIDS.Values
-                    If sensor.Recognized Then
-                        Me.cboO2Sensor.Items.Add(sensor.PID1d, sensor.Code)
+                    If sensor.IsPresent Then
+                        Me.cboO2Sensor.Items.Add(sensor.Number, sensor.HexCodes)
                     End If
                 Next
             End If

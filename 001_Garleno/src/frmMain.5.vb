@@ -89,7 +89,7 @@ Partial Public Class frmMain
                 'Service the request
                 SyncLock AppUtilities.ActiveReader
                     lPidData = CType(AppUtilities.ActiveReader.GetCommand(13S), ScaledPid)
-                    lVehicleSpeed = UnitConverter.ConvertValue(lPidData.Metric, CSng(CType(lPidData, ObdRequest).Value), lPidData.MeasureType)
+                    lVehicleSpeed = UnitConverter.ConvertValue(lPidData.UnitOfMeasureDefault, CSng(CType(lPidData, ObdRequest).Value), lPidData.ConversionType)
                 End SyncLock
 
                 'Start the stop watch immediately upon the vehicle moving
@@ -113,7 +113,7 @@ Partial Public Class frmMain
                 'Accumulate the distance traveled. The accuracy of the quarter mile
                 'timer will improve with more accurate speed PID readings from the
                 'ECU.
-                lVehicleDistance += UnitConverter.ConvertDistance(lVehicleSpeed, lPidData.Metric, lVehicleSpeedOffset)
+                lVehicleDistance += UnitConverter.ConvertDistance(lVehicleSpeed, lPidData.UnitOfMeasureDefault, lVehicleSpeedOffset)
 
                 'Determine if a speed of 60 was reached
                 If l60Recorded = False AndAlso _
@@ -131,7 +131,7 @@ Partial Public Class frmMain
 
                     Invoke_Update(lblQuarterMile8Time, Format(lTimeOffset / 1000, "00.000"))
                     Invoke_Update(lblQuarterMile8Speed, _
-                                  String.Format("{0:0.00} {1}", lVehicleSpeed, UnitConverter.UnitLabel(lPidData.Metric, UnitConverter.MeasureKind.Speed)))
+                                  String.Format("{0:0.00} {1}", lVehicleSpeed, UnitConverter.UnitLabel(lPidData.UnitOfMeasureDefault, UnitConverter.MeasureKind.Speed)))
                     l1_8MRecorded = True
                 End If
 
@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
                 Invoke_Update(lblQuarterMileCurrentSpeed, _
                               String.Format("{0:0.00} {1}", lVehicleSpeed, _
-                              UnitConverter.UnitLabel(lPidData.Metric, UnitConverter.MeasureKind.Speed)))
+                              UnitConverter.UnitLabel(lPidData.UnitOfMeasureDefault, UnitConverter.MeasureKind.Speed)))
             Loop
 
             'Stop the stop watch
@@ -172,7 +172,7 @@ Partial Public Class frmMain
                 Invoke_Update(lblQuarterMile4Time, Format(lTimeOffset / 1000, "00.000"))
                 Invoke_Update(lblQuarterMile4Speed, _
                               String.Format("{0:0.00} {1}", lVehicleSpeed, _
-                              UnitConverter.UnitLabel(lPidData.Metric, UnitConverter.MeasureKind.Speed)))
+                              UnitConverter.UnitLabel(lPidData.UnitOfMeasureDefault, UnitConverter.MeasureKind.Speed)))
 
             End If
         Catch ex As Exception
@@ -341,7 +341,7 @@ Partial Public Class frmMain
         lVehicleSpeed = 0
         ' These reads sit outside the Try. A non-numeric text box makes the implicit Single
         ' conversion throw, and that is caught by DynoWorkHandler instead.
-        lVehicleSpeedMeasurements = CType(AppUtilities.ActiveReader.CommandList(13S), ScaledPid).Metric
+        lVehicleSpeedMeasurements = CType(AppUtilities.ActiveReader.PIDs(13S), ScaledPid).UnitOfMeasureDefault
         lVehicleWeight = neDynoWeight.Value
         lTireWidthInMillimeters = txtDynoTireWidth.Text
         lTireAspectRatio = txtDynoAspectRatio.Text
