@@ -498,8 +498,8 @@ Friend Class ElmAdapter
 
 
   Friend Overrides Function ExecuteCommand(ByVal _ServiceModeID As ScanCommand, ByVal _RequestID As Byte, ByVal _FreezeFrameID As Byte, ByVal _ExpectedDataBytes As Byte) As Byte()
-    ' The offset is 2 here too, so the freeze frame byte is not skipped.
-    Return ParsePacket(UnitConverter.FormatHexByte(CByte(_ServiceModeID), False) & UnitConverter.FormatHexByte(_RequestID, False) & UnitConverter.FormatHexByte(_FreezeFrameID, False), _ExpectedDataBytes, 2)
+    ' Skips the echoed mode, PID and freeze frame bytes.
+    Return ParsePacket(UnitConverter.FormatHexByte(CByte(_ServiceModeID), False) & UnitConverter.FormatHexByte(_RequestID, False) & UnitConverter.FormatHexByte(_FreezeFrameID, False), _ExpectedDataBytes, 3)
   End Function
   ''' <summary>
   ''' Sends a command and converts the hex response into data bytes.
@@ -548,13 +548,14 @@ Friend Class ElmAdapter
 
         If _ExpectedDataBytes > 0 Then
           ' Each byte takes two hex digits plus a separating space, and the last byte has no
-          ' trailing space, so N bytes need N*3-1 characters. With a header offset of 2 and 4
-          ' expected bytes, the line must be at least (2+4)*3-1 = 17 characters long.
-          If buffer.Length >= CByte(ResponseHeaderLength + _ExpectedDataBytes) * 3 - 1 Then
+          ' trailing space, so N bytes need N*3-1 characters. With a header offset of 3, a PID
+          ' offset of 2 and 4 expected bytes, the line must be at least (3+2+4)*3-1 = 26 characters
+          ' long.
+          If buffer.Length >= CByte(ResponseHeaderLength + _PIDOffsetZB + _ExpectedDataBytes) * 3 - 1 Then
             requiredBytes = New Byte(_ExpectedDataBytes - 1) {}
             ' The byte index skips the header groups and then the echoed mode/PID groups. With a
-            ' header offset of 2 and a PID offset of 2, data byte 1 is group 5 and data byte 4
-            ' is group 8.
+            ' header offset of 3 and a PID offset of 2, data byte 1 is group 6 and data byte 4
+            ' is group 9.
             For byteValue As Integer = 1 To _ExpectedDataBytes
               ' Skip the header bytes and the echoed mode/PID bytes.
               requiredBytes(byteValue - 1) = ConvertLineStringToByte(buffer, byteValue + ResponseHeaderLength + _PIDOffsetZB)
@@ -979,12 +980,14 @@ Friend Class ElmAdapter
   End Function
   Private Function ConvertLineStringToByte(ByVal StringSource As String, ByVal expectedBytes As Byte) As Byte()
     ' Return 0 on error.
-    Dim lineBytes As Byte() = New Byte(expectedBytes) {}
+    Dim lineBytes As Byte() = New Byte(expectedBytes - 1) {}
     ' On any parse failure the array is logged and returned as filled so far. Unfilled entries
     ' stay 0.
     Try
-      For lineNo As Integer = mELMHeaderIDOffset + 1 To mELMHeaderIDOffset + expectedBytes
-        lineBytes(lineNo) = Convert.ToByte(StringSource.ToUpper.Substring((lineNo * 3) - 3, 2), 16)
+      ' The data bytes follow the header groups and the mELMHeaderIDOffset (2) echoed mode and PID
+      ' groups.
+      For lineNo As Integer = 1 To expectedBytes
+        lineBytes(lineNo - 1) = Convert.ToByte(StringSource.ToUpper.Substring((ResponseHeaderLength + mELMHeaderIDOffset + lineNo) * 3 - 3, 2), 16)
       Next
     Catch ex As Exception
       AppUtilities.LogMessage(String.Format("   **** Unexpected ELM data: {0}.  Value: ('{1}')  Bytes: {2}", ex.ToString, StringSource, expectedBytes), "114.15", False)

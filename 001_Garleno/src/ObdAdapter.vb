@@ -580,7 +580,8 @@ Class ObdAdapter
            bytesToSend(0) = CByte(_ServiceModeID)
            bytesToSend(1) = _RequestID
            bytesToSend(2) = _FreezeFrameID
-           Return GetData(SendData(bytesToSend), _ExpectedDataBytes, 2)
+           ' Offset 3 skips the echoed mode, PID and frame bytes.
+           Return GetData(SendData(bytesToSend), _ExpectedDataBytes, 3)
        End Function
 
        Private Function GetData(ByVal b() As Byte, _
@@ -592,11 +593,11 @@ Class ObdAdapter
 
                If Not b Is Nothing Then
                    If ExpectedDataBytes > 0 Then
-                       ' The buffer must hold at least the header plus the expected data bytes.
-                       ' The data is copied from index ResponseHeaderLength + PIDOffset, so a
-                       ' mode+PID request expecting 4 bytes copies 4 bytes starting at
-                       ' ResponseHeaderLength + 2.
-                       If b.Length >= ResponseHeaderLength + ExpectedDataBytes Then
+                       ' The buffer must hold at least the header, the echoed bytes and the
+                       ' expected data bytes. The data is copied from index ResponseHeaderLength +
+                       ' PIDOffset, so a mode+PID request expecting 4 bytes copies 4 bytes
+                       ' starting at ResponseHeaderLength + 2.
+                       If b.Length >= ResponseHeaderLength + PIDOffset + ExpectedDataBytes Then
 
                            '' Create the array to be returned without the PID.
                            ReDim bytesDataOnly(ExpectedDataBytes - 1)
@@ -1076,12 +1077,12 @@ Class ObdAdapter
        End Property
        Friend ReadOnly Property Description() As String
            Get
-               Return String.Format("Bank {0} - Sensor {1}", Me.mintNumber, Me.mintBank)
+               Return String.Format("Bank {0} - Sensor {1}", Me.mintBank, Me.mintSensor)
            End Get
        End Property
        Friend ReadOnly Property HexCodes() As String
            Get
-               Return String.Format("B{0}S{1}", Me.mintNumber, Me.mintBank)
+               Return String.Format("B{0}S{1}", Me.mintBank, Me.mintSensor)
            End Get
        End Property
        Private mintNumber As Integer = 0

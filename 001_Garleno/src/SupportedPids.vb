@@ -11,7 +11,7 @@ Friend Class SupportedPids
     Friend Sub New(ByVal _PID As Byte)
         ' Call parent constructor, prevent monitoring during request
         MyBase.New(_PID, "PIDSUP" & _PID, String.Format("Supported PIDs ({0} to {1})", _PID, _PID + 32), "", _
-        ObdPid.PidSource.Sae, ObdPid.PidType.Generic, ObdPid.PidCategory.Auxiliary, 1, False)
+        ObdPid.PidSource.Sae, ObdPid.PidType.Generic, ObdPid.PidCategory.Auxiliary, 4, False)
     End Sub
 
 

@@ -190,7 +190,7 @@ Partial Public Class frmMain
                 SyncLock AppUtilities.ActiveReader
                     With AppUtilities.ActiveReader
                         .ClearCache()
-                        ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.RequestCurrentDiagnosticData)
+                        ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.Show_Trouble_Codes)
                     End With
                 End SyncLock
                 FillTroubleCodeGrid(grdTroubleCodesCurrent, ret)
