@@ -666,8 +666,6 @@ Friend Class ElmAdapter
     AppUtilities.LogLevelState = _LoggingDetail
 
     Try
-      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), "114.8.1", False)
-
       ' An open connection is closed only if the user answers Yes. Any other answer leaves it
       ' open and returns an empty string.
       If InitialiseSerialReader() AndAlso m_SerialReader.IsOpen Then
@@ -680,6 +678,7 @@ Friend Class ElmAdapter
       End If
 
       m_SerialReader.PortName = _PortName
+      If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), "114.8.1", False)
 
       If Open() Then
         result = ToString()

@@ -79,7 +79,7 @@ Class ObdAdapter
            Get
                ' Empty until the serial reader exists.
                If m_SerialReader Is Nothing Then Return String.Empty
-               Return String.Format("{0} on {1}", DisplayName, m_SerialReader.PersistSettings)
+               Return String.Format("{0} on {1}", DisplayName, m_SerialReader.PortName)
            End Get
        End Property
        Friend Overrides ReadOnly Property [Key]() As String

@@ -43,6 +43,17 @@ Public Class ReaderTests
         End Try
     End Sub
 
+    <Theory>
+    <InlineData("ELM")>
+    <InlineData("mOByDic")>
+    Public Sub AdapterIsFoundOnItsPort(ByVal key As String)
+        Dim reader As IGaugePort = If(key = "ELM", CType(New ElmAdapter, IGaugePort), New ObdAdapter)
+        Dim found As String = reader.ExistsOnPort(If(key = "ELM", mDevice.ElmPort, mDevice.MobydicPort), Nothing, AppUtilities.ErrorReportMode.Detailed)
+        Assert.StartsWith("Name: " & If(key = "ELM", "ELM327", "mOByDic 2600"), found)
+        Assert.Contains("(ISO_9141_2)", found)
+        Assert.Equal(AppUtilities.ErrorReportMode.ExceptionOnly, AppUtilities.LogLevelState)
+    End Sub
+
 End Class
 
 ''' <summary>
