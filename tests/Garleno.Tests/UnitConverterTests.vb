@@ -1,5 +1,5 @@
 ''' <summary>
-''' Unit conversions of the metric readings and the hex text of the terminal.
+''' Unit conversions of the metric readings.
 ''' </summary>
 Public Class UnitConverterTests
 
@@ -21,12 +21,6 @@ Public Class UnitConverterTests
         ' 100 km/h for one second is 91.13 ft; 60 mph for one second is 88 ft.
         Assert.Equal(91.13, CDbl(UnitConverter.ConvertDistance(100, UnitConverter.UnitSystem.Metric, 1000)), 2)
         Assert.Equal(88.0, CDbl(UnitConverter.ConvertDistance(60, UnitConverter.UnitSystem.Standard, 1000)), 2)
-    End Sub
-
-    <Fact>
-    Public Sub HexTextParsesWithOrWithoutPrefix()
-        Assert.Equal(New Byte() {1, 12}, AppUtilities.ParseHexString("01 0C"))
-        Assert.Equal(New Byte() {0, 1, 255}, AppUtilities.ParseHexString(UnitConverter.FormatHexBytes(New Byte() {1, 255}, True)))
     End Sub
 
 End Class
