@@ -8,7 +8,8 @@
 ' - Mode 01: PIDs 00 01 03 04 05 06 07 0B 0C 0D 0E 0F 10 11 13 14 15 1C 1F 20 21 2F 31 33 40 41 42
 '   46 (bitmaps in 00, 20 and 40). Coolant warms from 20 to 90 C over the first 140 s; idle is
 '   about 800 rpm; O2 sensors B1S1 and B1S2 (PID 13 = 03); OBD standard 01 (PID 1C).
-' - Modes 03 / 07: stored codes P0133 and P0171, pending code P0300 (single frame, 00 padded).
+' - Modes 03 / 07: stored codes P0133 and P0171, pending code P0300 (single frame, 00 padded;
+'   on CAN a count byte, then the codes).
 '   Monitor status (PID 01): MIL on, 2 codes; misfire, fuel and components, catalyst, EVAP, O2
 '   sensor, O2 heater and EGR supported; EVAP incomplete. PID 41: this drive cycle, catalyst, EVAP
 '   and EGR incomplete.
@@ -118,10 +119,13 @@ Friend Class Car
             Case 3, 7
                 If _Request.Length = 1 Then
                     Dim codes As List(Of Integer) = If(mode = 3, mStoredCodes, mPendingCodes)
-                    Dim data(5) As Byte
-                    For i As Integer = 0 To Math.Min(codes.Count, 3) - 1
-                        data(i * 2) = CByte(codes(i) >> 8)
-                        data(i * 2 + 1) = CByte(codes(i) And &HFF)
+                    ' ISO / J1850 / KWP: three codes a frame, 00 padded; CAN: a count byte, then all codes.
+                    Dim first As Integer = If(IsCan, 1, 0)
+                    Dim data(If(IsCan, codes.Count * 2, 5)) As Byte
+                    If IsCan Then data(0) = CByte(codes.Count)
+                    For i As Integer = 0 To If(IsCan, codes.Count, Math.Min(codes.Count, 3)) - 1
+                        data(first + i * 2) = CByte(codes(i) >> 8)
+                        data(first + i * 2 + 1) = CByte(codes(i) And &HFF)
                     Next
                     messages.Add(Message(_Request, data))
                 End If
