@@ -35,7 +35,7 @@ Friend Class VehicleProfile
         End Set
     End Property
 
-    Friend ReadOnly Property FilePath(ByVal pstr_VehDefFileName As String) As String
+    Default Friend ReadOnly Property FilePath(ByVal pstr_VehDefFileName As String) As String
         Get
             ' The check is case-sensitive, so "Truck" and "Truck.dmv" both map to Truck.dmv,
             ' but "Truck.DMV" becomes "Truck.DMV.dmv".
@@ -53,6 +53,51 @@ Friend Class VehicleProfile
         End Get
         Set(ByVal pint_VehYear As Integer)
             Me.mintVehYear = pint_VehYear
+        End Set
+    End Property
+
+    Friend Property VehicleWeight() As Integer
+        Get
+            Return Me.mintDynoWeight
+        End Get
+        Set(ByVal value As Integer)
+            Me.mintDynoWeight = value
+        End Set
+    End Property
+
+    Friend Property VehicleWeightMeasurement() As String
+        Get
+            Return Me.mstrDynoWeightIn
+        End Get
+        Set(ByVal value As String)
+            Me.mstrDynoWeightIn = value
+        End Set
+    End Property
+
+    Friend Property VehicleTireWidth() As Integer
+        Get
+            Return Me.mintDynoTireWidth
+        End Get
+        Set(ByVal value As Integer)
+            Me.mintDynoTireWidth = value
+        End Set
+    End Property
+
+    Friend Property VehicleAspectRatio() As Integer
+        Get
+            Return Me.mintDynoAspectRatio
+        End Get
+        Set(ByVal value As Integer)
+            Me.mintDynoAspectRatio = value
+        End Set
+    End Property
+
+    Friend Property VehicleTireDiameter() As Integer
+        Get
+            Return Me.mintDynoWheelDiameter
+        End Get
+        Set(ByVal value As Integer)
+            Me.mintDynoWheelDiameter = value
         End Set
     End Property
 

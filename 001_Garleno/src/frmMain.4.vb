@@ -514,7 +514,7 @@ Partial Public Class frmMain
 
                             ' Set before RunWorkerAsync because RunO2SensorTests checks this
                             ' state on every loop pass and stops reading once it changes.
-                            m_Application_Status = AppUtilities.AppState.O2SensorTesting
+                            ProgramStatus = AppUtilities.AppState.O2SensorTesting
                             SET_STATUS(True)
                             LoggingWorker.RunWorkerAsync()
                             Me.btnO2SensorTestRead.Text = "Cancel"
@@ -554,7 +554,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OnO2WorkCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Try
-            m_Application_Status = AppUtilities.AppState.Ready
+            ProgramStatus = AppUtilities.AppState.Ready
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.41", True)
         Finally
@@ -572,7 +572,7 @@ Partial Public Class frmMain
             ' rows reached after a cancel or a state change, keep their old values.
             For index As Byte = 1 To 10
 
-                If (m_Application_Status = AppUtilities.AppState.O2SensorTesting) AndAlso Not bw.CancellationPending Then
+                If (ProgramStatus = AppUtilities.AppState.O2SensorTesting) AndAlso Not bw.CancellationPending Then
 
                     ' The grid is read and written from the worker thread here.
                     Dim row As UltraGridRow = grdO2Sensors.Rows(index - 1)

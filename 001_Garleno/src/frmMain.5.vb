@@ -797,11 +797,11 @@ Partial Public Class frmMain
 
                 ' Inside the argument list "=" compares rather than assigns, so the third field is
                 ' True when speed units are metric and False otherwise.
-                LogWriter.WriteLine(String.Format("""{0}"", {1}, {2}, {3}", _Query, _Value, (mUnitSpeed = UnitConverter.UnitSystem.Metric), lTimeStamp))
+                LogWriter.WriteLine(String.Format("""{0}"", {1}, {2}, {3}", _Query, _Value, (PrimaryMeasurementType = UnitConverter.UnitSystem.Metric), lTimeStamp))
             Else
 
                 'Save the data to a temp store
-                LogTable.Rows.Add(_Query, _Value, (mUnitSpeed = UnitConverter.UnitSystem.Metric), lTimeStamp)
+                LogTable.Rows.Add(_Query, _Value, (PrimaryMeasurementType = UnitConverter.UnitSystem.Metric), lTimeStamp)
                 ' Marks the new row Unchanged so the table holds no pending changes.
                 LogTable.AcceptChanges()
             End If
@@ -832,7 +832,7 @@ Partial Public Class frmMain
     Private Sub OnDataLogTimeStampChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles cboDataLogTimeStamp.ValueChanged
 
         ' The combo value is converted to Short and then to TimeStampMode.
-        DataLogTime = CType(CShort(cboDataLogTimeStamp.Value), UnitConverter.TimeStampMode)
+        DataLogTimeStamp = CType(CShort(cboDataLogTimeStamp.Value), UnitConverter.TimeStampMode)
 
     End Sub
 
@@ -936,6 +936,95 @@ Partial Public Class frmMain
 #End Region
 
 #End Region
+
+#End Region
+
+#Region " Cross-Thread Updates "
+
+    ''' <summary>
+    ''' The worker routines set the window's controls through these, on the window's thread.
+    ''' </summary>
+    Private Sub Invoke_Update(ByVal _Control As System.Windows.Forms.Control, ByVal _Text As String)
+        If _Control.InvokeRequired Then
+            _Control.Invoke(New ControlTextHandler(AddressOf Invoke_Update), _Control, _Text)
+        Else
+            _Control.Text = _Text
+        End If
+    End Sub
+
+    Private Sub Invoke_Update(ByVal _Control As GaugeContainer, ByVal _Index As Integer, ByVal _Value As Double)
+        If _Control.InvokeRequired Then
+            _Control.Invoke(New GaugeValueHandler(AddressOf Invoke_Update), _Control, _Index, _Value)
+        Else
+            _Control.Values(_Index).Value = _Value
+        End If
+    End Sub
+
+    Private Sub Invoke_Update(ByVal _Control As Chart, ByVal _Series As Integer)
+        If _Control.InvokeRequired Then
+            _Control.Invoke(New ChartSeriesHandler(AddressOf Invoke_Update), _Control, _Series)
+        Else
+            _Control.Series(_Series).Points.Clear()
+        End If
+    End Sub
+
+    Private Sub Invoke_Update(ByVal _Control As Chart, ByVal _Series As Integer, ByVal _ValueX As Double, ByVal _ValueY As Double)
+        If _Control.InvokeRequired Then
+            _Control.Invoke(New ChartPointHandler(AddressOf Invoke_Update), _Control, _Series, _ValueX, _ValueY)
+        Else
+            _Control.Series(_Series).Points.AddXY(_ValueX, _ValueY)
+        End If
+    End Sub
+
+    Private Sub g_o2SensorUpdateValue(ByVal _Cell As UltraGridCell, ByVal _Value As String)
+        If Me.InvokeRequired Then
+            Me.Invoke(New GridCellTextHandler(AddressOf g_o2SensorUpdateValue), _Cell, _Value)
+        Else
+            _Cell.Value = _Value
+        End If
+    End Sub
+
+#End Region
+
+#Region " Pending "
+
+    ' The PID scan, data log, freeze frame and O2 sensor tests (issue 8), the quarter mile and
+    ' dyno (issue 9) and the gauges and charts tabs (issue 10) fill these in.
+
+    Private Sub m_backgroundWorkerDisplayPort_DoWork(ByVal _Sender As Object, ByVal _Event As DoWorkEventArgs)
+    End Sub
+
+    Private Sub m_backgroundWorkerDisplayPort_RunWorkerCompleted(ByVal _Sender As Object, ByVal _Event As RunWorkerCompletedEventArgs)
+    End Sub
+
+    Private Sub ReadFreezeFrame()
+    End Sub
+
+    Private Function g_ReadAllO2Sensors() As Boolean
+    End Function
+
+    Private Sub SET_STATUS(ByVal _Busy As Boolean)
+    End Sub
+
+    Private Sub ConnectToDataLog()
+    End Sub
+
+    Private Property DataLogging As Boolean
+
+    Private Sub EnableRealTimeDataAcquisition(ByVal _Enable As Boolean)
+    End Sub
+
+    Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraWinTabControl.UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
+    End Sub
+
+    Private Sub closeClick(ByVal _Target As Control)
+    End Sub
+
+    Private Sub AssignRightClickEvent(ByVal _Control As Control)
+    End Sub
+
+    Private Sub SaveFavoritesState()
+    End Sub
 
 #End Region
 

@@ -1,12 +1,14 @@
 Namespace My.Resources
 
-    ''' <summary>The program's images (AppImages.resx): blank placeholders.</summary>
-    <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
-    Friend Class AppImages
+    ''' <summary>
+    ''' The program's images and icons, from AppImages.resx (blank placeholders).
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleName()> _
+    Friend Module AppImages
 
-        Private Shared resourceMan As Global.System.Resources.ResourceManager
+        Private resourceMan As Global.System.Resources.ResourceManager
 
-        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If resourceMan Is Nothing Then
                     resourceMan = New Global.System.Resources.ResourceManager("Garleno.AppImages", GetType(AppImages).Assembly)
@@ -15,30 +17,30 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Shared ReadOnly Property MIL_Status_Light_16() As Global.System.Drawing.Bitmap
+        Friend ReadOnly Property ImageGauge() As System.Drawing.Icon
             Get
-                Return CType(ResourceManager.GetObject("MIL_Status_Light_16"), Global.System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("ImageGauge"), System.Drawing.Icon)
             End Get
         End Property
 
-        Friend Shared ReadOnly Property BLANK_RAW_50_50() As Global.System.Drawing.Bitmap
+        Friend ReadOnly Property ucChart() As System.Drawing.Icon
             Get
-                Return CType(ResourceManager.GetObject("BLANK_RAW_50_50"), Global.System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("ucChart"), System.Drawing.Icon)
             End Get
         End Property
 
-        Friend Shared ReadOnly Property ImageGauge() As Global.System.Drawing.Icon
+        Friend ReadOnly Property MIL_Status_Light_16() As System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("ImageGauge"), Global.System.Drawing.Icon)
+                Return CType(ResourceManager.GetObject("MIL_Status_Light_16"), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend Shared ReadOnly Property ucChart() As Global.System.Drawing.Icon
+        Friend ReadOnly Property BLANK_RAW_50_50() As System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("ucChart"), Global.System.Drawing.Icon)
+                Return CType(ResourceManager.GetObject("BLANK_RAW_50_50"), System.Drawing.Bitmap)
             End Get
         End Property
 
-    End Class
+    End Module
 
 End Namespace
