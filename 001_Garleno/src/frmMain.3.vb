@@ -458,11 +458,11 @@ Partial Public Class frmMain
                 Dim request As Byte() = ParseHexString(TerminalSendTextBox.Text.Trim)
                 If request IsNot Nothing Then
                     Dim reply As Byte()
-                    ShowTerminalText("> " & UnitConverter.FormatHexBytes(request, False))
+                    ShowTerminalText("> " & UnitConverter.FormatHexBytes(request))
                     SyncLock AppUtilities.ActiveReader
                         reply = AppUtilities.ActiveReader.ExecuteCommand(request, 0)
                     End SyncLock
-                    ShowTerminalText("< " & UnitConverter.FormatHexBytes(reply, False))
+                    ShowTerminalText("< " & UnitConverter.FormatHexBytes(reply))
                 End If
             End If
         Catch ex As Exception
