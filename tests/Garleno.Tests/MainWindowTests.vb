@@ -27,10 +27,10 @@ Public Class MainWindowTests
         End Get
     End Property
 
-    ''' <summary>The reader as an earlier session's reader settings saved it.</summary>
-    Private Sub ChooseReader(ByVal key As String)
-        Settings.ReaderKey = key
-        Settings.ReaderSettings = New StringCollection From {"PortName=" & If(key = "ELM", mDevice.ElmPort, mDevice.MobydicPort)}
+    ''' <summary>The ELM reader as an earlier session's reader settings saved it.</summary>
+    Private Sub ChooseElmReader()
+        Settings.ReaderKey = "ELM"
+        Settings.ReaderSettings = New StringCollection From {"PortName=" & mDevice.ElmPort}
     End Sub
 
     Private Shared Function PidRows(ByVal program As ProgramWindow) As Dictionary(Of Short, Boolean)
@@ -79,9 +79,13 @@ Public Class MainWindowTests
             program.ClickTool("mnuFile", "mnuReaderSettings")
             Dim dialog As ReaderSettingsForm = program.Dialog(Of ReaderSettingsForm)()
             program.Run(Sub()
-                            dialog.cboReader.SelectedItem = "ELM"
+                            dialog.cboReader.SelectedItem = "mOByDic"
                             dialog.cboPort.Text = mDevice.ElmPort
                         End Sub)
+            program.Click(dialog.btnDetect)
+            Assert.Equal("No mOByDic reader answered on " & mDevice.ElmPort & ".", program.Run(Function() dialog.txtDetected.Text))
+
+            program.Run(Sub() dialog.cboReader.SelectedItem = "ELM")
             program.Click(dialog.btnDetect)
             Assert.StartsWith("Name: ELM327", program.Run(Function() dialog.txtDetected.Text))
             program.Click(dialog.btnOK)
@@ -93,13 +97,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ConnectListsTheSupportedPidsAndReadsCodesThenDisconnects()
-        ChooseReader("mOByDic")
+    Public Sub ConnectAsksForTheReaderListsTheSupportedPidsAndReadsCodesThenDisconnects()
         Settings.PIDsSelected = New StringCollection From {"12"}
         Settings.AutoCheckDTCs = True
 
         Using program As New ProgramWindow
             program.ClickTool("mnuFile", "mnuConnect")
+            Dim dialog As ReaderSettingsForm = program.Dialog(Of ReaderSettingsForm)()
+            program.Run(Sub()
+                            dialog.cboReader.SelectedItem = "mOByDic"
+                            dialog.cboPort.Text = mDevice.MobydicPort
+                        End Sub)
+            program.Click(dialog.btnOK)
+
             Assert.StartsWith("Connected: mOByDic", program.Run(Function() program.Window.ProgramStatusText))
             Dim pids As Dictionary(Of Short, Boolean) = PidRows(program)
             Assert.Equal(24, pids.Count)
@@ -118,8 +128,21 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AReaderThatDoesNotAnswerIsReportedAndLeftClosed()
+        Settings.ReaderKey = "mOByDic"
+        Settings.ReaderSettings = New StringCollection From {"PortName=" & mDevice.ElmPort}
+        Using program As New ProgramWindow
+            program.ClickTool("mnuFile", "mnuConnect")
+            Assert.Contains("Could not connect to the mOByDic reader.", program.Answer(DialogResult.OK))
+            Assert.Equal("Ready", program.Run(Function() program.Window.ProgramStatusText))
+            Assert.True(program.Window.ToolbarsManager.Tools("mnuConnect").SharedProps.Enabled)
+            Assert.False(program.Window.ToolbarsManager.Tools("mnuDisconnect").SharedProps.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TerminalShowsTheAdapterAndAnswersATypedCommand()
-        ChooseReader("ELM")
+        ChooseElmReader()
         Using program As New ProgramWindow
             program.ClickTool("mnuView", "mnuViewTerminal")
             program.ClickTool("mnuFile", "mnuConnect")
@@ -162,7 +185,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ExitSavesTheSessionForTheNextStart()
-        ChooseReader("ELM")
+        ChooseElmReader()
         Using program As New ProgramWindow
             program.ClickTool("mnuFile", "mnuConnect")
             program.Run(Sub()
