@@ -15,10 +15,11 @@ Public Class MainWindowTests
 
     Private ReadOnly mDevice As DeviceStandIn
 
-    ''' <summary>Each test starts with the settings of a new user.</summary>
+    ''' <summary>Each test starts with the settings of a new user, who has kept no gauges or charts.</summary>
     Public Sub New(ByVal _Device As DeviceStandIn)
         mDevice = _Device
         Settings.Reset()
+        If Directory.Exists(AppUtilities.GetDataPath("Layouts")) Then Directory.Delete(AppUtilities.GetDataPath("Layouts"), True)
     End Sub
 
     Private Shared ReadOnly Property Settings As Global.Garleno.My.MySettings
@@ -191,6 +192,10 @@ Public Class MainWindowTests
             program.Run(Sub()
                             program.Window.Bounds = New Rectangle(50, 60, 800, 600)
                             DirectCast(program.Window.MainPidGrid.DataSource, DataTable).Select("PID = 13")(0)("Selected") = True
+                            Dim gauge As New ucGauge
+                            gauge.LoadTemplate(AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, "EngineSpeed.dmt"))
+                            gauge.Location = New Point(40, 60)
+                            program.Window.tpMainGauges.Controls.Add(gauge)
                         End Sub)
             program.ClickTool("mnuFile", "mnuExit")
         End Using
@@ -200,6 +205,9 @@ Public Class MainWindowTests
         Settings.Reload()
         Using program As New ProgramWindow
             Assert.Equal(New Rectangle(50, 60, 800, 600), program.Run(Function() program.Window.Bounds))
+            Dim gauge As ucGauge = program.Run(Function() program.Window.tpMainGauges.Controls.OfType(Of ucGauge).Single)
+            Assert.Equal(New Point(40, 60), program.Run(Function() gauge.Location))
+            Assert.Equal({12S}, gauge.PIDsList)
             program.ClickTool("mnuFile", "mnuConnect")
             Assert.True(PidRows(program)(13))
         End Using
