@@ -142,7 +142,7 @@ Friend Class ChartGaugeEnabledBase
             If _FileName = String.Empty Then
                 ' {0} is filled in by String.Format below, so LayoutFileNameBase must not
                 ' contain braces or Format throws.
-                Dim layoutFileName As String = AppUtilities.GetDataPath("Templates", "") & Me.LayoutFileNameBase & "_{0}" & ".dmt"
+                Dim layoutFileName As String = AppUtilities.GetDataPath("Templates", Me.LayoutFileNameBase & "_{0}" & ".dmt")
                 Dim i As Integer = 1
                 While File.Exists(String.Format(layoutFileName, i))
                     i += 1
@@ -159,7 +159,7 @@ Friend Class ChartGaugeEnabledBase
 
     End Property
 
-    Friend Property Appearance() As UnitConverter.UnitSystem
+    Friend Property MeasurementType() As UnitConverter.UnitSystem
         Get
             Return _Appearance
         End Get

@@ -1,10 +1,12 @@
 Partial Friend Class ChartGaugePreferencesForm
-    Friend Shared Function ShowPreferences(ByVal _ChartGauge As ChartGaugeEnabledBase) As DialogResult
+    Friend Shared Function ShowPreferences(ByRef _ChartGauge As ChartGaugeEnabledBase) As DialogResult
         Dim NewPrefs As New ChartGaugePreferencesForm(_ChartGauge)
         ' The constructor closes the form when the gauge has no circular gauge. This check catches
         ' that case and returns Abort without showing the dialog.
         If NewPrefs.IsDisposed Then Return Windows.Forms.DialogResult.Abort
-        Return NewPrefs.ShowDialog()
+        ' On OK the caller's control is replaced by the edited clone.
+        ShowPreferences = NewPrefs.ShowDialog()
+        If ShowPreferences = Windows.Forms.DialogResult.OK Then _ChartGauge = NewPrefs.outputControl
     End Function
 
     ''' <summary>
@@ -26,7 +28,7 @@ Partial Friend Class ChartGaugePreferencesForm
         mControl = _Control.Clone
 
         ' All edits go to the clone in mControl, never to _Control. The caller reads the result
-        ' back through Control. A control that is neither ucChart nor ucGauge gets neither tab set
+        ' back through outputControl. A control that is neither ucChart nor ucGauge gets neither tab set
         ' up.
         If TypeOf _Control Is ucChart Then
             AddHandlers()
@@ -53,7 +55,7 @@ Partial Friend Class ChartGaugePreferencesForm
     ''' <summary>
     ''' The edited clone; whether it replaces the original is up to the caller.
     ''' </summary>
-    Friend ReadOnly Property Control() As ChartGaugeEnabledBase
+    Friend ReadOnly Property outputControl() As ChartGaugeEnabledBase
         Get
             Return mControl
         End Get
@@ -212,8 +214,8 @@ Partial Friend Class ChartGaugePreferencesForm
 
                 Me.UcColorChartBackColor.UltraColorPicker1.Color = .ChartAreas.Item(0).BackColor
 
-                Me.neRollingTicks.Value = CType(Me.mControl, ucChart).uRollingTicks
-                Me.chkRollingMinMax.Checked = CType(Me.mControl, ucChart).uRollingMinMax
+                Me.neRollingTicks.Value = CType(Me.mControl, ucChart).RollingPoints
+                Me.chkRollingMinMax.Checked = CType(Me.mControl, ucChart).RollingMinMax
 
                 'AXIS
 
@@ -281,11 +283,11 @@ Partial Friend Class ChartGaugePreferencesForm
     End Sub
 
     Private Sub neRollingTicks_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles neRollingTicks.ValueChanged
-        CType(Me.mControl, ucChart).uRollingTicks = neRollingTicks.Value
+        CType(Me.mControl, ucChart).RollingPoints = neRollingTicks.Value
     End Sub
 
     Private Sub chkRollingMinMax_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRollingMinMax.CheckedChanged
-        CType(Me.mControl, ucChart).uRollingMinMax = chkRollingMinMax.Checked
+        CType(Me.mControl, ucChart).RollingMinMax = chkRollingMinMax.Checked
     End Sub
 
 #End Region

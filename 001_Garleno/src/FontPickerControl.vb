@@ -12,7 +12,7 @@ Friend Class FontPickerControl
 #Region "Friend Events"
 
    
-    Friend Event FontClicked As SelectedFontChangedHandler
+    Friend Event SelectedFontChanged As SelectedFontChangedHandler
 
     Friend Delegate Sub SelectedFontChangedHandler(ByVal _Font As System.Drawing.Font)
 
@@ -23,7 +23,7 @@ Friend Class FontPickerControl
 
     ''' <summary>
     ''' The value must not be Nothing, since SetFontText reads its members. Setting it does not
-    ''' raise FontClicked.
+    ''' raise SelectedFontChanged.
     ''' </summary>
     Friend Property SelectedFont() As System.Drawing.Font
         Get
@@ -50,7 +50,7 @@ Friend Class FontPickerControl
         If (FontDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             _SelectedFont = FontDialog1.Font
             SetFontText()
-            RaiseEvent FontClicked(_SelectedFont)
+            RaiseEvent SelectedFontChanged(_SelectedFont)
         End If
 
     End Sub

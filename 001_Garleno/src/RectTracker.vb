@@ -98,6 +98,8 @@ Friend Class RectTracker
         End Get
         Set(ByVal Value As Control)
             trkControl = Value
+            ' A control given is framed at once; the tracker must already share its parent.
+            If Value IsNot Nothing Then AttachTrackerToControl()
         End Set
     End Property
 
@@ -290,8 +292,10 @@ Friend Class RectTracker
     ''' <param name="sender">Object: who sent this call</param>
     ''' <param name="e">System.Windows.Forms.MouseEventArgs: data for this event call</param>
     ''' <remarks></remarks>
-    Private Sub TrackerMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TrackerMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Try
+            ' Only a drag with the left button held moves the control.
+            If e.Button <> MouseButtons.Left Then Exit Sub
             ' Sizes below 8 are snapped to 8 and the rest of this move is skipped; height is
             ' checked first, so only one dimension is corrected per event.
             If Me.trkControl.Height < 8 Then
@@ -349,6 +353,8 @@ Friend Class RectTracker
                                                    trkControl.Location.Y + e.Y - trkClickPoint.Y)
                 Case Else
             End Select
+            ' The frame follows the control, so the next move is measured from the same click point.
+            AttachTrackerToControl()
         Catch ex As Exception
             AppUtilities.LogException(ex, cModuleCode & ".6", False)
         End Try
@@ -358,7 +364,7 @@ Friend Class RectTracker
     ''' <param name="sender">Object: who sent this call</param>
     ''' <param name="e">System.Windows.Forms.PaintEventArgs: data for this event call</param>
     ''' <remarks></remarks>
-    Private Sub TrackerOnPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub TrackerOnPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         DrawHandles()
     End Sub
 
@@ -366,10 +372,11 @@ Friend Class RectTracker
     ''' <param name="sender">Object: who sent this call</param>
     ''' <param name="e">System.Windows.Forms.MouseEventArgs: data for this event call</param>
     ''' <remarks></remarks>
-    Private Sub TrackerMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TrackerMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         ' Each press re-reads the control bounds, so the frame follows the control after it has
         ' been moved or resized.
         AttachTrackerToControl()
+        trkClickPoint = e.Location
         Me.Visible = True
     End Sub
 

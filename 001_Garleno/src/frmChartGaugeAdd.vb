@@ -19,11 +19,11 @@ Friend Class frmChartGaugeAdd
             ' Any other value leaves sImage empty, so the caption reads "Add ".
             Select Case Value
                 Case "ucGauge"
-                    Me.Icon = ucGauge.Appearance
-                    sImage = ucGauge.Image
+                    Me.Icon = ucGauge.GaugeIcon
+                    sImage = ucGauge.GaugeDisplayName
                 Case "ucChart"
-                    Me.Icon = ucChart.Appearance
-                    sImage = ucChart.Image
+                    Me.Icon = ucChart.ItemIcon
+                    sImage = ucChart.ItemTypeName
             End Select
             Me.Text = "Add " & sImage
             cboChartGaugeType.Text = "Select " & sImage
@@ -55,13 +55,14 @@ Friend Class frmChartGaugeAdd
 
     Private Sub AddGaugeList()
         Try
+            Me.cboChartGaugeType.Items.Add("*", "Blank " & sImage)
             For Each sGauge As String In My.Computer.FileSystem.GetFiles(AppUtilities.GetDataPath("Templates", ""))
                 If sGauge.ToLower.EndsWith(".dmt") Then
                     Dim cGauge As New ChartGaugeEnabledBase.TemplateInfo(AppUtilities.GetDataPath("Templates", sGauge))
                     ' Lists only templates whose ItemType matches the requested type. Templates
                     ' with an empty ItemType are skipped.
                     If cGauge.ItemType.Length > 0 AndAlso cGauge.ItemType = Me.sGaugeType Then
-                        Me.cboChartGaugeType.Items.Add(sGauge, cGauge.ItemType)
+                        Me.cboChartGaugeType.Items.Add(sGauge, cGauge.Name)
                     End If
                 End If
             Next

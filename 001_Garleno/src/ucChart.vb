@@ -38,6 +38,16 @@ Friend Class ucChart
             Return "Chart"
         End Get
     End Property
+
+    ''' <summary>
+    ''' The chart drawing control, as the preferences dialog and the main window edit it.
+    ''' </summary>
+    Friend ReadOnly Property Appearance() As Chart
+        Get
+            Return Me.Chart1
+        End Get
+    End Property
+
     Property RollingPoints() As Integer
         Get
             Return mRollingPoints
@@ -98,8 +108,8 @@ Friend Class ucChart
             Try
                 ' Only ScaledPid readings are converted, and only for non-metric systems. Stored
                 ' points are already converted, so the getter returns converted values.
-                If Me.MeasurementType <> UnitConverter.UnitSystem.Metric AndAlso TypeOf (AppUtilities.Connection.PIDs.Item(_PIDKey)) Is ScaledPid Then
-                    Value = UnitConverter.ConvertValue(Me.MeasurementType, CSng(Value), CType(AppUtilities.Connection.PIDs.Item(_PIDKey), ScaledPid).Measurement)
+                If Me.MeasurementType <> UnitConverter.UnitSystem.Metric AndAlso TypeOf (AppUtilities.ActiveReader.PIDs.Item(_PIDKey)) Is ScaledPid Then
+                    Value = UnitConverter.ConvertValue(Me.MeasurementType, CSng(Value), CType(AppUtilities.ActiveReader.PIDs.Item(_PIDKey), ScaledPid).ConversionType)
                 End If
                 ' X is the shared tick counter, not time.
                 Chart1.Series.Item(Me._assignableValues.Item(_PIDKey).Index).Points.AddXY(mSeriesCounter, Value)
@@ -232,7 +242,7 @@ Friend Class ucChart
                 ' No resolver is set, so external DTDs and entities in the file are not fetched.
                 .XmlResolver = Nothing
                 If .IsStartElement(My.Application.Info.ProductName) Then
-                    Me.TemplateFile = _FileName
+                    Me.FileName = _FileName
 
                     Me.chkEnabled.Checked = .Item("Enabled")
                     Me.Name = .Item("Name")
@@ -348,7 +358,7 @@ Friend Class ucChart
     ''' This saves to the file last loaded or copied by Clone.
     ''' </summary>
     Friend Overrides Sub SaveTemplate()
-        SaveTemplate(Me.TemplateFile)
+        SaveTemplate(Me.FileName)
     End Sub
 
     Friend Overrides Sub Print()
@@ -405,7 +415,7 @@ Friend Class ucChart
                 .Name = Me.Name
                 .MeasurementType = Me.MeasurementType
                 .chkEnabled.Checked = Me.chkEnabled.Checked
-                .TemplateFile = Me.TemplateFile
+                .FileName = Me.FileName
                 .RollingPoints = Me.RollingPoints
                 .RollingMinMax = Me.RollingMinMax
                 .Size = Me.Size

@@ -37,6 +37,15 @@ Friend Class ucGauge
         End Get
     End Property
 
+    ''' <summary>
+    ''' The gauge drawing control, as the preferences dialog and the main window edit it.
+    ''' </summary>
+    Friend ReadOnly Property Appearance() As Dundas.Gauges.WinControl.GaugeContainer
+        Get
+            Return Me.GaugeContainer1
+        End Get
+    End Property
+
     Friend Overrides Property ItemEnabled() As Boolean
         Get
             Return MyBase.ItemEnabled
@@ -64,7 +73,7 @@ Friend Class ucGauge
                 ' value is what gets stored, so the getter returns display units rather than the
                 ' raw reading.
                 If MeasurementType <> UnitConverter.UnitSystem.Metric AndAlso TypeOf AppUtilities.ActiveReader.PIDs(_PIDKey) Is ScaledPid Then _
-                    value = UnitConverter.ConvertValue(MeasurementType, CSng(value), CType(AppUtilities.ActiveReader.PIDs(_PIDKey), ScaledPid).DBPID)
+                    value = UnitConverter.ConvertValue(MeasurementType, CSng(value), CType(AppUtilities.ActiveReader.PIDs(_PIDKey), ScaledPid).ConversionType)
                 Me.GaugeContainer1.Values(_assignableValues(_PIDKey).Index).Value = value
             Catch ex As Exception
                 AppUtilities.LogException(ex, cModuleCode & ".7", True)
@@ -77,8 +86,8 @@ Friend Class ucGauge
             Dim result As New List(Of AssignableValue)
             ' With nothing assigned, every gauge input value is listed with PID 0 and its slot
             ' index.
-            If AssignedValues.Count > 0 Then
-                For Each value As AssignableValue In AssignedValues.Values
+            If Values.Count > 0 Then
+                For Each value As AssignableValue In Values.Values
                     result.Add(value)
                 Next
             Else
