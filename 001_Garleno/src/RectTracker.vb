@@ -244,9 +244,10 @@ Friend Class RectTracker
                                       trkControl.Bounds.Width + trkHandleSize.Width * 2 + 1, _
                                       trkControl.Bounds.Height + trkHandleSize.Height * 2 + 1)
 
-            ' Brought to front so the frame draws over the control; the region set below leaves
-            ' the interior open, so the tracked control shows there and receives clicks.
-            Me.BringToFront()
+            ' Sent behind the control, which shows and takes clicks in the frame's interior: Mono
+            ' clips only the tracker's drawing to the region set below, not its window, so a tracker
+            ' in front hides the control. The frame strips lie outside the control and stay visible.
+            Me.SendToBack()
 
             'save the bounds so we can figure out the size later
             trkCtrlRect = trkControl.Bounds

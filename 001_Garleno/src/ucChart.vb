@@ -260,9 +260,9 @@ Friend Class ucChart
                     .ReadToFollowing("PIDs")
                     ' These two reads step past the PIDs start tag and the indent whitespace that
                     ' SaveTemplate writes, landing on the first PID. This depends on that
-                    ' indentation.
-                    .Read()
-                    .Read()
+                    ' indentation. An empty <PIDs /> is not stepped past, so the chart after it is
+                    ' still found.
+                    If Not .IsEmptyElement Then .Read() : .Read()
 
                     While .IsStartElement("PID")
                         PIDs.Add(.ReadElementContentAsInt)

@@ -184,9 +184,9 @@ Friend Class ucGauge
                     .ReadToFollowing("PIDs")
                     ' The two reads step off the PIDs start tag and over the indentation
                     ' whitespace SaveTemplate writes, landing on the first PID; a file saved
-                    ' without that indentation would not line up this way.
-                    .Read()
-                    .Read()
+                    ' without that indentation would not line up this way. An empty <PIDs />
+                    ' is not stepped off, so the gauge layout after it is still found.
+                    If Not .IsEmptyElement Then .Read() : .Read()
                     While .IsStartElement("PID")
                         pids.Add(.ReadElementContentAsInt)
                         .Read()

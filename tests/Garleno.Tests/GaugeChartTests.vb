@@ -168,6 +168,16 @@ Public Class GaugeChartTests
         Assert.Equal("Coolant", chart.Appearance.Titles(0).Text)
         ' The preview's sample points are not kept.
         Assert.Equal(0, chart.Appearance.Series(0).Points.Count)
+
+        ' Saved as a favourite with no PIDs, it is added again with its layout.
+        Dim favourite As String = chart.FileName
+        Answering(Function() Run(Sub() chart.SaveTemplate()))
+        Try
+            Dim again As ucChart = CType(Answering(Function() frmChartGaugeAdd.ShowForTemplate("ucChart"), Pick(chart.Name)), ucChart)
+            Assert.Equal("Coolant", again.Appearance.Titles(0).Text)
+        Finally
+            IO.File.Delete(favourite)
+        End Try
     End Sub
 
     <Fact>
@@ -180,6 +190,8 @@ Public Class GaugeChartTests
             form.Show()
             tracker.TrackedControl = gauge
             Assert.Equal(New Rectangle(15, 25, 111, 61), tracker.Bounds)
+            ' The gauge stays in front of its frame: under Mono a tracker in front would hide it.
+            Assert.True(form.Controls.GetChildIndex(gauge) < form.Controls.GetChildIndex(tracker))
 
             ' A press on the frame's top edge and a drag with the left button move the gauge by
             ' the mouse's travel; the frame follows it. A move without a button does nothing.
