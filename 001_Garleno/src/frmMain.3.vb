@@ -252,7 +252,7 @@ Partial Public Class frmMain
         If e.KeyCode = Keys.Delete Then
             Select Case tcMain.SelectedTab.Key
                 Case "Gauges", "Charts"
-                    If tcMain.SelectedTab.TabPage.Controls.Contains(DeviceAdapter) Then closeClick(DeviceAdapter.Tab)
+                    If tcMain.SelectedTab.TabPage.Controls.Contains(DeviceAdapter) Then closeClick(DeviceAdapter.TrackedControl)
             End Select
         End If
     End Sub

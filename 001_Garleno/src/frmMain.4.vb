@@ -117,7 +117,7 @@ Partial Public Class frmMain
                             gauge.Parent.Controls.Remove(gauge)
                             Me.AssignRightClickEvent(.outputControl)
                             DirectCast(.outputControl, ucGauge).Appearance.Invalidate()
-                            frm.UserFavorites.SaveTemplate()
+                            frm.outputControl.SaveTemplate()
                         End If
                     End With
                 End If
@@ -152,7 +152,7 @@ Partial Public Class frmMain
                         Me.AssignRightClickEvent(.outputControl)
                         DirectCast(.outputControl, ucChart).Appearance.Series(0).Points.Clear()
                         DirectCast(.outputControl, ucChart).Appearance.Invalidate()
-                        frm.UserFavorites.SaveTemplate()
+                        frm.outputControl.SaveTemplate()
                     End If
 
                 End With
