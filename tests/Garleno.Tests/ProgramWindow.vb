@@ -1,6 +1,10 @@
 Imports System.Threading
 Imports System.Windows.Forms
 
+' Mono's Windows Forms does not bear windows on two threads at once: the tests that open forms on
+' their own thread and those that run the program's window on its thread take turns.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the main window as the program does (a new frmMain in Application.Run on an STA thread of
 ''' its own, after a fresh program's start state: no readers registered) for a test to drive it as
@@ -163,6 +167,8 @@ Friend Class ProgramWindow
             mWindow.BeginInvoke(Sub() mWindow.Close())
         End If
         mThread.Join(WaitLimitMs)
+        ' Closing leaves the program's state at Closing, which silences the log; the process ends there.
+        AppUtilities.ProgramState = AppUtilities.AppState.Loading
     End Sub
 
     ''' <summary>The end of the program's process closes the reader's port.</summary>
