@@ -63,7 +63,7 @@ Public Class MainWindowTests
                 Assert.True(.Tools("mnuConnect").SharedProps.Enabled)
                 Assert.False(.Tools("mnuDisconnect").SharedProps.Enabled)
             End With
-            Assert.Empty(program.Dialogs)
+            Assert.Equal(1, program.Run(Function() Application.OpenForms.Count))
         End Using
 
         Using log As New FileStream(AppUtilities.LogWriter.LogFileName, FileMode.Open, FileAccess.Read)
@@ -124,7 +124,7 @@ Public Class MainWindowTests
             Assert.Equal("Ready", program.Run(Function() program.Window.ProgramStatusText))
             Assert.False(AppUtilities.ActiveReader.IsOpen)
             Assert.True(program.Window.ToolbarsManager.Tools("mnuConnect").SharedProps.Enabled)
-            Assert.Empty(program.Dialogs)
+            Assert.Equal(1, program.Run(Function() Application.OpenForms.Count))
         End Using
     End Sub
 
