@@ -24,15 +24,15 @@ Friend Class MidaToForm
     Private Sub LoadPageInfo()
         Dim dt As DataTable
         With cboUploadType.Items
-            .Add(eSessionUploadType.ApplicationLog, "Application Log")
+            .Add(eSessionUploadType.AppLog, "Application Log")
             .Add(eSessionUploadType.DataLog, "Data Log")
             .Add(eSessionUploadType.Gauge, "Gauge")
             .Add(eSessionUploadType.Chart, "Chart")
             .Add(eSessionUploadType.SnapShot, "Snapshot File")
         End With
         With cboDownload.Items
-            .Add(eSessionDownloadType.GaugePackage, "Gauge Package")
-            .Add(eSessionDownloadType.ChartPackage, "Chart Package")
+            .Add(eSessionDownloadType.GaugePack, "Gauge Package")
+            .Add(eSessionDownloadType.ChartPack, "Chart Package")
         End With
         dt = New DataTable
         With dt.Columns
@@ -92,8 +92,8 @@ Friend Class MidaToForm
             Dim udtFileDescription As String = String.Empty
             Dim udtFolderPath As String = String.Empty
             Select Case CInt(cboUploadType.Value)
-                Case eSessionUploadType.ApplicationLog
-                    udtFilePath = AppUtilities.LogWriter.FilePath
+                Case eSessionUploadType.AppLog
+                    udtFilePath = AppUtilities.LogWriter.LogFileName
                 Case eSessionUploadType.DataLog
                     udtFileDescription = "Data Log"
                     udtFileExtension = ".csv"
