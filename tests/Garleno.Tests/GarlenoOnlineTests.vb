@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Garleno Online: uploads through UploadClient to the web service stand-in (stubs/GarlenoService),
+''' Garleno Online (MidaToForm, UploadClient) against the web service stand-in (stubs/GarlenoService),
 ''' started for each test on a free loopback port that the MidaTo setting GarlenoWSUrl points at.
 ''' </summary>
 Public Class GarlenoOnlineTests
@@ -21,16 +21,23 @@ Public Class GarlenoOnlineTests
         MidaTo.My.MySettings.Default("GarlenoWSUrl") = String.Format("http://127.0.0.1:{0}/GarlenoWS.asmx", port)
     End Sub
 
-    ''' <summary>Runs the call, closing the error dialogs it shows; returns their locations.</summary>
+    ''' <summary>
+    ''' Runs the call, closing the dialogs it shows: the error dialogs of Garleno Online (their
+    ''' location) and message boxes (their text, which Mono's message box keeps in msgbox_text).
+    ''' </summary>
     Private Shared Function DialogsOf(ByVal _Call As Action) As List(Of String)
         Dim shown As New List(Of String)
         Dim closer As New Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub()
-                                    For Each dialog As StandardMessageDialog In Application.OpenForms.OfType(Of StandardMessageDialog).ToList
-                                        If dialog.lblLocationText.Text.StartsWith("3") Then
-                                            shown.Add(dialog.lblLocationText.Text)
-                                            dialog.Close()
+                                    For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToList
+                                        If TypeOf dialog Is StandardMessageDialog AndAlso CType(dialog, StandardMessageDialog).lblLocationText.Text.StartsWith("3") Then
+                                            shown.Add(CType(dialog, StandardMessageDialog).lblLocationText.Text)
+                                        ElseIf dialog.GetType.Name = "MessageBoxForm" Then
+                                            shown.Add(CStr(dialog.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)))
+                                        Else
+                                            Continue For
                                         End If
+                                        dialog.Close()
                                     Next
                                 End Sub
         closer.Start()
@@ -41,6 +48,29 @@ Public Class GarlenoOnlineTests
         End Try
         Return shown
     End Function
+
+    <Fact>
+    Public Sub PingFromTheWindowAnswersWhileTheServiceRunsOnly()
+        Using window As New MidaToForm
+            window.Show()
+            Dim help As ToolStripMenuItem = window.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).Single(Function(item) item.Text = "&Help")
+            Dim ping As ToolStripItem = help.DropDownItems.Cast(Of ToolStripItem).Single(Function(item) item.Text = "Ping Garleno")
+            Assert.Equal({"Communication with Garleno Web Service was successful."}, DialogsOf(AddressOf ping.PerformClick))
+            mService.Stop()
+            Assert.Equal({"30.1", "Unable to communicate with Garleno Web Service."}, DialogsOf(AddressOf ping.PerformClick))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UploadFromTheWindowStopsAtTheRefusedLicence()
+        Using window As New MidaToForm
+            window.Show()
+            window.cboUploadType.Value = MidaTo.eSessionUploadType.AppLog
+            Assert.Equal({"31.4", "Upload did not complete successfully."}, DialogsOf(AddressOf window.btnExecute.PerformClick))
+        End Using
+        Assert.Contains("Location: 31.4", File.ReadAllText(AppUtilities.LogWriter.LogFileName))
+        Assert.Empty(Directory.GetFiles(Path.Combine(mFolder, "Uploads")))
+    End Sub
 
     <Fact>
     Public Sub UploadOfSeveralChunksReachesTheServiceIntact()
@@ -60,16 +90,6 @@ Public Class GarlenoOnlineTests
         Dim uploaded As Boolean = True
         Assert.Equal({"30.7"}, DialogsOf(Sub() uploaded = New UploadClient().UploadFile(Path.Combine(mFolder, "none.csv"), MidaTo.eSessionUploadType.DataLog, 0, "VIN", "Make", "2001")))
         Assert.False(uploaded)
-    End Sub
-
-    <Fact>
-    Public Sub PingAnswersWhileTheServiceRunsOnly()
-        Dim client As New UploadClient
-        Assert.True(client.TestConnection())
-        mService.Stop()
-        Dim answered As Boolean = True
-        Assert.Equal({"30.1"}, DialogsOf(Sub() answered = client.TestConnection()))
-        Assert.False(answered)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
