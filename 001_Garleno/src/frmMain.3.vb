@@ -369,6 +369,8 @@ Partial Public Class frmMain
                     Disconnect()
                 Case "mnuReaderSettings"
                     ShowAdvancedSettingsForm()
+                Case "mnuGarlenoOnline"
+                    MidaToForm.OpenModal(Me)
                 Case "mnuExit"
                     Me.Close()
                 Case "mnuTabMainCheckAllSupported"

@@ -142,6 +142,16 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub GarlenoOnlineOpensFromTheFileMenu()
+        Using program As New ProgramWindow
+            program.ClickTool("mnuFile", "mnuGarlenoOnline")
+            program.Dialog(Of MidaToForm)()
+            program.Answer(DialogResult.Cancel)
+            Assert.Equal(1, program.Run(Function() Application.OpenForms.Count))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TerminalShowsTheAdapterAndAnswersATypedCommand()
         ChooseElmReader()
         Using program As New ProgramWindow
