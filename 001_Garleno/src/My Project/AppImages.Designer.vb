@@ -29,6 +29,18 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property MIL_Status_Light_16() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("MIL_Status_Light_16"), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property BLANK_RAW_50_50() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("BLANK_RAW_50_50"), System.Drawing.Bitmap)
+            End Get
+        End Property
+
     End Module
 
 End Namespace
