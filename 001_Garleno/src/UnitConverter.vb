@@ -268,7 +268,7 @@ Module UnitConverter
     End Function
 
     ''' <summary>
-    ''' Only the torque is exposed; a failed calculation returns it as 0.
+    ''' Torque and horsepower; a failed calculation returns them as 0.
     ''' </summary>
     Friend Structure TorqueResult
         Private _Torque As Double
@@ -280,6 +280,15 @@ Module UnitConverter
             End Get
             Set(ByVal value As Double)
                 Me._Torque = value
+            End Set
+        End Property
+
+        Friend Property HP() As Double
+            Get
+                Return Me._HP
+            End Get
+            Set(ByVal value As Double)
+                Me._HP = value
             End Set
         End Property
     End Structure
@@ -314,7 +323,7 @@ Module UnitConverter
             ' revolutions per minute.
             WheelRPM = Speed * 5280 / 60 / TireCircumference
             Horsepower = WheelTorque * WheelRPM / 5252
-            Result.Torque = Horsepower
+            Result.HP = Horsepower
             ' Converts power back to torque at engine speed. Double division by zero RPM or zero
             ' time yields Infinity or NaN rather than an exception.
             Result.Torque = 5252 * Horsepower / RPM

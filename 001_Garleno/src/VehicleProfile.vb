@@ -8,8 +8,7 @@ Imports System.Xml
 Friend Class VehicleProfile
     Private Const VERSION As String = "15"
     ''' <summary>
-    ''' SaveToXml writes to this name exactly as it is set. Only FilePath adds the folder and
-    ''' the extension.
+    ''' SaveToXml writes to FilePath of this name, in the VehicleInfo folder with the extension.
     ''' </summary>
     Private mstrVehDefFileName As String = "Default"
     Private mstrOwnerName As String
@@ -112,7 +111,7 @@ Friend Class VehicleProfile
 
             ' An existing file is overwritten. Numbers and the date stamp are turned into text
             ' implicitly, and the date uses the current culture's format.
-            Using vdw As XmlWriter = XmlWriter.Create(Me.FileName, xws)
+            Using vdw As XmlWriter = XmlWriter.Create(Me(Me.FileName), xws)
                 ' LoadFromXml finds the child elements in this order with ReadToFollowing. If
                 ' they are reordered here, later reads skip past elements that were already
                 ' passed.

@@ -315,6 +315,9 @@ Partial Public Class frmMain
             ScanWorker.WorkerReportsProgress = False
             AddHandler ScanWorker.DoWork, AddressOf m_backgroundWorkerDisplayPort_DoWork
             AddHandler ScanWorker.RunWorkerCompleted, AddressOf m_backgroundWorkerDisplayPort_RunWorkerCompleted
+            ' The quarter mile, dyno and O2 sensor runs each add their own handlers to this one.
+            LoggingWorker = New BackgroundWorker
+            LoggingWorker.WorkerSupportsCancellation = True
         Catch ex As Exception
             LogException(ex, "19.4", True)
         End Try
@@ -565,6 +568,7 @@ Partial Public Class frmMain
             Try
                 My.Settings.frmMainSize = Me.Size
                 My.Settings.frmMainLocation = Me.Location
+                My.Settings.VehicleInfo = SessionInfo(SessionInfo.FileName)
 
                 ' These are Nothing if RestoreLayout could not build them; the exception is logged
                 ' and the PID list is not saved.

@@ -28,6 +28,12 @@ Partial Public Class frmMain
 
 #Region " Private Fields "
 
+    ''' <summary>
+    ''' Set while a quarter mile or dyno run holds the reader that a PID scan was using; the scan
+    ''' starts again when the run ends.
+    ''' </summary>
+    Private ResumeScan As Boolean = False
+
 #End Region
 
 #Region " Private Methods - Event Handlers "
@@ -42,10 +48,13 @@ Partial Public Class frmMain
         ' set directly here without Invoke_Update.
         Try
 
+            RemoveHandler LoggingWorker.DoWork, AddressOf QuarterMileWorkHandler
+            RemoveHandler LoggingWorker.RunWorkerCompleted, AddressOf QuarterMileWorkerCompleted
             ProgramStatus = AppUtilities.AppState.Ready
             If _Event.Cancelled = True Then
                 lblQuarterMile4Time.Text = "Cancelled"
             End If
+            EnableRealTimeDataAcquisition(False)
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.61", True)
         Finally
@@ -201,6 +210,50 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' Bound to btnQuarterMileStart; as with the dyno, the button text is the state: "Start"
+    ''' starts a quarter mile run, "Cancel" cancels the running one.
+    ''' </summary>
+    Private Sub OnQuarterMileRunClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnQuarterMileStart.Click
+
+        Try
+
+            btnQuarterMileStart.Enabled = False
+            If btnQuarterMileStart.Text = "Start" Then
+
+                'Only start the quarter mile run if there is a valid OBD connection
+                If ConnectToInterface() = True Then
+
+                    ' QuarterMileWorkerCompleted removes these handlers again.
+                    AddHandler LoggingWorker.DoWork, AddressOf QuarterMileWorkHandler
+                    AddHandler LoggingWorker.RunWorkerCompleted, AddressOf QuarterMileWorkerCompleted
+                    ProgramStatus = AppUtilities.AppState.QuarterMile
+                    EnableRealTimeDataAcquisition(True)
+                    LoggingWorker.RunWorkerAsync()
+                    btnQuarterMileStart.Text = "Cancel"
+                End If
+            Else
+
+                LoggingWorker.CancelAsync()
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.62.1", True)
+        Finally
+            btnQuarterMileStart.Enabled = True
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The sender of DoWork is the worker that raised it, which QuarterMileWork polls for
+    ''' cancellation.
+    ''' </summary>
+    Private Sub QuarterMileWorkHandler(ByVal _Sender As System.Object, ByVal _Event As System.ComponentModel.DoWorkEventArgs)
+
+        QuarterMileWork(CType(_Sender, BackgroundWorker), _Event)
+
+    End Sub
+
+    ''' <summary>
     ''' Bound to btnDynoStart; each click either starts a dyno run or cancels the running one.
     ''' </summary>
     Private Sub OnQuarterMileStartClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnDynoStart.Click
@@ -254,7 +307,7 @@ Partial Public Class frmMain
                 'Only start the dyno run is there is a valid OBD connection
                 If ConnectToInterface() = True Then
 
-                    ' These handlers are added on every start that gets a connection.
+                    ' DynoWorkerCompleted removes these handlers again.
                     AddHandler LoggingWorker.DoWork, AddressOf DynoWorkHandler
                     AddHandler LoggingWorker.RunWorkerCompleted, AddressOf DynoWorkerCompleted
                     ' Must be set before RunWorkerAsync: both dyno loops keep running only while
@@ -299,6 +352,8 @@ Partial Public Class frmMain
 
         Try
 
+            RemoveHandler LoggingWorker.DoWork, AddressOf DynoWorkHandler
+            RemoveHandler LoggingWorker.RunWorkerCompleted, AddressOf DynoWorkerCompleted
             ProgramStatus = AppUtilities.AppState.Ready
             ' Cancelled reflects the _Event.Cancel set by RunDynoTest when CancellationPending was
             ' seen.
@@ -306,6 +361,7 @@ Partial Public Class frmMain
                 lblDynoTorque.Text = "Cancelled"
                 lblDynoHorsepower.Text = "Cancelled"
             End If
+            EnableRealTimeDataAcquisition(False)
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.65", True)
         Finally
@@ -421,8 +477,8 @@ Partial Public Class frmMain
                         'Update last speed measurement
                         lVehicleHorsepowerOffset = lVehicleSpeed
 
-                        'Accumulate the distance traveled.
-                        lVehicleHorsepower += UnitConverter.ConvertDistance(lVehicleSpeed, lVehicleSpeedMeasurements, lHorsepowerOffset)
+                        'Accumulate the distance traveled (the speed is in MPH here).
+                        lVehicleHorsepower += UnitConverter.ConvertDistance(lVehicleSpeed, UnitConverter.UnitSystem.Standard, lHorsepowerOffset)
 
                         'Calculate dyno measurement
                         Dim lDyno As UnitConverter.TorqueResult = UnitConverter.CalculateTorque(lVehicleHorsepower, _
@@ -434,11 +490,11 @@ Partial Public Class frmMain
                                                                                         lVehicleSpeed, _
                                                                                         lRecordedEngineRpm)
                         'Display dyno values
-                        PlotDynoPoint(lDyno.Torque, lDyno.Torque, lRecordedEngineRpm)
+                        PlotDynoPoint(lDyno.HP, lDyno.Torque, lRecordedEngineRpm)
 
-                        If lDyno.Torque > lPeakHorsepower Then
+                        If lDyno.HP > lPeakHorsepower Then
 
-                            lPeakHorsepower = lDyno.Torque
+                            lPeakHorsepower = lDyno.HP
                             ' CInt rounds the peak and RPM to whole numbers for display, e.g.
                             ' 187.6 @ 4499.5 shows as "188 @ 4500" (VB rounds .5 to even).
                             Invoke_Update(lblDynoHorsepower, _
@@ -495,6 +551,41 @@ Partial Public Class frmMain
 
         Invoke_Update(DynoChart, 1, _EngineRpm, _Horsepower)
         Invoke_Update(DynoChart, 0, _EngineRpm, _Torque)
+
+    End Sub
+
+    ''' <summary>
+    ''' True: a quarter mile or dyno run, its state already set, takes the reader, and a PID scan
+    ''' that is running stops first. False: the run is over, and that scan starts again.
+    ''' </summary>
+    Private Sub EnableRealTimeDataAcquisition(ByVal _Enable As Boolean)
+
+        Try
+
+            If _Enable = True Then
+
+                Dim lRunState As AppUtilities.AppState = ProgramStatus
+                ResumeScan = ScanWorker.IsBusy
+                If ResumeScan = True Then
+
+                    ' The scan's completed handler runs on this thread, so messages are pumped
+                    ' while it ends; the run's state is set again after it.
+                    ScanWorker.CancelAsync()
+                    Do While ScanWorker.IsBusy
+                        Application.DoEvents()
+                        System.Threading.Thread.Sleep(1)
+                    Loop
+                    ProgramStatus = lRunState
+                End If
+            ElseIf ResumeScan = True Then
+
+                ResumeScan = False
+                ProgramStatus = AppUtilities.AppState.ScanningPIDs
+                ScanWorker.RunWorkerAsync()
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.63.1", True)
+        End Try
 
     End Sub
 
@@ -1010,9 +1101,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Property DataLogging As Boolean
-
-    Private Sub EnableRealTimeDataAcquisition(ByVal _Enable As Boolean)
-    End Sub
 
     Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraWinTabControl.UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
     End Sub

@@ -709,7 +709,7 @@ Partial Public Class frmMain
         Me.lblQuarterMileCurrentSpeed.Size = New System.Drawing.Size(120, 20)
         Me.UltraLabel3.Location = New System.Drawing.Point(10, 50)
         Me.UltraLabel3.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel3.Text = "0-60 mph time:"
+        Me.UltraLabel3.Text = "0-60 time:"
         Me.lblQuarterMile60Time.Location = New System.Drawing.Point(140, 50)
         Me.lblQuarterMile60Time.Name = "lblQuarterMile60Time"
         Me.lblQuarterMile60Time.Size = New System.Drawing.Size(120, 20)

@@ -46,6 +46,11 @@ Friend Class ProgramWindow
     End Property
 
     Private Sub RunProgram()
+        ' Mono's Windows Forms hands every BackgroundWorker's completion to one control, made on the
+        ' first thread that showed a window: each window's thread gets its own, as a new process does.
+        Dim invoker As New Control
+        invoker.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, invoker)
         Dim window As New frmMain
         AddHandler window.Shown, Sub() Interlocked.Decrement(mPending)
         AddHandler window.FormClosed, AddressOf CloseReaders
@@ -124,6 +129,9 @@ Friend Class ProgramWindow
 
     Private Shared Function Texts(ByVal control As Control) As IEnumerable(Of String)
         Dim own As IEnumerable(Of String) = If(String.IsNullOrEmpty(control.Text), New String() {}, {control.Text})
+        ' Mono's message box (MsgBox) draws its message itself.
+        Dim message As Reflection.FieldInfo = control.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If message IsNot Nothing Then own = own.Concat({CStr(message.GetValue(control))})
         Return own.Concat(control.Controls.Cast(Of Control).SelectMany(Function(c) Texts(c)))
     End Function
 
