@@ -332,37 +332,38 @@ Friend Class MonitorStatusPid
 
             ' Extract relevant bits (reverse order)
 
-            ' _Monitoring PIDs suppored (vehicle dependent)
-            Me.Fuel_System_Monitoring = (Mid(myBits, 8, 1) = "1")
-            ' Positions 8, 7 and 6 are B0, B1 and B2.
-            Me.AC_Refigerant_Monitoring = (Mid(myBits, 7, 1) = "1")
-            Me.Oxygen_Sensor_Monitoring_Heater = (Mid(myBits, 6, 1) = "1")
-            ' Positions 4, 3 and 2 are B4, B5 and B6. Positions 5 (B3) and 1 (B7) are not read.
-            Me.Oxygen_Sensor_Monitoring = (Mid(myBits, 4, 1) = "1")
-            Me.Egr_Monitoring = (Mid(myBits, 3, 1) = "1")
-            Me.Misfire_Monitoring = (Mid(myBits, 2, 1) = "1")
+            ' _Monitoring PIDs suppored (vehicle dependent): B0-B2 for the continuous monitors,
+            ' C0-C7 for the others, each as in SAE J1979.
+            Me.Fuel_System_Monitoring = (Mid(myBits, 7, 1) = "1")
+            ' Positions 12, 10 and 11 are C4, C6 and C5.
+            Me.AC_Refigerant_Monitoring = (Mid(myBits, 12, 1) = "1")
+            Me.Oxygen_Sensor_Monitoring_Heater = (Mid(myBits, 10, 1) = "1")
+            ' Positions 9 and 8 are C7 and B0. Positions 5 (B3) and 1 (B7) are not read.
+            Me.Oxygen_Sensor_Monitoring = (Mid(myBits, 11, 1) = "1")
+            Me.Egr_Monitoring = (Mid(myBits, 9, 1) = "1")
+            Me.Misfire_Monitoring = (Mid(myBits, 8, 1) = "1")
 
-            ' Positions 16 down to 9 are C0 up to C7, each setting one Not_Complete flag.
-            Me.Catalyst_Monitoring_Not_Complete = (Mid(myBits, 16, 1) = "1")
-            Me.Heated_Catalyst_Monitoring_Not_Complete = (Mid(myBits, 15, 1) = "1")
-            Me.EVAP_System_Monitoring_Not_Complete = (Mid(myBits, 14, 1) = "1")
-            Me.Secondary_Air_Monitoring_Not_Complete = (Mid(myBits, 13, 1) = "1")
-            Me.AC_Refigerant_Monitoring_Not_Complete = (Mid(myBits, 12, 1) = "1")
-            Me.Oxygen_Sensor_Monitoring_Not_Complete = (Mid(myBits, 11, 1) = "1")
-            Me.Oxygen_Sensor_Monitoring_Heater_Not_Complete = (Mid(myBits, 10, 1) = "1")
-            Me.Egr_Monitoring_Not_Complete = (Mid(myBits, 9, 1) = "1")
+            ' Positions 24 down to 17 are D0 up to D7, each setting one Not_Complete flag.
+            Me.Catalyst_Monitoring_Not_Complete = (Mid(myBits, 24, 1) = "1")
+            Me.Heated_Catalyst_Monitoring_Not_Complete = (Mid(myBits, 23, 1) = "1")
+            Me.EVAP_System_Monitoring_Not_Complete = (Mid(myBits, 22, 1) = "1")
+            Me.Secondary_Air_Monitoring_Not_Complete = (Mid(myBits, 21, 1) = "1")
+            Me.AC_Refigerant_Monitoring_Not_Complete = (Mid(myBits, 20, 1) = "1")
+            Me.Oxygen_Sensor_Monitoring_Not_Complete = (Mid(myBits, 19, 1) = "1")
+            Me.Oxygen_Sensor_Monitoring_Heater_Not_Complete = (Mid(myBits, 18, 1) = "1")
+            Me.Egr_Monitoring_Not_Complete = (Mid(myBits, 17, 1) = "1")
 
             ' _Monitoring PIDs suppored (vehicle dependent)
-            Me.EVAP_System_Monitoring = (Mid(myBits, 24, 1) = "1")
-            ' Positions 24 down to 20 are D0 to D4 and set availability flags. Positions 19 to 17
-            ' are D5 to D7 and set Not_Complete flags.
-            Me.Secondary_Air_Monitoring = (Mid(myBits, 23, 1) = "1")
-            Me.Heated_Catalyst_Monitoring = (Mid(myBits, 22, 1) = "1")
-            Me.Catalyst_Monitoring = (Mid(myBits, 21, 1) = "1")
-            Me.Components_Monitoring = (Mid(myBits, 20, 1) = "1")
-            Me.Misfire_Monitoring_Not_Complete = (Mid(myBits, 19, 1) = "1")
-            Me.Fuel_System_Monitoring_Not_Complete = (Mid(myBits, 18, 1) = "1")
-            Me.Components_Monitoring_Not_Complete = (Mid(myBits, 17, 1) = "1")
+            Me.EVAP_System_Monitoring = (Mid(myBits, 14, 1) = "1")
+            ' Positions 14, 13, 15 and 16 are C2, C3, C1 and C0, position 6 is B2: availability
+            ' flags. Positions 4 to 2 are B4 to B6 and set Not_Complete flags.
+            Me.Secondary_Air_Monitoring = (Mid(myBits, 13, 1) = "1")
+            Me.Heated_Catalyst_Monitoring = (Mid(myBits, 15, 1) = "1")
+            Me.Catalyst_Monitoring = (Mid(myBits, 16, 1) = "1")
+            Me.Components_Monitoring = (Mid(myBits, 6, 1) = "1")
+            Me.Misfire_Monitoring_Not_Complete = (Mid(myBits, 4, 1) = "1")
+            Me.Fuel_System_Monitoring_Not_Complete = (Mid(myBits, 3, 1) = "1")
+            Me.Components_Monitoring_Not_Complete = (Mid(myBits, 2, 1) = "1")
 
             ' Convert to string and store value
             MyBase.Value = ToString()

@@ -25,10 +25,10 @@ Partial Public Class frmMain
 #Region "Properties"
     Private Property AllSupportedChecked() As Boolean
         Get
-            Return IsDataLogging
+            Return ShowAllPids
         End Get
         Set(ByVal value As Boolean)
-            If IsDataLogging <> value Then IsDataLogging = value
+            If ShowAllPids <> value Then ShowAllPids = value
 
             ' Both controls are written every time, even when the value is unchanged, keeping
             ' checkbox and menu in step.
@@ -279,6 +279,9 @@ Partial Public Class frmMain
                 AddHandler luReader.DataSent, AddressOf ShowTerminalText
                 AddHandler luReader.DataReceived, AddressOf ShowTerminalText
                 AddHandler luReader.ErrorOccurred, AddressOf ShowTerminalError
+                ' The monitor status read from PID $01 / $41 shows the MIL and fills the Testing tab.
+                AddHandler luReader.MilStatusChanged, AddressOf SetMilStatus
+                AddHandler luReader.MonitorStatusUpdated, AddressOf RefreshTestGrids
             Next
 
             InitializeScanWorker()
@@ -315,6 +318,13 @@ Partial Public Class frmMain
             ScanWorker.WorkerReportsProgress = False
             AddHandler ScanWorker.DoWork, AddressOf m_backgroundWorkerDisplayPort_DoWork
             AddHandler ScanWorker.RunWorkerCompleted, AddressOf m_backgroundWorkerDisplayPort_RunWorkerCompleted
+            PidSampleCounts = New Dictionary(Of Short, Integer)
+            PidReadings = New Dictionary(Of Short, List(Of ChartGaugeEnabledBase))
+
+            ' The O2 sensor tests, the quarter mile and the dyno take turns on this worker; each adds
+            ' its handlers when it starts and removes them when it has finished.
+            LoggingWorker = New BackgroundWorker
+            LoggingWorker.WorkerSupportsCancellation = True
         Catch ex As Exception
             LogException(ex, "19.4", True)
         End Try
@@ -377,6 +387,8 @@ Partial Public Class frmMain
                     AllSupportedChecked = DirectCast(e.Tool, StateButtonTool).Checked
                 Case "mnuTabMainShowNotSupported"
                     ShowNotSupportedPIDs = DirectCast(e.Tool, StateButtonTool).Checked
+                Case "mnuScanStart", "mnuScanPause", "mnuScanStop", "mnuDataLogStart", "mnuDataLogPause", "mnuDataLogStop"
+                    ChangeScanState(e.Tool.Key)
                 Case "mnuDataLogSave"
                     ExportDataLogToFile()
                 Case "mnuDataLogClear"
@@ -679,6 +691,9 @@ Partial Public Class frmMain
             If opened Then
                 LoadSupportedPids()
                 LoadO2SensorList()
+                SyncLock AppUtilities.ActiveReader
+                    lblTestingOBDType.Text = AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.PIDs(&H1C), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
+                End SyncLock
                 If AutoCheckDTCs Then
                     ReadTroubleCodes()
                     ReadPendingTroubleCodes()

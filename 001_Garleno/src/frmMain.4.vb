@@ -186,10 +186,12 @@ Partial Public Class frmMain
                 Dim ret As List(Of PidCode)
                 ' The reader is shared with the background O2 worker, so every request goes
                 ' through a lock on it. The cache is cleared so codes are read fresh from the
-                ' ECU.
+                ' ECU. The monitor status since the codes were cleared gives the MIL and the code
+                ' count.
                 SyncLock AppUtilities.ActiveReader
                     With AppUtilities.ActiveReader
                         .ClearCache()
+                        .UpdateSTID01PID01(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared)
                         ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.Show_Trouble_Codes)
                     End With
                 End SyncLock
@@ -554,6 +556,9 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OnO2WorkCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Try
+            ' The worker is shared with the quarter mile and the dyno, so this run's handlers go.
+            RemoveHandler LoggingWorker.DoWork, AddressOf OnO2WorkDoWork
+            RemoveHandler LoggingWorker.RunWorkerCompleted, AddressOf OnO2WorkCompleted
             ProgramStatus = AppUtilities.AppState.Ready
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.41", True)
@@ -646,8 +651,66 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' True when the tests can be read now: the worker they run on is not busy with a quarter-mile
+    ''' or dyno run.
+    ''' </summary>
+    Private Function g_ReadAllO2Sensors() As Boolean
+        Return Not LoggingWorker.IsBusy
+    End Function
+
+    ''' <summary>
+    ''' Shows the status bar busy while a run goes on; the next program status shown puts its plain
+    ''' text back.
+    ''' </summary>
+    Private Sub SET_STATUS(ByVal _Busy As Boolean)
+        With sbMain.Panels("ProgramStatus")
+            If _Busy Then
+                .Style = UltraWinStatusBar.PanelStyle.Marquee
+                .MarqueeInfo.Start()
+            Else
+                .Style = UltraWinStatusBar.PanelStyle.Text
+            End If
+        End With
+    End Sub
+
     Private Sub OnDiagnosticsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFrameReadButton.Click
         ReadFreezeFrame()
+    End Sub
+
+    ''' <summary>
+    ''' Reads the freeze frame of the number chosen: the code that stored it, then each supported
+    ''' PID the frame holds into the grid. A frame the ECU does not hold shows NO DATA and no rows.
+    ''' </summary>
+    Private Sub ReadFreezeFrame()
+        If AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
+            Cursor.Current = Cursors.WaitCursor
+            Try
+                Dim frame As Byte = CByte(neFreezeFrameNo.Value)
+                Dim table As DataTable = grdFreezeFrame.DataSource
+                table.Rows.Clear()
+                SyncLock AppUtilities.ActiveReader
+                    With AppUtilities.ActiveReader
+                        FreezeFrameDtcLabel.Text = .ReadPid(.PIDs(2), ObdDevice.ScanCommand.Request_Freeze_Frame_Data, frame)
+                        For Each request As ObdRequest In .PIDs.Values
+                            ' PID $01 is no part of a freeze frame and $02 was read above.
+                            If request.IsEnabled AndAlso request.PID > 2 AndAlso _
+                               .ReadPid(request, ObdDevice.ScanCommand.Request_Freeze_Frame_Data, frame) <> "NO DATA" Then
+                                table.Rows.Add(request.PID, request.PIDName, PidValueText(request))
+                            End If
+                        Next
+                    End With
+                End SyncLock
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "19.44", True)
+            Finally
+                Cursor.Current = Cursors.Default
+            End Try
+        End If
+    End Sub
+
+    Private Sub OnFreezeFramePrintClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFramePrintButton.Click
+        grdFreezeFrame.PrintPreview(grdFreezeFrame.DisplayLayout, New Printing.PrintDocument)
     End Sub
 
 #End Region

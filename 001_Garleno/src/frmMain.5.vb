@@ -821,7 +821,7 @@ Partial Public Class frmMain
     '''
     Private Sub OnDataLogDirectFileChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles chkDataLogDirectFile.CheckedChanged
 
-        DataLogging = chkDataLogDirectFile.Checked
+        IsDataLogging = chkDataLogDirectFile.Checked
 
     End Sub
 
@@ -873,6 +873,41 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
+    '''   Opens the file a log written straight to a file goes to. With no file chosen the rows go
+    '''   to the grid.
+    ''' </summary>
+    '''
+    Private Sub ConnectToDataLog()
+
+        Try
+
+            Dim lFileName As String = PromptDataLogFileName()
+            If lFileName.Length > 0 Then
+                LogWriter = New StreamWriter(lFileName)
+            Else
+                chkDataLogDirectFile.Checked = False
+            End If
+        Catch ex As Exception
+
+            AppUtilities.LogException(ex, "19.48", True)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    '''   Closes the file of a log written straight to a file.
+    ''' </summary>
+    '''
+    Private Sub CloseDataLog()
+
+        If LogWriter IsNot Nothing Then
+            LogWriter.Close()
+            LogWriter = Nothing
+        End If
+
+    End Sub
+
+    ''' <summary>
     '''   Prints the data log
     ''' </summary>
     ''' 
@@ -900,7 +935,7 @@ Partial Public Class frmMain
     '''   Configures the print preview of the data log.
     ''' </summary>
     '''
-    Private Sub DataLogPrintPreviewSetup(ByVal _Sender As Object, ByVal _Event As CancelablePrintPreviewEventArgs) Handles grdDataLog.InitializePrintPreview
+    Private Sub DataLogPrintPreviewSetup(ByVal _Sender As Object, ByVal _Event As CancelablePrintPreviewEventArgs) Handles grdDataLog.InitializePrintPreview, grdFreezeFrame.InitializePrintPreview
 
         Try
 
@@ -912,9 +947,10 @@ Partial Public Class frmMain
             _Event.PrintPreviewSettings.DialogWidth = SystemInformation.WorkingArea.Width
             _Event.PrintPreviewSettings.DialogHeight = SystemInformation.WorkingArea.Height
 
-            'Configure the print preview settings for the Data-log
+            'Configure the print preview settings for the Data-log (or the freeze frame)
+            Dim lTitle As String = If(_Sender Is grdFreezeFrame, "Garleno Freeze Frame " & FreezeFrameDtcLabel.Text, "Garleno Data Log")
             _Event.DefaultLogicalPageLayoutInfo.FitWidthToPages = 1
-            _Event.DefaultLogicalPageLayoutInfo.PageHeader = "Garleno Data Log"
+            _Event.DefaultLogicalPageLayoutInfo.PageHeader = lTitle
             _Event.DefaultLogicalPageLayoutInfo.PageHeaderHeight = 40
             _Event.DefaultLogicalPageLayoutInfo.PageHeaderAppearance.FontData.SizeInPoints = 14
             _Event.DefaultLogicalPageLayoutInfo.PageHeaderAppearance.TextHAlign = Infragistics.Win.HAlign.Center
@@ -925,7 +961,7 @@ Partial Public Class frmMain
             _Event.DefaultLogicalPageLayoutInfo.PageFooterAppearance.FontData.Italic = Infragistics.Win.DefaultableBoolean.True
             _Event.DefaultLogicalPageLayoutInfo.PageFooterBorderStyle = Infragistics.Win.UIElementBorderStyle.Solid
             _Event.DefaultLogicalPageLayoutInfo.ClippingOverride = Infragistics.Win.UltraWinGrid.ClippingOverride.Yes
-            _Event.PrintDocument.DocumentName = "Garleno Data Log"
+            _Event.PrintDocument.DocumentName = lTitle
         Catch ex As Exception
 
             AppUtilities.LogException(ex, "19.78", True)
@@ -986,30 +1022,177 @@ Partial Public Class frmMain
 
 #End Region
 
-#Region " Pending "
+#Region " PID Scan "
 
-    ' The PID scan, data log, freeze frame and O2 sensor tests (issue 8), the quarter mile and
-    ' dyno (issue 9) and the gauges and charts tabs (issue 10) fill these in.
-
+    ''' <summary>
+    ''' The PID scan, run by ScanWorker while the program is in a scanning state: pass after pass it
+    ''' reads the PIDs ticked on the Main tab and those of the gauges and charts, and shows each
+    ''' reading on the window's thread. A paused scan waits; any other state (ready, a quarter-mile,
+    ''' dyno or O2 run, a connection closing, exit) ends it.
+    ''' </summary>
     Private Sub m_backgroundWorkerDisplayPort_DoWork(ByVal _Sender As Object, ByVal _Event As DoWorkEventArgs)
+
+        Dim lWorker As BackgroundWorker = CType(_Sender, BackgroundWorker)
+        Try
+            Do While Not lWorker.CancellationPending
+                Select Case ProgramStatus
+                    Case AppUtilities.AppState.ScanningPIDs, AppUtilities.AppState.ScanningPIDsDataLog
+                        For Each lPid As Short In CType(Me.Invoke(New Func(Of List(Of Short))(AddressOf ScanPids)), List(Of Short))
+                            Dim lRequest As ObdRequest = AppUtilities.ActiveReader.PIDs(lPid)
+                            Dim lAnswered As Boolean
+
+                            ' Only the read holds the reader: the window's thread takes it too.
+                            SyncLock AppUtilities.ActiveReader
+                                lAnswered = AppUtilities.ActiveReader.ReadPid(lRequest, ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0) <> "NO DATA"
+                            End SyncLock
+
+                            If lAnswered Then
+                                PidSampleCounts(lPid) = If(PidSampleCounts.ContainsKey(lPid), PidSampleCounts(lPid), 0) + 1
+                                Me.Invoke(New ShortPidHandler(AddressOf ShowPidValue), lPid)
+                                If lPid = ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared Then
+                                    SetMilStatus(CType(lRequest, MonitorStatusPid).IsEnabled, CType(lRequest, MonitorStatusPid).NumberOfFaults)
+                                    RefreshTestGrids(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared)
+                                End If
+                            End If
+                        Next
+                    Case AppUtilities.AppState.ScanningPIDsPause, AppUtilities.AppState.ScanningPIDsDataLogPause
+                        Thread.Sleep(100)
+                    Case Else
+                        Exit Do
+                End Select
+            Loop
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.45", True)
+        End Try
+
     End Sub
 
+    ''' <summary>
+    ''' A log written straight to a file is closed once the scan has ended.
+    ''' </summary>
     Private Sub m_backgroundWorkerDisplayPort_RunWorkerCompleted(ByVal _Sender As Object, ByVal _Event As RunWorkerCompletedEventArgs)
+
+        CloseDataLog()
+
     End Sub
 
-    Private Sub ReadFreezeFrame()
-    End Sub
+    ''' <summary>
+    ''' The PIDs of the next pass: those ticked on the Main tab (a tick being edited counts), then
+    ''' those of the gauges and charts.
+    ''' </summary>
+    Private Function ScanPids() As List(Of Short)
 
-    Private Function g_ReadAllO2Sensors() As Boolean
+        Dim lPids As New List(Of Short)
+        MainPidGrid.UpdateData()
+        For Each lRow As DataRow In DirectCast(MainPidGrid.DataSource, DataTable).Rows
+            If CBool(lRow("Selected")) Then lPids.Add(CShort(lRow("PID")))
+        Next
+        For Each lPid As Short In PidReadings.Keys
+            If Not lPids.Contains(lPid) Then lPids.Add(lPid)
+        Next
+        Return lPids
+
     End Function
 
-    Private Sub SET_STATUS(ByVal _Busy As Boolean)
+    ''' <summary>
+    ''' Shows a PID's new reading: in its row on the Main tab, on the gauges and charts that show it
+    ''' and, while data logging, as a row of the log.
+    ''' </summary>
+    Private Sub ShowPidValue(ByVal _PID As Short)
+
+        Try
+            Dim lRequest As ObdRequest = AppUtilities.ActiveReader.PIDs(_PID)
+            Dim lText As String = PidValueText(lRequest)
+
+            For Each lRow As DataRow In DirectCast(MainPidGrid.DataSource, DataTable).Rows
+                If CShort(lRow("PID")) = _PID Then
+                    lRow("Value") = lText
+                    If ShowUnits AndAlso TypeOf lRequest Is ScaledPid Then lRow("Value") = (lText & " " & UnitConverter.UnitLabel(PrimaryMeasurementType, CType(lRequest, ScaledPid).ConversionType)).TrimEnd
+                End If
+            Next
+
+            ' The gauges and charts convert the metric reading to their own units.
+            If PidReadings.ContainsKey(_PID) Then
+                For Each lView As ChartGaugeEnabledBase In PidReadings(_PID)
+                    lView.Value(_PID) = CDbl(lRequest.Value)
+                Next
+            End If
+
+            If ProgramStatus = AppUtilities.AppState.ScanningPIDsDataLog Then AppendDataLogRow(lRequest.PIDName, lText)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.46", True)
+        End Try
+
     End Sub
 
-    Private Sub ConnectToDataLog()
+    ''' <summary>
+    ''' A reading as text: a scaled value in the chosen units with its format, any other as read.
+    ''' </summary>
+    Private Function PidValueText(ByVal _Request As ObdRequest) As String
+
+        If TypeOf _Request Is ScaledPid Then
+            With CType(_Request, ScaledPid)
+                Return String.Format(.FormatString(PrimaryMeasurementType), UnitConverter.ConvertValue(PrimaryMeasurementType, CSng(.Value), .ConversionType))
+            End With
+        End If
+        Return Convert.ToString(_Request.Value)
+
+    End Function
+
+    ''' <summary>
+    ''' The scan and data-log tools move the program between its scanning states, which the scan
+    ''' worker follows: start (a paused scan or log goes on), pause (a log pauses with its scan) and
+    ''' stop (stopping the log leaves the scan running). A quarter-mile, dyno or O2 run keeps its
+    ''' state.
+    ''' </summary>
+    Private Sub ChangeScanState(ByVal _ToolKey As String)
+
+        Try
+            Dim lLogging As Boolean = (ProgramStatus = AppUtilities.AppState.ScanningPIDsDataLog OrElse ProgramStatus = AppUtilities.AppState.ScanningPIDsDataLogPause)
+
+            Select Case ProgramStatus
+                Case AppUtilities.AppState.Ready, AppUtilities.AppState.ScanningPIDs, AppUtilities.AppState.ScanningPIDsPause, _
+                     AppUtilities.AppState.ScanningPIDsDataLog, AppUtilities.AppState.ScanningPIDsDataLogPause
+                Case Else
+                    Exit Sub
+            End Select
+
+            Select Case _ToolKey
+                Case "mnuScanStart"
+                    ProgramStatus = If(lLogging, AppUtilities.AppState.ScanningPIDsDataLog, AppUtilities.AppState.ScanningPIDs)
+                Case "mnuDataLogStart"
+                    If Not lLogging Then
+                        ' A new log: its time stamps count from now, and one written straight to
+                        ' a file asks for the file first.
+                        ElapsedTicks = Now.ToFileTime
+                        If IsDataLogging Then ConnectToDataLog()
+                    End If
+                    ProgramStatus = AppUtilities.AppState.ScanningPIDsDataLog
+                Case "mnuScanPause"
+                    If ProgramStatus <> AppUtilities.AppState.Ready Then ProgramStatus = If(lLogging, AppUtilities.AppState.ScanningPIDsDataLogPause, AppUtilities.AppState.ScanningPIDsPause)
+                Case "mnuDataLogPause"
+                    If lLogging Then ProgramStatus = AppUtilities.AppState.ScanningPIDsDataLogPause
+                Case "mnuScanStop"
+                    ProgramStatus = AppUtilities.AppState.Ready
+                Case "mnuDataLogStop"
+                    If lLogging Then
+                        ProgramStatus = AppUtilities.AppState.ScanningPIDs
+                        CloseDataLog()
+                    End If
+            End Select
+
+            If ProgramStatus <> AppUtilities.AppState.Ready AndAlso Not ScanWorker.IsBusy Then ScanWorker.RunWorkerAsync()
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.47", True)
+        End Try
+
     End Sub
 
-    Private Property DataLogging As Boolean
+#End Region
+
+#Region " Pending "
+
+    ' The quarter mile and dyno (issue 9) and the gauges and charts tabs (issue 10) fill these in.
 
     Private Sub EnableRealTimeDataAcquisition(ByVal _Enable As Boolean)
     End Sub

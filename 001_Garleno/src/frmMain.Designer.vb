@@ -3,6 +3,8 @@ Imports Infragistics.Win.UltraWinTabControl
 
 Partial Public Class frmMain
 
+    Friend WithEvents FreezeFramePrintButton As Infragistics.Win.Misc.UltraButton
+
     ''' <summary>
     ''' Creates the main window's controls: the menu bar and toolbar, the status bar and the tabs
     ''' with their grids, gauges and charts. The grids are bound to their tables here.
@@ -54,6 +56,7 @@ Partial Public Class frmMain
         Me.lblFreezeFrameNumber = New Infragistics.Win.Misc.UltraLabel()
         Me.neFreezeFrameNo = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.FreezeFrameReadButton = New Infragistics.Win.Misc.UltraButton()
+        Me.FreezeFramePrintButton = New Infragistics.Win.Misc.UltraButton()
         Me.lblFreezeFrameDTCFault = New Infragistics.Win.Misc.UltraLabel()
         Me.FreezeFrameDtcLabel = New Infragistics.Win.Misc.UltraLabel()
         Me.FreezeFrameDtcDescriptionLabel = New Infragistics.Win.Misc.UltraLabel()
@@ -521,6 +524,7 @@ Partial Public Class frmMain
         Me.pnlFreezeFrameTop.Controls.Add(Me.lblFreezeFrameNumber)
         Me.pnlFreezeFrameTop.Controls.Add(Me.neFreezeFrameNo)
         Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFrameReadButton)
+        Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFramePrintButton)
         Me.pnlFreezeFrameTop.Controls.Add(Me.lblFreezeFrameDTCFault)
         Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFrameDtcLabel)
         Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFrameDtcDescriptionLabel)
@@ -540,6 +544,10 @@ Partial Public Class frmMain
         Me.FreezeFrameReadButton.Name = "FreezeFrameReadButton"
         Me.FreezeFrameReadButton.Size = New System.Drawing.Size(80, 26)
         Me.FreezeFrameReadButton.Text = "Read"
+        Me.FreezeFramePrintButton.Location = New System.Drawing.Point(260, 6)
+        Me.FreezeFramePrintButton.Name = "FreezeFramePrintButton"
+        Me.FreezeFramePrintButton.Size = New System.Drawing.Size(80, 26)
+        Me.FreezeFramePrintButton.Text = "Print..."
         Me.lblFreezeFrameDTCFault.Location = New System.Drawing.Point(8, 38)
         Me.lblFreezeFrameDTCFault.Name = "lblFreezeFrameDTCFault"
         Me.lblFreezeFrameDTCFault.Size = New System.Drawing.Size(90, 20)
