@@ -1038,6 +1038,8 @@ Partial Public Class frmMain
                 Select Case ProgramStatus
                     Case AppUtilities.AppState.ScanningPIDs, AppUtilities.AppState.ScanningPIDsDataLog
                         For Each lPid As Short In CType(Me.Invoke(New Func(Of List(Of Short))(AddressOf ScanPids)), List(Of Short))
+                            ' A pause, a stop or another run takes effect before the next read.
+                            If ProgramStatus <> AppUtilities.AppState.ScanningPIDs AndAlso ProgramStatus <> AppUtilities.AppState.ScanningPIDsDataLog Then Exit For
                             Dim lRequest As ObdRequest = AppUtilities.ActiveReader.PIDs(lPid)
                             Dim lAnswered As Boolean
 

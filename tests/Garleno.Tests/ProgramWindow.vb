@@ -47,6 +47,9 @@ Friend Class ProgramWindow
 
     Private Sub RunProgram()
         Dim window As New frmMain
+        ' Mono's WindowsFormsSynchronizationContext posts to the first window thread of the process,
+        ' so a background worker's completion would not come back to a later test's window.
+        AddHandler window.HandleCreated, Sub() SynchronizationContext.SetSynchronizationContext(New WindowContext(window))
         AddHandler window.Shown, Sub() Interlocked.Decrement(mPending)
         AddHandler window.FormClosed, AddressOf CloseReaders
         mWindow = window
@@ -177,5 +180,20 @@ Friend Class ProgramWindow
             If reader.IsOpen Then reader.Close()
         Next
     End Sub
+
+    ''' <summary>Posts to the window's thread.</summary>
+    Private Class WindowContext
+        Inherits SynchronizationContext
+
+        Private ReadOnly mWindow As Form
+
+        Friend Sub New(ByVal window As Form)
+            mWindow = window
+        End Sub
+
+        Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
+            mWindow.BeginInvoke(d, state)
+        End Sub
+    End Class
 
 End Class
