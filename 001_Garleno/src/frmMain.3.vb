@@ -240,6 +240,8 @@ Partial Public Class frmMain
         ' Setting Closing also stops later status text, because the text setter sees Closing and
         ' drops the message. SaveSession runs first because it reads the grid and the tab layouts.
         ProgramStatus = AppState.Closing
+        ' The scan ends with it; a log written straight to a file is closed now, with its last rows.
+        CloseDataLog()
 
         If AppUtilities.ReaderInstance IsNot Nothing Then AppUtilities.ReaderInstance.Dispose()
     End Sub

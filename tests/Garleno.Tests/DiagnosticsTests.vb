@@ -160,8 +160,9 @@ Public Class DiagnosticsTests
     End Sub
 
     <Fact>
-    Public Sub LogStraightToAFileGoesToTheFileChosenAndIsClosedWhenLoggingStops()
+    Public Sub LogStraightToAFileGoesToTheFileChosenAndIsClosedWhenLoggingStopsOrAtExit()
         Dim csv As String = Path.Combine(Path.GetTempPath, "garleno-direct-" & Guid.NewGuid.ToString("N") & ".csv")
+        Dim atExit As String = Path.ChangeExtension(csv, ".exit.csv")
         Using program As New ProgramWindow
             program.ClickTool("mnuFile", "mnuConnect")
             program.ClickTool("mnuView", "mnuViewDataLog")
@@ -187,9 +188,16 @@ Public Class DiagnosticsTests
             Assert.NotEmpty(lines)
             Assert.All(lines, Sub(line) Assert.Matches("^""Engine RPM"", \d+, True, ", line))
             Assert.Equal(0, LogRows(program))
-            ' Closed: the file can be deleted at once.
             File.Delete(csv)
+
+            program.Run(Sub() program.Window.chkDataLogDirectFile.Checked = True)
+            program.ClickTool("mnuDataLog", "mnuDataLogStart")
+            SaveAs(program, atExit)
+            Thread.Sleep(1000)
+            program.ClickTool("mnuFile", "mnuExit")
         End Using
+        Assert.NotEmpty(File.ReadAllLines(atExit))
+        File.Delete(atExit)
     End Sub
 
     <Theory>

@@ -47,9 +47,10 @@ Friend Class ProgramWindow
 
     Private Sub RunProgram()
         Dim window As New frmMain
-        ' Mono's WindowsFormsSynchronizationContext posts to the first window thread of the process,
-        ' so a background worker's completion would not come back to a later test's window.
-        AddHandler window.HandleCreated, Sub() SynchronizationContext.SetSynchronizationContext(New WindowContext(window))
+        ' Mono's WindowsFormsSynchronizationContext posts through one control of its own, made on the
+        ' first window thread of the process: each test's window takes its place, so a background
+        ' worker's completion comes back to the window that started the worker.
+        AddHandler window.HandleCreated, Sub() GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, window)
         AddHandler window.Shown, Sub() Interlocked.Decrement(mPending)
         AddHandler window.FormClosed, AddressOf CloseReaders
         mWindow = window
@@ -180,20 +181,5 @@ Friend Class ProgramWindow
             If reader.IsOpen Then reader.Close()
         Next
     End Sub
-
-    ''' <summary>Posts to the window's thread.</summary>
-    Private Class WindowContext
-        Inherits SynchronizationContext
-
-        Private ReadOnly mWindow As Form
-
-        Friend Sub New(ByVal window As Form)
-            mWindow = window
-        End Sub
-
-        Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
-            mWindow.BeginInvoke(d, state)
-        End Sub
-    End Class
 
 End Class
