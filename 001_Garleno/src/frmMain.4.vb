@@ -664,14 +664,10 @@ Partial Public Class frmMain
     ''' text back.
     ''' </summary>
     Private Sub SET_STATUS(ByVal _Busy As Boolean)
-        With sbMain.Panels("ProgramStatus")
-            If _Busy Then
-                .Style = UltraWinStatusBar.PanelStyle.Marquee
-                .MarqueeInfo.Start()
-            Else
-                .Style = UltraWinStatusBar.PanelStyle.Text
-            End If
-        End With
+        If _Busy Then
+            sbMain.Panels("ProgramStatus").Style = UltraWinStatusBar.PanelStyle.Marquee
+            sbMain.Panels("ProgramStatus").MarqueeInfo.Start()
+        End If
     End Sub
 
     Private Sub OnDiagnosticsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFrameReadButton.Click
