@@ -46,12 +46,11 @@ Friend Class ProgramWindow
     End Property
 
     Private Sub RunProgram()
-        ' Mono's Windows Forms hands every BackgroundWorker's completion to one control, made on the
-        ' first thread that showed a window: each window's thread gets its own, as a new process does.
-        Dim invoker As New Control
-        invoker.CreateControl()
-        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, invoker)
         Dim window As New frmMain
+        ' Mono's WindowsFormsSynchronizationContext posts through one control of its own, made on the
+        ' first window thread of the process: each test's window takes its place, so a background
+        ' worker's completion comes back to the window that started the worker.
+        AddHandler window.HandleCreated, Sub() GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, window)
         AddHandler window.Shown, Sub() Interlocked.Decrement(mPending)
         AddHandler window.FormClosed, AddressOf CloseReaders
         mWindow = window

@@ -92,18 +92,35 @@ Public Class QuarterMileDynoTests
         Return Double.Parse(text, Globalization.CultureInfo.InvariantCulture)
     End Function
 
+    ''' <summary>The engine speed (PID $0C) the Main tab shows.</summary>
+    Private Shared Function EngineSpeed(ByVal program As ProgramWindow) As String
+        Return program.Run(Function() Convert.ToString(DirectCast(program.Window.MainPidGrid.DataSource, DataTable).Select("PID = 12")(0)("Value")))
+    End Function
+
     <Fact>
-    Public Sub QuarterMileTimesTheCarFromRestToAQuarterMile()
+    Public Sub QuarterMileTimesTheCarFromRestToAQuarterMileWhileTheScanWaits()
         Using program As New ProgramWindow
             Dim w As frmMain = program.Window
+            program.ClickTool("mnuFile", "mnuConnect")
+            program.Run(Sub() DirectCast(w.MainPidGrid.DataSource, DataTable).Select("PID = 12")(0)("Selected") = True)
+            program.ClickTool("mnuScan", "mnuScanStart")
+            WaitFor(program, Function() EngineSpeed(program).Length > 0)
+            Dim idle As Integer = CInt(EngineSpeed(program))
+
             program.ClickTool("mnuView", "mnuViewQuarterMile")
             StartRun(program, w.btnQuarterMileStart)
             Assert.Equal("Quarter Mile", program.Run(Function() w.ProgramStatusText))
+            ' The scan reads no engine speed while the run has the reader; it goes on after the run.
+            Dim shownAtStart As String = EngineSpeed(program)
+            WaitFor(program, Function() w.gcQuarterMileSpeed.Values(0).Value > 100)
+            Assert.Equal(shownAtStart, EngineSpeed(program))
             WaitForRunEnd(program, w.btnQuarterMileStart)
+            Assert.Equal("Scanning", program.Run(Function() w.ProgramStatusText))
+            WaitFor(program, Function() CInt(EngineSpeed(program)) > idle + 3000)
+            program.ClickTool("mnuScan", "mnuScanStop")
 
             ' The speed PID is in km/h: 60 km/h at 1.6 s, 1/8 mile (660 ft) at 7.1 s and 167 km/h,
             ' 1/4 mile at 11.0 s and 196 km/h.
-            Assert.Equal("Ready", program.Run(Function() w.ProgramStatusText))
             Assert.InRange(Seconds(program.Run(Function() w.lblQuarterMile60Time.Text)), 1.3, 1.9)
             Assert.InRange(Seconds(program.Run(Function() w.lblQuarterMile8Time.Text)), 6.7, 7.4)
             Assert.Matches("^16[4-9]\.00 KPH$", program.Run(Function() w.lblQuarterMile8Speed.Text))
