@@ -310,6 +310,8 @@ Partial Public Class frmMain
         Try
             ScanWorker = New BackgroundWorker
             ScanWorker.WorkerSupportsCancellation = True
+            ' The gauges and charts the scan feeds, by PID; the Gauges and Charts tabs fill it.
+            PidReadings = New Dictionary(Of Short, List(Of ChartGaugeEnabledBase))
             ' With progress reporting off, ReportProgress on this worker throws
             ' InvalidOperationException. Cancellation has to be polled by the DoWork handler.
             ScanWorker.WorkerReportsProgress = False
@@ -387,6 +389,9 @@ Partial Public Class frmMain
                     AddGauge()
                 Case "mnuAddChart"
                     AddChart()
+                Case "mnuRemoveGauge", "mnuGaugeProperties", "mnuGaugePrint", "mnuGaugeSaveAsImage", _
+                     "mnuRemoveChart", "mnuChartProperties", "mnuChartPrint", "mnuChartSaveAsImage"
+                    OnSelectionToolClick(e.Tool.Key)
                 Case "mnuDynoPrint"
                     PrintDynoChart()
                 Case "mnuShowUnits"
@@ -545,6 +550,11 @@ Partial Public Class frmMain
         Catch ex As Exception
             LogException(ex, "19.6.6", False)
         End Try
+
+        ' The gauges and charts put back answer clicks as added ones do.
+        For Each item As Control In tpMainGauges.Controls.Cast(Of Control).Concat(tpMainCharts.Controls.Cast(Of Control))
+            AssignRightClickEvent(item)
+        Next
     End Sub
 
     Private Sub ApplyReaderSettings()

@@ -90,6 +90,135 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Puts a gauge or chart from the Add dialog on its tab at the next free place; Nothing (the
+    ''' dialog cancelled) adds nothing. The tab registers its PIDs for the scan.
+    ''' </summary>
+    Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
+        Try
+            If _Control IsNot Nothing Then
+                _Control.Location = NextFreeGaugePosition(_Tab, _Control)
+                _Tab.Controls.Add(_Control)
+                Me.AssignRightClickEvent(_Control)
+            End If
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.26", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Removes a gauge or chart from its tab for good; the tab lets go of its PIDs and of the
+    ''' selection.
+    ''' </summary>
+    Private Sub closeClick(ByVal _Target As Control)
+        Try
+            _Target.Parent.Controls.Remove(_Target)
+            _Target.Dispose()
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.27", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A gauge or chart on its tab answers clicks: either button selects it, and its context menu
+    ''' holds the tools that act on the selection.
+    ''' </summary>
+    Private Sub AssignRightClickEvent(ByVal _Control As Control)
+        AddHandler DirectCast(_Control, ChartGaugeEnabledBase).ucChartGaugeMouseClick, AddressOf OnChartGaugeMouseClick
+        _Control.ContextMenuStrip = New ContextMenuStrip
+        For Each key As String In SelectionToolKeys(_Control)
+            _Control.ContextMenuStrip.Items.Add(Me.ToolbarsManager.Tools.Item(key).SharedProps.Caption, Nothing, Sub() Me.OnSelectionToolClick(key))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The tools that act on the selected gauge, or chart: remove, properties, print, save as image.
+    ''' </summary>
+    Private Shared Function SelectionToolKeys(ByVal _Control As Control) As String()
+        If TypeOf _Control Is ucGauge Then Return New String() {"mnuRemoveGauge", "mnuGaugeProperties", "mnuGaugePrint", "mnuGaugeSaveAsImage"}
+        Return New String() {"mnuRemoveChart", "mnuChartProperties", "mnuChartPrint", "mnuChartSaveAsImage"}
+    End Function
+
+    ''' <summary>
+    ''' A click on a gauge or chart frames it with DeviceAdapter, whose frame drags it, and enables the
+    ''' tools of its kind; a right click then opens its context menu.
+    ''' </summary>
+    Private Sub OnChartGaugeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Try
+            Dim item As Control = DirectCast(sender, Control)
+            item.Parent.Controls.Add(DeviceAdapter)
+            DeviceAdapter.TrackedControl = item
+            For Each key As String In SelectionToolKeys(item)
+                Me.ToolbarsManager.Tools.Item(key).SharedProps.Enabled = True
+            Next
+            If e.Button = MouseButtons.Right Then item.ContextMenuStrip.Show(item, e.Location)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.28", True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The tools of the Gauges and Charts menus, and of the context menu, that act on the selection.
+    ''' </summary>
+    Private Sub OnSelectionToolClick(ByVal _Key As String)
+        Dim item As ChartGaugeEnabledBase = DirectCast(DeviceAdapter.TrackedControl, ChartGaugeEnabledBase)
+        Select Case _Key
+            Case "mnuRemoveGauge", "mnuRemoveChart"
+                Me.closeClick(item)
+            Case "mnuGaugeProperties"
+                Me.ReplaceGaugeWithEdited(DirectCast(item, ucGauge))
+            Case "mnuChartProperties"
+                Me.ReplaceChartWithEdited(DirectCast(item, ucChart))
+            Case "mnuGaugePrint", "mnuChartPrint"
+                item.Print()
+            Case "mnuGaugeSaveAsImage", "mnuChartSaveAsImage"
+                item.SaveImageAs()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' A gauge or chart put on the Gauges or Charts tab (added, edited or restored) is fed by the
+    ''' scan: its PIDs are registered in PidReadings.
+    ''' </summary>
+    Private Sub OnTabControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles tpMainGauges.ControlAdded, tpMainCharts.ControlAdded
+        If TypeOf e.Control Is ChartGaugeEnabledBase Then
+            SyncLock PidReadings
+                For Each pid As Short In DirectCast(e.Control, ChartGaugeEnabledBase).PIDsList
+                    If Not PidReadings.ContainsKey(pid) Then PidReadings.Add(pid, New List(Of ChartGaugeEnabledBase))
+                    PidReadings(pid).Add(DirectCast(e.Control, ChartGaugeEnabledBase))
+                Next
+            End SyncLock
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' One taken off the tab (removed, or replaced by its edited copy) leaves PidReadings, and the
+    ''' selection when it was selected.
+    ''' </summary>
+    Private Sub OnTabControlRemoved(ByVal sender As Object, ByVal e As ControlEventArgs) Handles tpMainGauges.ControlRemoved, tpMainCharts.ControlRemoved
+        If TypeOf e.Control Is ChartGaugeEnabledBase Then
+            SyncLock PidReadings
+                For Each pid As Short In DirectCast(e.Control, ChartGaugeEnabledBase).PIDsList
+                    PidReadings(pid).Remove(DirectCast(e.Control, ChartGaugeEnabledBase))
+                    If PidReadings(pid).Count = 0 Then PidReadings.Remove(pid)
+                Next
+            End SyncLock
+            If DeviceAdapter.TrackedControl Is e.Control Then Me.RemoveSelectedGauge(sender)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the gauges and charts on the tabs as they are now, before one of them is edited.
+    ''' </summary>
+    Private Sub SaveFavoritesState()
+        Try
+            PrimaryConnection.StoreLayout()
+            SecondaryConnection.StoreLayout()
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "19.29", True)
+        End Try
+    End Sub
+
     Private Sub AddGauge()
         Me.g_AddDesignerControlToTab(tpMainGauges, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
     End Sub

@@ -1014,18 +1014,6 @@ Partial Public Class frmMain
     Private Sub EnableRealTimeDataAcquisition(ByVal _Enable As Boolean)
     End Sub
 
-    Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraWinTabControl.UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
-    End Sub
-
-    Private Sub closeClick(ByVal _Target As Control)
-    End Sub
-
-    Private Sub AssignRightClickEvent(ByVal _Control As Control)
-    End Sub
-
-    Private Sub SaveFavoritesState()
-    End Sub
-
 #End Region
 
 #Region " Private Delegates "

@@ -172,24 +172,32 @@ Partial Public Class frmMain
         mnuAddGauge.SharedProps.Caption = "&Add Gauge..."
         Dim mnuRemoveGauge As New ButtonTool("mnuRemoveGauge")
         mnuRemoveGauge.SharedProps.Caption = "&Remove Gauge"
+        mnuRemoveGauge.SharedProps.Enabled = False
         Dim mnuGaugeProperties As New ButtonTool("mnuGaugeProperties")
         mnuGaugeProperties.SharedProps.Caption = "&Properties..."
+        mnuGaugeProperties.SharedProps.Enabled = False
         Dim mnuGaugePrint As New ButtonTool("mnuGaugePrint")
         mnuGaugePrint.SharedProps.Caption = "Pr&int Gauge..."
+        mnuGaugePrint.SharedProps.Enabled = False
         Dim mnuGaugeSaveAsImage As New ButtonTool("mnuGaugeSaveAsImage")
         mnuGaugeSaveAsImage.SharedProps.Caption = "&Save as Image..."
+        mnuGaugeSaveAsImage.SharedProps.Enabled = False
         Dim mnuCharts As New PopupMenuTool("mnuCharts")
         mnuCharts.SharedProps.Caption = "&Charts"
         Dim mnuAddChart As New ButtonTool("mnuAddChart")
         mnuAddChart.SharedProps.Caption = "&Add Chart..."
         Dim mnuRemoveChart As New ButtonTool("mnuRemoveChart")
         mnuRemoveChart.SharedProps.Caption = "&Remove Chart"
+        mnuRemoveChart.SharedProps.Enabled = False
         Dim mnuChartProperties As New ButtonTool("mnuChartProperties")
         mnuChartProperties.SharedProps.Caption = "&Properties..."
+        mnuChartProperties.SharedProps.Enabled = False
         Dim mnuChartPrint As New ButtonTool("mnuChartPrint")
         mnuChartPrint.SharedProps.Caption = "Pr&int Chart..."
+        mnuChartPrint.SharedProps.Enabled = False
         Dim mnuChartSaveAsImage As New ButtonTool("mnuChartSaveAsImage")
         mnuChartSaveAsImage.SharedProps.Caption = "&Save as Image..."
+        mnuChartSaveAsImage.SharedProps.Enabled = False
         Dim mnuDynoPrint As New ButtonTool("mnuDynoPrint")
         mnuDynoPrint.SharedProps.Caption = "Print &Dyno Chart..."
         Dim mnuView As New PopupMenuTool("mnuView")

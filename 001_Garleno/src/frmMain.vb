@@ -178,7 +178,7 @@ Partial Public Class frmMain
 
     Private ElapsedTicks As Long
 
-    Private DeviceAdapter As RectTracker
+    Private DeviceAdapter As New RectTracker
 
     ''' <summary>
     ''' These flags all start False. Each one must be set and cleared by the code that starts
