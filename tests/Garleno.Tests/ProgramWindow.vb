@@ -100,12 +100,12 @@ Friend Class ProgramWindow
         Post(Sub() button.PerformClick())
     End Sub
 
-    ''' <summary>The modal dialog of type T that is open now, waited for.</summary>
+    ''' <summary>The modal dialog of type T that is open now (the newest, on top), waited for.</summary>
     Friend Function Dialog(Of T As Form)() As T
         Dim found As T = Nothing
         Dim limit As DateTime = DateTime.Now.AddMilliseconds(WaitLimitMs)
         Do
-            found = Run(Function() Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f IsNot mWindow AndAlso f.Visible AndAlso Not mAnswered.Contains(f)))
+            found = Run(Function() Application.OpenForms.OfType(Of T).LastOrDefault(Function(f) f IsNot mWindow AndAlso f.Visible AndAlso Not mAnswered.Contains(f)))
             If found IsNot Nothing Then Return found
             Assert.True(DateTime.Now < limit, "No " & GetType(T).Name & " was opened.")
             Thread.Sleep(50)
