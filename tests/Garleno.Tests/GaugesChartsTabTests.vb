@@ -233,6 +233,31 @@ Public Class GaugesChartsTabTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub WhileScanningEachShowsItsPidsValue()
+        Global.Garleno.My.MySettings.Default.ReaderKey = "ELM"
+        Global.Garleno.My.MySettings.Default.ReaderSettings = New Specialized.StringCollection From {"PortName=" & mDevice.ElmPort}
+        Using program As New ProgramWindow
+            program.ClickTool("mnuFile", "mnuConnect")
+            ShowTab(program, "Gauge")
+            Dim gauge As ucGauge = DirectCast(Add(program, "Gauge", "Engine Speed"), ucGauge)
+            ShowTab(program, "Chart")
+            Dim chart As ucChart = DirectCast(Add(program, "Chart", "Vehicle Speed"), ucChart)
+            ' No PID is ticked on the Main tab: the scan reads those of the gauge and the chart.
+            program.ClickTool("mnuScan", "mnuScanStart")
+
+            Dim pids As SortedDictionary(Of Short, ObdRequest) = AppUtilities.ActiveReader.PIDs
+            Dim limit As DateTime = DateTime.Now.AddSeconds(30)
+            ' The engine idles at about 800 rpm; the car stands still.
+            While Not program.Run(Function() gauge.Appearance.Values(0).Value > 700 AndAlso gauge.Appearance.Values(0).Value = CDbl(pids(12).Value) AndAlso
+                                      chart.Appearance.Series(0).Points.Count > 1 AndAlso chart.Value(13) = CDbl(pids(13).Value))
+                Assert.True(DateTime.Now < limit, "The gauge and the chart did not show the readings.")
+                Thread.Sleep(50)
+            End While
+            program.ClickTool("mnuScan", "mnuScanStop")
+        End Using
+    End Sub
+
     ''' <summary>The tab of a kind ("Gauge" or "Chart"), shown as View > Gauges or View > Charts shows it.</summary>
     Private Shared Function ShowTab(ByVal program As ProgramWindow, ByVal kind As String) As Control
         program.ClickTool("mnuView", "mnuView" & kind & "s")
