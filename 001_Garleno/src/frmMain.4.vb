@@ -91,14 +91,16 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Puts a gauge or chart from the Add dialog on its tab at the next free place; Nothing (the
-    ''' dialog cancelled) adds nothing. The tab registers its PIDs for the scan.
+    ''' Puts a gauge or chart from the Add dialog on its tab at the next free place, in front of the
+    ''' others there; Nothing (the dialog cancelled) adds nothing. The tab registers its PIDs for the
+    ''' scan.
     ''' </summary>
     Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
         Try
             If _Control IsNot Nothing Then
                 _Control.Location = NextFreeGaugePosition(_Tab, _Control)
                 _Tab.Controls.Add(_Control)
+                _Control.BringToFront()
                 Me.AssignRightClickEvent(_Control)
             End If
         Catch ex As Exception

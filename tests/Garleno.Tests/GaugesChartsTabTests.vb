@@ -34,6 +34,8 @@ Public Class GaugesChartsTabTests
             Assert.Equal(New Point(20, 20), program.Run(Function() first.Location))
             Assert.Equal(New Point(40, 40), program.Run(Function() second.Location))
             Assert.Equal({first, second}, Fed(program)(pid))
+            ' The one added last is in front.
+            Assert.Equal({second, first}, Items(program, tab))
             ' Nothing is selected yet, so the tools that act on a selection are off.
             Assert.Equal({False, False, False, False}, ToolsEnabled(program, kind))
         End Using
@@ -276,11 +278,13 @@ Public Class GaugesChartsTabTests
 
     ''' <summary>Gauges (or Charts) > Add, the template picked by its name, OK: the one added.</summary>
     Private Shared Function Add(ByVal program As ProgramWindow, ByVal kind As String, ByVal template As String) As ChartGaugeEnabledBase
+        Dim tab As Control = If(kind = "Gauge", DirectCast(program.Window.tpMainGauges, Control), program.Window.tpMainCharts)
+        Dim before As ChartGaugeEnabledBase() = Items(program, tab)
         program.ClickTool("mnu" & kind & "s", "mnuAdd" & kind)
         Dim dialog As frmChartGaugeAdd = program.Dialog(Of frmChartGaugeAdd)()
         program.Run(Sub() dialog.cboChartGaugeType.Text = template)
         Finish(program, dialog.BtnOk)
-        Return Items(program, If(kind = "Gauge", DirectCast(program.Window.tpMainGauges, Control), program.Window.tpMainCharts)).Last
+        Return Items(program, tab).Except(before).Single
     End Function
 
     ''' <summary>Presses a button that closes its dialog, and waits for the work the dialog was opened for.</summary>
