@@ -1194,21 +1194,9 @@ Partial Public Class frmMain
 
 #Region " Pending "
 
-    ' The quarter mile and dyno (issue 9) and the gauges and charts tabs (issue 10) fill these in.
+    ' The quarter mile and dyno (issue 9) fill this in.
 
     Private Sub EnableRealTimeDataAcquisition(ByVal _Enable As Boolean)
-    End Sub
-
-    Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraWinTabControl.UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
-    End Sub
-
-    Private Sub closeClick(ByVal _Target As Control)
-    End Sub
-
-    Private Sub AssignRightClickEvent(ByVal _Control As Control)
-    End Sub
-
-    Private Sub SaveFavoritesState()
     End Sub
 
 #End Region
