@@ -401,6 +401,9 @@ Partial Public Class frmMain
                     AddGauge()
                 Case "mnuAddChart"
                     AddChart()
+                Case "mnuRemoveGauge", "mnuGaugeProperties", "mnuGaugePrint", "mnuGaugeSaveAsImage", _
+                     "mnuRemoveChart", "mnuChartProperties", "mnuChartPrint", "mnuChartSaveAsImage"
+                    OnSelectionToolClick(e.Tool.Key)
                 Case "mnuDynoPrint"
                     PrintDynoChart()
                 Case "mnuShowUnits"
@@ -559,6 +562,11 @@ Partial Public Class frmMain
         Catch ex As Exception
             LogException(ex, "19.6.6", False)
         End Try
+
+        ' The gauges and charts put back answer clicks as added ones do.
+        For Each item As Control In tpMainGauges.Controls.Cast(Of Control).Concat(tpMainCharts.Controls.Cast(Of Control))
+            AssignRightClickEvent(item)
+        Next
     End Sub
 
     Private Sub ApplyReaderSettings()

@@ -1278,24 +1278,6 @@ Partial Public Class frmMain
 
 #End Region
 
-#Region " Pending "
-
-    ' The gauges and charts tabs (issue 10) fill these in.
-
-    Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraWinTabControl.UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
-    End Sub
-
-    Private Sub closeClick(ByVal _Target As Control)
-    End Sub
-
-    Private Sub AssignRightClickEvent(ByVal _Control As Control)
-    End Sub
-
-    Private Sub SaveFavoritesState()
-    End Sub
-
-#End Region
-
 #Region " Private Delegates "
 
     ''' <summary>
