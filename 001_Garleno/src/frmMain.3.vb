@@ -587,6 +587,7 @@ Partial Public Class frmMain
             Try
                 My.Settings.frmMainSize = Me.Size
                 My.Settings.frmMainLocation = Me.Location
+                My.Settings.VehicleInfo = SessionInfo(SessionInfo.FileName)
 
                 ' These are Nothing if RestoreLayout could not build them; the exception is logged
                 ' and the PID list is not saved.

@@ -339,10 +339,9 @@ Public Class DiagnosticsTests
             program.ClickTool("mnuView", "mnuViewO2Sensors")
             Dim button As Infragistics.Win.Misc.UltraButton = program.Window.btnO2SensorTestRead
 
-            ' With no sensor chosen the program says so (its message box shows the program's name)
-            ' and reads nothing.
+            ' With no sensor chosen the program says so and reads nothing.
             program.Click(button)
-            Assert.Equal("Garleno | OK", program.Answer(DialogResult.OK))
+            Assert.Equal("Garleno | You must select test results for an oxygen sensor. | OK", program.Answer(DialogResult.OK))
             Assert.All(Cells(program, program.Window.grdO2Sensors), Sub(row) Assert.Equal("False", row(1)))
 
             program.Run(Sub() program.Window.cboO2Sensor.Text = "B1S1")

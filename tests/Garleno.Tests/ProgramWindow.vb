@@ -128,6 +128,9 @@ Friend Class ProgramWindow
 
     Private Shared Function Texts(ByVal control As Control) As IEnumerable(Of String)
         Dim own As IEnumerable(Of String) = If(String.IsNullOrEmpty(control.Text), New String() {}, {control.Text})
+        ' Mono's message box (MsgBox) draws its message itself.
+        Dim message As Reflection.FieldInfo = control.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If message IsNot Nothing Then own = own.Concat({CStr(message.GetValue(control))})
         Return own.Concat(control.Controls.Cast(Of Control).SelectMany(Function(c) Texts(c)))
     End Function
 
