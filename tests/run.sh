@@ -5,6 +5,8 @@ set -e
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build Garleno.sln -nologo -v q -clp:ErrorsOnly
+# Print previews need a printer: the printer stand-in's CUPS queue.
+bash stubs/Printer/start.sh
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 # The OBD device stand-in's port is a pseudo-terminal: Mono's SerialPort opens it with this wrapper.
 ptyioctl=$(bash stubs/ObdDevice/start.sh lib)
