@@ -1191,12 +1191,11 @@ Partial Public Class frmMain
         Try
             Dim lRequest As ObdRequest = AppUtilities.ActiveReader.PIDs(_PID)
             Dim lText As String = PidValueText(lRequest)
+            Dim lShown As String = lText
+            If ShowUnits AndAlso TypeOf lRequest Is ScaledPid Then lShown = (lText & " " & UnitConverter.UnitLabel(PrimaryMeasurementType, CType(lRequest, ScaledPid).ConversionType)).TrimEnd
 
             For Each lRow As DataRow In DirectCast(MainPidGrid.DataSource, DataTable).Rows
-                If CShort(lRow("PID")) = _PID Then
-                    lRow("Value") = lText
-                    If ShowUnits AndAlso TypeOf lRequest Is ScaledPid Then lRow("Value") = (lText & " " & UnitConverter.UnitLabel(PrimaryMeasurementType, CType(lRequest, ScaledPid).ConversionType)).TrimEnd
-                End If
+                If CShort(lRow("PID")) = _PID Then lRow("Value") = lShown
             Next
 
             ' The gauges and charts convert the metric reading to their own units.
