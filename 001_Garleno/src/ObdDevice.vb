@@ -334,11 +334,12 @@ Friend MustInherit Class ObdDevice
         For Each bitmap As SupportedPids In New SupportedPids() {New SupportedPids(&H0), New SupportedPids(&H20), New SupportedPids(&H40)}
             Dim reply() As Byte = ExecuteCommand(ScanCommand.RequestCurrentDiagnosticData, bitmap.PID, bitmap.ReturnByteLength)
             If reply Is Nothing Then Exit For
-            For bit As Integer = 0 To reply.Length * 8 - 1
+            Dim supported() As Boolean = BitmapFlags(reply)
+            For bit As Integer = 0 To supported.Length - 1
                 Dim pid As Short = CShort(bitmap.PID + bit + 1)
-                If (reply(bit \ 8) And (&H80 >> (bit Mod 8))) <> 0 AndAlso m_PIDs.ContainsKey(pid) Then m_PIDs(pid).IsEnabled = True
+                If supported(bit) AndAlso m_PIDs.ContainsKey(pid) Then m_PIDs(pid).IsEnabled = True
             Next
-            If (reply(reply.Length - 1) And 1) = 0 Then Exit For
+            If Not supported(supported.Length - 1) Then Exit For
         Next
         m_SupportedPidsRead = True
     End Sub
@@ -490,11 +491,18 @@ Friend MustInherit Class ObdDevice
     Friend Function ReadSTID05PID1d(ByVal _SensorId As Byte) As Boolean()
         Dim reply() As Byte = ExecuteCommand(ScanCommand.Request_Oxygen_Sensor_Test_Results, 0, _SensorId, 4)
         If reply Is Nothing Then Return Nothing
-        Dim supported(31) As Boolean
-        For bit As Integer = 0 To 31
-            supported(bit) = (reply(bit \ 8) And (&H80 >> (bit Mod 8))) <> 0
+        Return BitmapFlags(reply)
+    End Function
+
+    ''' <summary>
+    ''' The bits of a "supported" bitmap reply, most significant bit of the first byte first.
+    ''' </summary>
+    Private Shared Function BitmapFlags(ByVal _Reply() As Byte) As Boolean()
+        Dim flags(_Reply.Length * 8 - 1) As Boolean
+        For bit As Integer = 0 To flags.Length - 1
+            flags(bit) = (_Reply(bit \ 8) And (&H80 >> (bit Mod 8))) <> 0
         Next
-        Return supported
+        Return flags
     End Function
 
     ''' <summary>
