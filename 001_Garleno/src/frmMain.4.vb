@@ -269,6 +269,9 @@ Partial Public Class frmMain
                     If .ShowDialog = DialogResult.OK Then
                         .outputControl.Dock = DockStyle.None
                         .outputControl.Location = chart.Location
+                        ' The preview was docked: Mono gives back the size it had before without a
+                        ' resize, so the chart inside it is laid out at that size here.
+                        .outputControl.PerformLayout()
 
                         If chart.Appearance.Series(0).Points.Count = 0 Then
                             chart.Appearance.Series(0).Points.Clear()

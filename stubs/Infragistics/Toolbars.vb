@@ -56,6 +56,8 @@ Namespace UltraWinToolbars
                 For Each instance As ToolBase In toolbar.Tools.List
                     strip.Items.Add(CreateItem(instance, toolbar.IsMainMenuBar))
                 Next
+                toolbar.Settings.Strip = strip
+                toolbar.Settings.ShowDisplayStyle()
                 area.Controls.Add(strip)
                 ' A Top-docked control in front is laid out below those behind it.
                 strip.BringToFront()
@@ -174,6 +176,10 @@ Namespace UltraWinToolbars
     End Class
 
     Public Class ToolbarSettings
+        Private _toolDisplayStyle As ToolDisplayStyle
+        ''' <summary>The strip the manager built for the toolbar.</summary>
+        Friend Strip As ToolStrip
+
         Public Property AllowCustomize As DefaultableBoolean
         Public Property AllowDockBottom As DefaultableBoolean
         Public Property AllowDockLeft As DefaultableBoolean
@@ -183,7 +189,28 @@ Namespace UltraWinToolbars
         Public Property AllowHiding As DefaultableBoolean
         Public Property FillEntireRow As DefaultableBoolean
         Public Property GrabHandleStyle As GrabHandleStyle
+
+        ''' <summary>How the toolbar's buttons show: image, text or both (Default: both).</summary>
         Public Property ToolDisplayStyle As ToolDisplayStyle
+            Get
+                Return _toolDisplayStyle
+            End Get
+            Set(ByVal value As ToolDisplayStyle)
+                _toolDisplayStyle = value
+                ShowDisplayStyle()
+            End Set
+        End Property
+
+        ''' <summary>The strip's buttons show as ToolDisplayStyle says.</summary>
+        Friend Sub ShowDisplayStyle()
+            If Strip Is Nothing Then Return
+            Dim style As ToolStripItemDisplayStyle = ToolStripItemDisplayStyle.ImageAndText
+            If _toolDisplayStyle = ToolDisplayStyle.ImageOnlyOnToolbars Then style = ToolStripItemDisplayStyle.Image
+            If _toolDisplayStyle = ToolDisplayStyle.TextOnlyAlways Then style = ToolStripItemDisplayStyle.Text
+            For Each item As ToolStripItem In Strip.Items
+                item.DisplayStyle = style
+            Next
+        End Sub
     End Class
 
     ''' <summary>A tool; its menu items and buttons show the caption and state of its SharedProps.</summary>

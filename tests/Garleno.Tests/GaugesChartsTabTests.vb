@@ -124,6 +124,8 @@ Public Class GaugesChartsTabTests
                 Dim edited As ChartGaugeEnabledBase = Items(program, tab).Single
                 Assert.NotSame(item, edited)
                 Assert.Equal(place, program.Run(Function() edited.Location))
+                ' Its drawing fills it at once, not at the size of the dialog's preview.
+                Assert.Equal(program.Run(Function() edited.ClientRectangle), program.Run(Function() Face(edited).Bounds))
                 ' It keeps its live PID, and is the one the scan feeds.
                 Assert.Equal({pid}, edited.PIDsList)
                 Assert.Equal({edited}, Fed(program)(pid))
