@@ -289,16 +289,18 @@ Friend Class ChartGaugeEnabledBase
             Reset()
             Try
                 If File.Exists(_Template) Then
-                    Dim _XMLReader As New XmlTextReader(_Template)
-                    ' Stops the reader from fetching external DTDs or entities.
-                    _XMLReader.XmlResolver = Nothing
-                    ' Skips the declaration and whitespace, then reads attributes only from a
-                    ' root element named after the product.
-                    If _XMLReader.IsStartElement(My.Application.Info.ProductName) Then
-                        Me._Name = _XMLReader.Item("Name")
-                        Me._ItemType = _XMLReader.Item("ItemType")
-                    End If
-                    _XMLReader.Close()
+                    ' Using closes the file on every path, a file that is no XML included.
+                    Using _XMLReader As New XmlTextReader(_Template)
+                        ' Stops the reader from fetching external DTDs or entities.
+                        _XMLReader.XmlResolver = Nothing
+                        ' Skips the declaration and whitespace, then reads attributes only from a
+                        ' root element named after the product.
+                        If _XMLReader.IsStartElement(My.Application.Info.ProductName) Then
+                            Me._Name = _XMLReader.Item("Name")
+                            Me._ItemType = _XMLReader.Item("ItemType")
+                        End If
+                        _XMLReader.Close()
+                    End Using
                 End If
             Catch ex As Exception
                 AppUtilities.LogException(ex, "25.1", True)

@@ -4,9 +4,14 @@ Partial Friend Class ChartGaugePreferencesForm
         ' The constructor closes the form when the gauge has no circular gauge. This check catches
         ' that case and returns Abort without showing the dialog.
         If NewPrefs.IsDisposed Then Return Windows.Forms.DialogResult.Abort
-        ' On OK the caller's control is replaced by the edited clone.
+        ' On OK the caller's control is replaced by the edited clone, which leaves the dialog; the
+        ' dialog is then disposed with all it still holds.
         ShowPreferences = NewPrefs.ShowDialog()
-        If ShowPreferences = Windows.Forms.DialogResult.OK Then _ChartGauge = NewPrefs.outputControl
+        If ShowPreferences = Windows.Forms.DialogResult.OK Then
+            _ChartGauge = NewPrefs.outputControl
+            _ChartGauge.Parent = Nothing
+        End If
+        NewPrefs.Dispose()
     End Function
 
     ''' <summary>
@@ -480,7 +485,7 @@ Partial Friend Class ChartGaugePreferencesForm
                             Me.tcGaugeMain.Tabs("Title").Enabled = False
                             Me.tcGaugeMain.Tabs("Title").Visible = False
                         End If
-                        Me.gbGaugeStartAngle.Visible = False
+                        Me.gbGaugeStartAngle.Visible = True
                     Else
 
                         Me.gbGaugeStartAngle.Visible = False

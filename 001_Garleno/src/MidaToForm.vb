@@ -198,8 +198,8 @@ Friend Class MidaToForm
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             ' Every change of download type calls the service again.
             udtPackages = c_WebService.ListPackages(CType(CInt(cboDownload.Value), eSessionDownloadType))
-            ' Rows are replaced only when the service returns at least one package. A null or
-            ' empty result leaves the previous list in the grid.
+            ' Rows are replaced when the service returns at least one package. A null or empty
+            ' result empties the grid, so no package of the previous type stays listed.
             If Not udtPackages Is Nothing AndAlso udtPackages.Length > 0 Then
                 Dim dt As DataTable = CType(grdDownloads.DataSource, DataTable)
                 dt.Clear()
@@ -209,6 +209,8 @@ Friend Class MidaToForm
                     dt.Rows.Add(udtPackage.PackageID, False, udtPackage.FileName, udtPackage.FileSize, udtPackage.FileDate, udtPackage.Description)
                 Next
                 dt = Nothing
+            Else
+                CType(grdDownloads.DataSource, DataTable).Clear()
             End If
         Catch ex As Exception
             AppUtilities.LogException(ex, "31.3", True)
@@ -258,6 +260,7 @@ Friend Class MidaToForm
         Dim frm As New MidaToForm
 
         frm.ShowDialog(par)
+        frm.Dispose()
         frm = Nothing
     End Sub
 

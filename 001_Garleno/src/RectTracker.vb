@@ -148,8 +148,10 @@ Friend Class RectTracker
         ' logged.
         Try
             'Create handles Graphics.FillRectangles
-            trkGraphics.FillRectangles(New SolidBrush(trkHandleColor), trkHandleRectangles)
-            trkGraphics.DrawRectangles(New Pen(trkHandleBorderColor), trkHandleRectangles)
+            Using lBrush As New SolidBrush(trkHandleColor), lPen As New Pen(trkHandleBorderColor)
+                trkGraphics.FillRectangles(lBrush, trkHandleRectangles)
+                trkGraphics.DrawRectangles(lPen, trkHandleRectangles)
+            End Using
 
         Catch ex As Exception
             AppUtilities.LogException(ex, cModuleCode & ".2", False)
@@ -255,6 +257,7 @@ Friend Class RectTracker
             Me.Region = New Region(BuildPathFromRects())
             ' DrawHandles draws through this object, so handles cannot be drawn before the first
             ' attach.
+            If trkGraphics IsNot Nothing Then trkGraphics.Dispose()
             trkGraphics = Me.CreateGraphics
         Catch ex As Exception
             AppUtilities.LogException(ex, cModuleCode & ".4", False)
@@ -306,6 +309,7 @@ Friend Class RectTracker
                 Me.trkControl.Width = 8
                 Exit Sub
             End If
+            Dim lOrigin As Point = Me.Location
             Select Case trkSelectedArea
                 Case HandlePosition.Top
                     ' For top and left edges the size changes by the negative drag, and the
@@ -354,8 +358,10 @@ Friend Class RectTracker
                                                    trkControl.Location.Y + e.Y - trkClickPoint.Y)
                 Case Else
             End Select
-            ' The frame follows the control, so the next move is measured from the same click point.
+            ' The frame follows the control, and the click point is kept where the mouse now is on
+            ' the moved frame, so the next move adds only its own travel.
             AttachTrackerToControl()
+            trkClickPoint = New Point(e.X - Me.Left + lOrigin.X, e.Y - Me.Top + lOrigin.Y)
         Catch ex As Exception
             AppUtilities.LogException(ex, cModuleCode & ".6", False)
         End Try

@@ -46,8 +46,8 @@ Friend Class ScaledPid
         Me.FormatString(UnitConverter.UnitSystem.Standard) = _FormatStringEnglish
 
         ' Range / scale of possible values (used for dial/gauge display)
-        Me.MaxValue = _RangeMinSuggested
-        Me.MinValue = _RangeMaxSuggested
+        Me.MaxValue = _RangeMaxSuggested
+        Me.MinValue = _RangeMinSuggested
 
         ' Append UOM to Display Value
         Me.IsEnabled = _ConcatUnitOfMeasure

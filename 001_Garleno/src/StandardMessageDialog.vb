@@ -6,12 +6,14 @@ Friend Class StandardMessageDialog
     Friend Shared Sub ShowMessage(ByVal _Message As String, ByVal _Location As String, Optional ByVal _Form As Form = Nothing)
         Dim msgbox As New StandardMessageDialog(_Message, _Location)
         msgbox.ShowDialog(_Form)
+        msgbox.Dispose()
         msgbox = Nothing
     End Sub
 
     Friend Shared Sub ShowException(ByVal _Ex As Exception, ByVal _Location As String, Optional ByVal _Form As Form = Nothing)
         Dim msgbox As New StandardMessageDialog(_Ex, _Location)
         msgbox.ShowDialog(_Form)
+        msgbox.Dispose()
         msgbox = Nothing
     End Sub
 

@@ -58,6 +58,8 @@ Module UnitConverter
                               ByVal unitType As MeasureKind) As String
         'Convert MeasureKind to a display string
         Dim ReturnValue As String = ""
+        ' ConvertValue leaves every system but Standard metric, so its label is the metric one.
+        If measurementType <> UnitSystem.Standard Then measurementType = UnitSystem.Metric
         ' None and any unlisted kind give an empty label; percentage, voltage, degree, seconds,
         ' lambda and milliamps read the same in both systems.
         Select Case unitType

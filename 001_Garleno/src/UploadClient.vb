@@ -93,6 +93,11 @@ Friend Class UploadClient
                 pstr_VIN, _
                 pstr_VehMake, _
                 pstr_VehYear)
+            ' A session the service did not open takes no chunks; BeginSessionUpload logged why.
+            If pptID_Upload = Guid.Empty Then
+                RaiseEvent StatusChanged("Upload Error")
+                Return False
+            End If
 
             pint_ChunkOffset = 0
 

@@ -163,7 +163,7 @@ Friend Class VehicleProfile
     End Function
 
     Friend Function LoadFromXml(ByVal pstr_VehDefFileName As String) As Boolean
-        Dim ppvw_VehDefReader As XmlTextReader
+        Dim ppvw_VehDefReader As XmlTextReader = Nothing
 
         Try
             ' A missing file is not an error: the method returns True and leaves every field
@@ -211,6 +211,9 @@ Friend Class VehicleProfile
             AppUtilities.LogException(ex, VERSION & ".2", True)
 
             Return False
+        Finally
+            ' The file is closed on every path, a value that is no number included.
+            If ppvw_VehDefReader IsNot Nothing Then ppvw_VehDefReader.Close()
         End Try
 
     End Function

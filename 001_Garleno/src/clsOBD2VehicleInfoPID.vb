@@ -58,9 +58,8 @@ Friend MustInherit Class VehicleInfoBase
                      _RequestName, _
                      _RequestDescr, _
                      _ReturnByteLength)
-        ' Until ProcessVehicleInfo runs, this holds the request ID used to ask for the frame
-        ' count, and 0 means a single-frame reply. After the count request it holds the reported
-        ' count instead.
+        ' This holds the request ID used to ask for the frame count, and 0 means a single-frame
+        ' reply. ProcessVehicleInfo keeps the reported count apart, so each call asks the same ID.
         Me.NumberOfReturnValues = _MessageCountRequestID
 
     End Sub
@@ -181,6 +180,8 @@ Friend MustInherit Class VehicleInfoBase
         Dim i() As Byte = Nothing
         Dim s As String = ""
         Dim dt As Date
+        ' The frame count the vehicle reports; 0 or 1 when only one frame comes.
+        Dim lMessageCount As Integer = 0
 
         ' Cleared first so frames from an earlier call never mix into this one.
         SortedBytes.Clear()
@@ -192,7 +193,7 @@ Friend MustInherit Class VehicleInfoBase
             ' throws.
             i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ScanCommand.Request_Vehicle_Information, CByte(NumberOfReturnValues), 1)
             If i IsNot Nothing AndAlso i.Length = 1 Then
-                NumberOfReturnValues = i(0)
+                lMessageCount = i(0)
             Else
                 If i Is Nothing Then
                     Throw New Exception("Request for message count returned no data.")
@@ -218,7 +219,7 @@ Friend MustInherit Class VehicleInfoBase
         dt = DateAdd(DateInterval.Second, 5, Now) ''5 seconds max
         ' With a count of 0 or 1, the first frame already satisfies this condition and no further
         ' frames are awaited.
-        Do Until StorageChecker AndAlso SortedBytes.Count >= NumberOfReturnValues
+        Do Until StorageChecker AndAlso SortedBytes.Count >= lMessageCount
             If Now > dt Then Throw New Exception("Receive Message timeout in Process Vehicle Info.")
             StoreMessage(AppUtilities.ActiveReader.WaitForBytes(ReturnByteLength))
         Loop

@@ -101,6 +101,7 @@ Friend Class frmChartGaugeAdd
                     End Select
                     DialogResult = DialogResult.OK
                 Else
+                    mGauge.Dispose()
                     mGauge = Nothing
                     DialogResult = DialogResult.Cancel
                 End If

@@ -77,7 +77,7 @@ Partial Public Class frmMain
                         If File.Exists(lstrFilename) Then
                             StyleManager.Load(lstrFilename)
                         Else
-                            LogMessage(String.Format("Style '{0}' could not be loaded.", My.Settings.Style), "19.1", False)
+                            LogMessage(String.Format("Style '{0}' could not be loaded.", value), "19.1", False)
                             ' A missing file leaves the current style, field, setting and combo
                             ' unchanged; only the message is logged.
                             Exit Property

@@ -709,14 +709,16 @@ Partial Public Class frmMain
 
                 If (ProgramStatus = AppUtilities.AppState.O2SensorTesting) AndAlso Not bw.CancellationPending Then
 
-                    ' The grid is read and written from the worker thread here.
-                    Dim row As UltraGridRow = grdO2Sensors.Rows(index - 1)
+                    ' The grid and the sensor list are read on the window's thread, outside the
+                    ' reader's lock, and written there through g_o2SensorUpdateValue.
+                    Dim row As UltraGridRow = CType(Me.Invoke(New Func(Of Integer, UltraGridRow)(Function(i) grdO2Sensors.Rows(i)), index - 1), UltraGridRow)
 
-                    If CBool(row.Cells("Supported").Value) Then
+                    If CBool(Me.Invoke(New Func(Of Object)(Function() row.Cells("Supported").Value))) Then
                         Dim o2Sensor As ObdDevice.TestResult
+                        Dim sensor As Object = Me.Invoke(New Func(Of Object)(Function() cboO2Sensor.Value))
 
                         SyncLock AppUtilities.ActiveReader
-                            o2Sensor = AppUtilities.ActiveReader.ReadSensor01hData(index, cboO2Sensor.Value)
+                            o2Sensor = AppUtilities.ActiveReader.ReadSensor01hData(index, sensor)
                         End SyncLock
 
                         ' An empty or missing unit is taken as no result, so the value is

@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
                     ' 100000 ms is 100 s, the point where the time gains a third whole-second
                     ' digit (99.999 to 100.000). ResetQuarterMileDisplays puts the mask back to 5.
-                    gcQuarterMileTime.NumericIndicators(0).Digits = 6
+                    Me.Invoke(New ActionHandler(Sub() gcQuarterMileTime.NumericIndicators(0).Digits = 6))
                 End If
 
                 'Display the elapsed time and speed
@@ -202,8 +202,9 @@ Partial Public Class frmMain
         Invoke_Update(lblQuarterMile8Speed, String.Empty)
         Invoke_Update(lblQuarterMile8Time, String.Empty)
         Invoke_Update(lblQuarterMileCurrentSpeed, String.Empty)
-        ' Back to 5 digits, which QuarterMileWork raises to 6 once a run passes 100 seconds.
-        gcQuarterMileTime.NumericIndicators(0).Digits = 5
+        ' Back to 5 digits, which QuarterMileWork raises to 6 once a run passes 100 seconds; set on
+        ' the window's thread, as the run calls this from its worker.
+        Me.Invoke(New ActionHandler(Sub() gcQuarterMileTime.NumericIndicators(0).Digits = 5))
         Invoke_Update(gcQuarterMileTime, 0, 0)
         Invoke_Update(gcQuarterMileSpeed, 0, 0)
 

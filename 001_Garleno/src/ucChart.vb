@@ -236,52 +236,54 @@ Friend Class ucChart
 
         Try
             Dim PIDs As New System.Collections.Generic.List(Of Short)
-            Dim r As New Xml.XmlTextReader(_FileName)
+            ' Using closes the file on every path, a wrong or broken file included.
+            Using r As New Xml.XmlTextReader(_FileName)
 
-            With r
-                ' No resolver is set, so external DTDs and entities in the file are not fetched.
-                .XmlResolver = Nothing
-                If .IsStartElement(My.Application.Info.ProductName) Then
-                    Me.FileName = _FileName
+                With r
+                    ' No resolver is set, so external DTDs and entities in the file are not fetched.
+                    .XmlResolver = Nothing
+                    If .IsStartElement(My.Application.Info.ProductName) Then
+                        Me.FileName = _FileName
 
-                    Me.chkEnabled.Checked = .Item("Enabled")
-                    Me.Name = .Item("Name")
-                    Me.MeasurementType = .Item("DefaultMeasurementType")
+                        Me.chkEnabled.Checked = .Item("Enabled")
+                        Me.Name = .Item("Name")
+                        Me.MeasurementType = .Item("DefaultMeasurementType")
 
-                    ' The reader only moves forward, so Points, Size, PIDs and Chart must be read
-                    ' in the order SaveTemplate writes them.
-                    .ReadToFollowing("Points")
-                    Me.RollingPoints = .Item("RollingPoints")
-                    Me.RollingMinMax = .Item("RollingMinMax")
+                        ' The reader only moves forward, so Points, Size, PIDs and Chart must be read
+                        ' in the order SaveTemplate writes them.
+                        .ReadToFollowing("Points")
+                        Me.RollingPoints = .Item("RollingPoints")
+                        Me.RollingMinMax = .Item("RollingMinMax")
 
-                    .ReadToFollowing("Size")
-                    Me.Size = New System.Drawing.Point(.Item("Width"), .Item("Height"))
+                        .ReadToFollowing("Size")
+                        Me.Size = New System.Drawing.Point(.Item("Width"), .Item("Height"))
 
-                    .ReadToFollowing("PIDs")
-                    ' These two reads step past the PIDs start tag and the indent whitespace that
-                    ' SaveTemplate writes, landing on the first PID. This depends on that
-                    ' indentation. An empty <PIDs /> is not stepped past, so the chart after it is
-                    ' still found.
-                    If Not .IsEmptyElement Then .Read() : .Read()
+                        .ReadToFollowing("PIDs")
+                        ' These two reads step past the PIDs start tag and the indent whitespace that
+                        ' SaveTemplate writes, landing on the first PID. This depends on that
+                        ' indentation. An empty <PIDs /> is not stepped past, so the chart after it is
+                        ' still found.
+                        If Not .IsEmptyElement Then .Read() : .Read()
 
-                    While .IsStartElement("PID")
-                        PIDs.Add(.ReadElementContentAsInt)
-                        .Read()
-                    End While
+                        While .IsStartElement("PID")
+                            PIDs.Add(.ReadElementContentAsInt)
+                            .Read()
+                        End While
 
-                    ' The series are rebuilt from the PID list before the saved chart settings are
-                    ' loaded over them.
-                    SetPIDs(PIDs)
+                        ' The series are rebuilt from the PID list before the saved chart settings are
+                        ' loaded over them.
+                        SetPIDs(PIDs)
 
-                    .ReadToFollowing("Chart")
-                    Chart1.Serializer.TemplateMode = False
-                    Chart1.Serializer.Load(r)
+                        .ReadToFollowing("Chart")
+                        Chart1.Serializer.TemplateMode = False
+                        Chart1.Serializer.Load(r)
 
-                    .Close()
-                Else
-                    AppUtilities.LogMessage("The selected file does not appear to be a Garleno Chart file.", MODULE_ID & ".3.1", True)
-                End If
-            End With
+                        .Close()
+                    Else
+                        AppUtilities.LogMessage("The selected file does not appear to be a Garleno Chart file.", MODULE_ID & ".3.1", True)
+                    End If
+                End With
+            End Using
         Catch e As Exception
             AppUtilities.LogException(e, MODULE_ID & ".3.2", True)
         End Try

@@ -162,45 +162,47 @@ Friend Class ucGauge
     Friend Overrides Sub LoadTemplate(ByVal _FileName As String)
         Try
             Dim pids As New List(Of Short)
-            Dim objReader As New XmlTextReader(_FileName)
-            ' With no resolver, external DTDs and entities named in the file are not fetched.
-            objReader.XmlResolver = Nothing
+            ' Using closes the file on every path, a wrong or broken file included.
+            Using objReader As New XmlTextReader(_FileName)
+                ' With no resolver, external DTDs and entities named in the file are not fetched.
+                objReader.XmlResolver = Nothing
 
-            With objReader
-                ' The root element must carry the product name, as SaveTemplate writes it; any
-                ' other file is rejected with a message before any state changes.
-                If Not .IsStartElement(My.Application.Info.ProductName) Then
-                    AppUtilities.LogMessage("The selected file does not appear to be a Garleno Gauge file.", "26.2.1", True)
-                Else
-                    FileName = _FileName
-                    Me.chkEnabled.Checked = CBool(.Item("Enabled"))
-                    Me.Name = .Item("Name")
-                    ' SaveTemplate stores the unit system as its numeric byte value, which
-                    ' converts back to the enum here.
-                    MeasurementType = CType(.Item("DefaultMeasurementType"), UnitConverter.UnitSystem)
-                    .ReadToFollowing("Size")
-                    Me.Size = New Point(objReader.Item("Width"), .Item("Height"))
+                With objReader
+                    ' The root element must carry the product name, as SaveTemplate writes it; any
+                    ' other file is rejected with a message before any state changes.
+                    If Not .IsStartElement(My.Application.Info.ProductName) Then
+                        AppUtilities.LogMessage("The selected file does not appear to be a Garleno Gauge file.", "26.2.1", True)
+                    Else
+                        FileName = _FileName
+                        Me.chkEnabled.Checked = CBool(.Item("Enabled"))
+                        Me.Name = .Item("Name")
+                        ' SaveTemplate stores the unit system as its numeric byte value, which
+                        ' converts back to the enum here.
+                        MeasurementType = CType(.Item("DefaultMeasurementType"), UnitConverter.UnitSystem)
+                        .ReadToFollowing("Size")
+                        Me.Size = New Point(objReader.Item("Width"), .Item("Height"))
 
-                    .ReadToFollowing("PIDs")
-                    ' The two reads step off the PIDs start tag and over the indentation
-                    ' whitespace SaveTemplate writes, landing on the first PID; a file saved
-                    ' without that indentation would not line up this way. An empty <PIDs />
-                    ' is not stepped off, so the gauge layout after it is still found.
-                    If Not .IsEmptyElement Then .Read() : .Read()
-                    While .IsStartElement("PID")
-                        pids.Add(.ReadElementContentAsInt)
-                        .Read()
-                    End While
-                    SetPIDs(pids)
+                        .ReadToFollowing("PIDs")
+                        ' The two reads step off the PIDs start tag and over the indentation
+                        ' whitespace SaveTemplate writes, landing on the first PID; a file saved
+                        ' without that indentation would not line up this way. An empty <PIDs />
+                        ' is not stepped off, so the gauge layout after it is still found.
+                        If Not .IsEmptyElement Then .Read() : .Read()
+                        While .IsStartElement("PID")
+                            pids.Add(.ReadElementContentAsInt)
+                            .Read()
+                        End While
+                        SetPIDs(pids)
 
-                    ' Moves to the gauge layout the serializer wrote inside the root element;
-                    ' TemplateMode matches the setting used when saving.
-                    .ReadToFollowing("GaugeCore")
-                    Me.GaugeContainer1.Serializer.TemplateMode = False
-                    Me.GaugeContainer1.Serializer.Load(objReader)
-                    .Close()
-                End If
-            End With
+                        ' Moves to the gauge layout the serializer wrote inside the root element;
+                        ' TemplateMode matches the setting used when saving.
+                        .ReadToFollowing("GaugeCore")
+                        Me.GaugeContainer1.Serializer.TemplateMode = False
+                        Me.GaugeContainer1.Serializer.Load(objReader)
+                        .Close()
+                    End If
+                End With
+            End Using
         Catch ex As Exception
             AppUtilities.LogException(ex, cModuleCode & ".2.2", True)
         End Try
