@@ -4,10 +4,10 @@
 # when the program has not been built. Arguments: [elm|mobydic] [car protocol 1-9].
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-[ -f 001_Garleno/src/bin/Debug/net48/Garleno.exe ] || dotnet build Garleno.sln -nologo -v q -clp:ErrorsOnly || exit 1
+[ -f Garleno/bin/Debug/net48/Garleno.exe ] || dotnet build Garleno.sln -nologo -v q -clp:ErrorsOnly || exit 1
 bash stubs/Printer/start.sh
 bash stubs/ObdDevice/start.sh "${1:-elm}" /dev/ttyUSB0 ${2:-} >/dev/null || exit 1
 bash stubs/GarlenoService/service.sh start >/dev/null || exit 1
-LD_PRELOAD=$(bash stubs/ObdDevice/start.sh lib) mono 001_Garleno/src/bin/Debug/net48/Garleno.exe
+LD_PRELOAD=$(bash stubs/ObdDevice/start.sh lib) mono Garleno/bin/Debug/net48/Garleno.exe
 bash stubs/GarlenoService/service.sh stop >/dev/null
 bash stubs/ObdDevice/start.sh stop /dev/ttyUSB0 >/dev/null

@@ -5,7 +5,7 @@
 # bin/Debug/net48/Packages/<GaugePack|ChartPack>.  Usage: service.sh start [port] | service.sh stop
 cd "$(dirname "$0")"
 bin=bin/Debug/net48
-config=../../001_Garleno/src/bin/Debug/net48/Garleno.exe.config
+config=../../Garleno/bin/Debug/net48/Garleno.exe.config
 case "$1" in
     start)
         port=${2:-8731}
