@@ -32,7 +32,7 @@ Partial Public Class frmMain
 
             ' Both controls are written every time, even when the value is unchanged, keeping
             ' checkbox and menu in step.
-            chkMainAllSupported.Checked = value
+            AllSupportedCheck.Checked = value
             DirectCast(ToolbarsManager.Tools.Item("mnuTabMainCheckAllSupported"), StateButtonTool).Checked = value
         End Set
     End Property
@@ -139,7 +139,7 @@ Partial Public Class frmMain
 
                     ' Controls are written only on change, so a saved value equal to the field's
                     ' initial value leaves both combos as they were.
-                    cboDataLogTimeStamp.Value = CShort(value)
+                    DataLogTimeStampCombo.Value = CShort(value)
                     DirectCast(ToolbarsManager.Tools.Item("mnuDataLogTimeStamp"), ComboBoxTool).Value = CShort(value)
                 End If
             Catch ex As Exception
@@ -155,7 +155,7 @@ Partial Public Class frmMain
         Set(ByVal value As AppState)
             ' The lock keeps a state and its message paired when set from more than one thread;
             ' setting ProgramStatusText on its own takes no lock.
-            SyncLock sbMain.Panels("ProgramStatus")
+            SyncLock StatusBar.Panels("ProgramStatus")
                 AppUtilities.ProgramState = value
                 ' State is set before text because the text setter picks marquee or plain style
                 ' from AppUtilities.ProgramState. StatusMessages needs one entry per AppState
@@ -167,11 +167,11 @@ Partial Public Class frmMain
 
     Friend Property ProgramStatusText As String
         Get
-            Return sbMain.Panels("ProgramStatus").Text
+            Return StatusBar.Panels("ProgramStatus").Text
         End Get
         Set(ByVal value As String)
             If ProgramStatus <> AppState.Closing Then
-                With sbMain.Panels("ProgramStatus")
+                With StatusBar.Panels("ProgramStatus")
                     .Text = value
                     Select Case AppUtilities.ProgramState
                         Case AppState.ScanningPIDsDataLog, AppState.ScanningPIDsDataLogPause
@@ -226,7 +226,7 @@ Partial Public Class frmMain
         Set(ByVal value As Boolean)
             Dim changed As Boolean = (My.Settings.ShowNotSupportedPIDs <> value)
             My.Settings.ShowNotSupportedPIDs = value
-            chkMainShowNotSupported.Checked = value
+            ShowNotSupportedCheck.Checked = value
             DirectCast(ToolbarsManager.Tools.Item("mnuTabMainShowNotSupported"), StateButtonTool).Checked = value
             If changed AndAlso AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then LoadSupportedPids()
         End Set
@@ -252,9 +252,9 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub HandleKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Delete Then
-            Select Case tcMain.SelectedTab.Key
+            Select Case MainTabs.SelectedTab.Key
                 Case "Gauges", "Charts"
-                    If tcMain.SelectedTab.TabPage.Controls.Contains(DeviceAdapter) Then closeClick(DeviceAdapter.TrackedControl)
+                    If MainTabs.SelectedTab.TabPage.Controls.Contains(DeviceAdapter) Then closeClick(DeviceAdapter.TrackedControl)
             End Select
         End If
     End Sub
@@ -289,8 +289,8 @@ Partial Public Class frmMain
             InitializeScanWorker()
 
             ' Only one tab at start...
-            For lintTab = 1 To tcMain.Tabs.Count - 1
-                SetTabVisible(tcMain.Tabs(lintTab).Key, False)
+            For lintTab = 1 To MainTabs.Tabs.Count - 1
+                SetTabVisible(MainTabs.Tabs(lintTab).Key, False)
             Next
 
             TerminalLines.Add("Main")
@@ -301,10 +301,10 @@ Partial Public Class frmMain
 
             UpdateConnectionControls(False)
 
-            cboMonitorStatus.SelectedItem = cboMonitorStatus.Items(0)
+            MonitorStatusCombo.SelectedItem = MonitorStatusCombo.Items(0)
 
-            OpenTabPages.Add(tpMainGauges)
-            OpenTabPages.Add(tpMainCharts)
+            OpenTabPages.Add(GaugesTab)
+            OpenTabPages.Add(ChartsTab)
 
         Catch Ex As Exception
             LogException(Ex, "19.3", True)
@@ -444,24 +444,24 @@ Partial Public Class frmMain
     ''' <summary>
     ''' A gauge or chart selected on the Gauges or Charts tab is let go when another tab is chosen.
     ''' </summary>
-    Private Sub OnMainTabChanged(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs) Handles tcMain.SelectedTabChanged
+    Private Sub OnMainTabChanged(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs) Handles MainTabs.SelectedTabChanged
         For Each page As UltraTabPageControl In OpenTabPages
             RemoveSelectedGauge(page)
         Next
     End Sub
 
-    Private Sub OnShowNotSupportedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkMainShowNotSupported.CheckedChanged
-        ShowNotSupportedPIDs = chkMainShowNotSupported.Checked
+    Private Sub OnShowNotSupportedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ShowNotSupportedCheck.CheckedChanged
+        ShowNotSupportedPIDs = ShowNotSupportedCheck.Checked
     End Sub
 
     ''' <summary>
     ''' Ticks, or clears, every PID listed on the Main tab.
     ''' </summary>
-    Private Sub OnAllSupportedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkMainAllSupported.CheckedChanged
+    Private Sub OnAllSupportedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles AllSupportedCheck.CheckedChanged
         Try
-            AllSupportedChecked = chkMainAllSupported.Checked
+            AllSupportedChecked = AllSupportedCheck.Checked
             For Each lrowPID As UltraGridRow In MainPidGrid.Rows
-                lrowPID.Cells("Selected").Value = chkMainAllSupported.Checked
+                lrowPID.Cells("Selected").Value = AllSupportedCheck.Checked
             Next
         Catch ex As Exception
             LogException(ex, "19.10", True)
@@ -496,7 +496,7 @@ Partial Public Class frmMain
         If Me.InvokeRequired Then
             Me.BeginInvoke(New StringHandler(AddressOf ShowTerminalText), _Message)
         Else
-            txtTerminal.AppendText(_Message & vbCrLf)
+            TerminalTextBox.AppendText(_Message & vbCrLf)
         End If
     End Sub
 
@@ -552,19 +552,19 @@ Partial Public Class frmMain
         Try
             ' If no tab has this key, the exception is logged, the connection stays Nothing and
             ' SaveSession's StoreLayout later fails.
-            PrimaryConnection = New TabView(tcMain.Tabs("Gauges"))
+            PrimaryConnection = New TabView(MainTabs.Tabs("Gauges"))
         Catch ex As Exception
             LogException(ex, "19.6.5", False)
         End Try
 
         Try
-            SecondaryConnection = New TabView(tcMain.Tabs("Charts"))
+            SecondaryConnection = New TabView(MainTabs.Tabs("Charts"))
         Catch ex As Exception
             LogException(ex, "19.6.6", False)
         End Try
 
         ' The gauges and charts put back answer clicks as added ones do.
-        For Each item As Control In tpMainGauges.Controls.Cast(Of Control).Concat(tpMainCharts.Controls.Cast(Of Control))
+        For Each item As Control In GaugesTab.Controls.Cast(Of Control).Concat(ChartsTab.Controls.Cast(Of Control))
             AssignRightClickEvent(item)
         Next
     End Sub
@@ -619,15 +619,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub InitializeIconImageList()
-        tcMain.Tabs("Gauges").Appearance.Image = My.Resources.AppImages.ImageGauge.ToBitmap
-        tcMain.Tabs("Charts").Appearance.Image = My.Resources.AppImages.ucChart.ToBitmap
+        MainTabs.Tabs("Gauges").Appearance.Image = My.Resources.AppImages.ImageGauge.ToBitmap
+        MainTabs.Tabs("Charts").Appearance.Image = My.Resources.AppImages.ucChart.ToBitmap
     End Sub
 
     Private Sub SetTabVisible(ByVal key As String, ByVal visible As Boolean)
         Try
-            tcMain.Tabs(key).Visible = visible
+            MainTabs.Tabs(key).Visible = visible
             DirectCast(ToolbarsManager.Tools.Item("mnuView" & key), StateButtonTool).Checked = visible
-            If visible Then tcMain.SelectedTab = tcMain.Tabs(key)
+            If visible Then MainTabs.SelectedTab = MainTabs.Tabs(key)
         Catch ex As Exception
             LogException(ex, "19.11", True)
         End Try
@@ -703,7 +703,7 @@ Partial Public Class frmMain
                 LoadSupportedPids()
                 LoadO2SensorList()
                 SyncLock AppUtilities.ActiveReader
-                    lblTestingOBDType.Text = AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.PIDs(&H1C), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
+                    ObdTypeLabel.Text = AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.PIDs(&H1C), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
                 End SyncLock
                 If AutoCheckDTCs Then
                     ReadTroubleCodes()

@@ -10,15 +10,6 @@ Imports Infragistics.Win.UltraWinToolTip
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " Controls "
-
-    Friend WithEvents tlbMain As UltraToolbarsManager
-    Friend WithEvents grdO2Sensors As UltraGrid
-    Friend WithEvents btnO2SensorTestRead As UltraButton
-    Friend WithEvents cboO2Sensor As UltraComboEditor
-
-#End Region
-
 #Region " Properties "
 
 #End Region
@@ -61,7 +52,7 @@ Partial Public Class frmMain
     ''' A mouse-up on the bare tab page drops the selection. The selection control is removed,
     ''' and the gauge and chart menu items are disabled.
     ''' </summary>
-    Private Sub OnPanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tpMainGauges.MouseUp, tpMainCharts.MouseUp
+    Private Sub OnPanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GaugesTab.MouseUp, ChartsTab.MouseUp
         Me.RemoveSelectedGauge(sender)
     End Sub
 
@@ -182,7 +173,7 @@ Partial Public Class frmMain
     ''' A gauge or chart put on the Gauges or Charts tab (added, edited or restored) is fed by the
     ''' scan, which reads PidReadings on this thread: its PIDs are registered there.
     ''' </summary>
-    Private Sub OnTabControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles tpMainGauges.ControlAdded, tpMainCharts.ControlAdded
+    Private Sub OnTabControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles GaugesTab.ControlAdded, ChartsTab.ControlAdded
         If TypeOf e.Control Is ChartGaugeEnabledBase Then
             For Each pid As Short In DirectCast(e.Control, ChartGaugeEnabledBase).PIDsList
                 If Not PidReadings.ContainsKey(pid) Then PidReadings.Add(pid, New List(Of ChartGaugeEnabledBase))
@@ -195,7 +186,7 @@ Partial Public Class frmMain
     ''' One taken off the tab (removed, or replaced by its edited copy) leaves PidReadings, and the
     ''' selection when it was selected.
     ''' </summary>
-    Private Sub OnTabControlRemoved(ByVal sender As Object, ByVal e As ControlEventArgs) Handles tpMainGauges.ControlRemoved, tpMainCharts.ControlRemoved
+    Private Sub OnTabControlRemoved(ByVal sender As Object, ByVal e As ControlEventArgs) Handles GaugesTab.ControlRemoved, ChartsTab.ControlRemoved
         If TypeOf e.Control Is ChartGaugeEnabledBase Then
             For Each pid As Short In DirectCast(e.Control, ChartGaugeEnabledBase).PIDsList
                 PidReadings(pid).Remove(DirectCast(e.Control, ChartGaugeEnabledBase))
@@ -218,7 +209,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub AddGauge()
-        Me.g_AddDesignerControlToTab(tpMainGauges, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
+        Me.g_AddDesignerControlToTab(GaugesTab, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
     End Sub
 
     Private Sub ReplaceGaugeWithEdited(ByVal gauge As ucGauge)
@@ -256,7 +247,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub AddChart()
-        Me.g_AddDesignerControlToTab(tpMainCharts, frmChartGaugeAdd.ShowForTemplate("ucChart"))
+        Me.g_AddDesignerControlToTab(ChartsTab, frmChartGaugeAdd.ShowForTemplate("ucChart"))
     End Sub
 
     Private Sub ReplaceChartWithEdited(ByVal chart As ucChart)
@@ -301,7 +292,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Handles the current-codes refresh button.
     ''' </summary>
-    Private Sub OnAddGaugeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTroubleCodesDTCRefresh.Click
+    Private Sub OnAddGaugeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtcRefreshButton.Click
         ReadTroubleCodes()
     End Sub
 
@@ -325,7 +316,7 @@ Partial Public Class frmMain
                         ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.Show_Trouble_Codes)
                     End With
                 End SyncLock
-                FillTroubleCodeGrid(grdTroubleCodesCurrent, ret)
+                FillTroubleCodeGrid(CurrentDtcGrid, ret)
             Catch ex As Exception
                 AppUtilities.LogException(ex, "19.35", True)
             Finally
@@ -335,7 +326,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub OnClearDtcClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTroubleCodesDTCClear.Click
+    Private Sub OnClearDtcClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtcClearButton.Click
 
         Try
             Using frm As New frmDTCClear
@@ -355,7 +346,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnPendingTabClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTroubleCodesPendingDTCRefresh.Click
+    Private Sub OnPendingTabClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PendingDtcRefreshButton.Click
         ReadPendingTroubleCodes()
     End Sub
 
@@ -374,11 +365,11 @@ Partial Public Class frmMain
                 End SyncLock
                 ' A Nothing result is shown as a count of "0".
                 If ret Is Nothing Then
-                    Me.txtTroubleCodesPendingDTCCount.Text = "0"
+                    Me.PendingDtcCountTextBox.Text = "0"
                 Else
-                    Me.txtTroubleCodesPendingDTCCount.Text = ret.Count
+                    Me.PendingDtcCountTextBox.Text = ret.Count
                 End If
-                FillTroubleCodeGrid(grdTroubleCodesPending, ret)
+                FillTroubleCodeGrid(PendingDtcGrid, ret)
             Catch ex As Exception
                 AppUtilities.LogException(ex, "19.37", False)
             Finally
@@ -404,15 +395,15 @@ Partial Public Class frmMain
         dt = Nothing
         ' The tab icon reflects both grids whichever one was just filled. Current codes take
         ' priority over pending codes, and the icon is cleared only when both grids are empty.
-        If grdTroubleCodesCurrent.Rows.Count > 0 Then
-            tcMain.Tabs("TroubleCodes").Appearance.Image = My.Resources.AppImages.MIL_Status_Light_16
-            tcMain.Tabs("TroubleCodes").ToolTipText = "Trouble Codes Found"
-        ElseIf grdTroubleCodesPending.Rows.Count > 0 Then
-            tcMain.Tabs("TroubleCodes").Appearance.Image = My.Resources.AppImages.MIL_Status_Light_16
-            tcMain.Tabs("TroubleCodes").ToolTipText = "Pending Trouble Codes Found"
+        If CurrentDtcGrid.Rows.Count > 0 Then
+            MainTabs.Tabs("TroubleCodes").Appearance.Image = My.Resources.AppImages.MIL_Status_Light_16
+            MainTabs.Tabs("TroubleCodes").ToolTipText = "Trouble Codes Found"
+        ElseIf PendingDtcGrid.Rows.Count > 0 Then
+            MainTabs.Tabs("TroubleCodes").Appearance.Image = My.Resources.AppImages.MIL_Status_Light_16
+            MainTabs.Tabs("TroubleCodes").ToolTipText = "Pending Trouble Codes Found"
         Else
-            tcMain.Tabs("TroubleCodes").Appearance.Image = Nothing
-            tcMain.Tabs("TroubleCodes").ToolTipText = "Trouble Codes"
+            MainTabs.Tabs("TroubleCodes").Appearance.Image = Nothing
+            MainTabs.Tabs("TroubleCodes").ToolTipText = "Trouble Codes"
         End If
     End Sub
 
@@ -429,13 +420,13 @@ Partial Public Class frmMain
 
     Private Sub ApplyMilStatus(ByVal mil_on As Boolean, ByVal dtc_count As Byte)
         If mil_on Then
-            Me.picTroubleCodesMIL.Image = My.Resources.AppImages.MIL_Status_Light_16
-            UltraToolTipManager1.SetUltraToolTip(picTroubleCodesMIL, New UltraToolTipInfo("Malfunction Indicator Lamp is On", ToolTipImage.Warning, "MIL Status", DefaultableBoolean.True))
+            Me.TroubleCodesMilPicture.Image = My.Resources.AppImages.MIL_Status_Light_16
+            ToolTipManager.SetUltraToolTip(TroubleCodesMilPicture, New UltraToolTipInfo("Malfunction Indicator Lamp is On", ToolTipImage.Warning, "MIL Status", DefaultableBoolean.True))
         Else
-            Me.picTroubleCodesMIL.Image = My.Resources.AppImages.BLANK_RAW_50_50
-            UltraToolTipManager1.SetUltraToolTip(picTroubleCodesMIL, New UltraToolTipInfo("Malfunction Indicator Lamp is Off", ToolTipImage.Info, "MIL Status", DefaultableBoolean.True))
+            Me.TroubleCodesMilPicture.Image = My.Resources.AppImages.BLANK_RAW_50_50
+            ToolTipManager.SetUltraToolTip(TroubleCodesMilPicture, New UltraToolTipInfo("Malfunction Indicator Lamp is Off", ToolTipImage.Info, "MIL Status", DefaultableBoolean.True))
         End If
-        Me.txtTroubleCodesDTCCount.Text = dtc_count
+        Me.DtcCountTextBox.Text = dtc_count
     End Sub
 
 #End Region
@@ -476,24 +467,24 @@ Partial Public Class frmMain
         ' Row order is fixed. Continuous rows 0 to 2 and non-continuous rows 0 to 7 must exist
         ' in the order filled here.
         With CType(AppUtilities.ActiveReader.STID01PID01(STID), MonitorStatusPid)
-            Me.SetTestRowValues(grdTestingContinuous.Rows(0), .Misfire_Monitoring, .Misfire_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingContinuous.Rows(1), .Fuel_System_Monitoring, .Fuel_System_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingContinuous.Rows(2), .Components_Monitoring, .Components_Monitoring_Not_Complete)
-            Me.grdTestingContinuous.Refresh()
+            Me.SetTestRowValues(ContinuousTestGrid.Rows(0), .Misfire_Monitoring, .Misfire_Monitoring_Not_Complete)
+            Me.SetTestRowValues(ContinuousTestGrid.Rows(1), .Fuel_System_Monitoring, .Fuel_System_Monitoring_Not_Complete)
+            Me.SetTestRowValues(ContinuousTestGrid.Rows(2), .Components_Monitoring, .Components_Monitoring_Not_Complete)
+            Me.ContinuousTestGrid.Refresh()
 
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(0), .Catalyst_Monitoring, .Catalyst_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(1), .Heated_Catalyst_Monitoring, .Heated_Catalyst_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(2), .EVAP_System_Monitoring, .EVAP_System_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(3), .Secondary_Air_Monitoring, .Secondary_Air_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(4), .AC_Refigerant_Monitoring, .AC_Refigerant_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(5), .Oxygen_Sensor_Monitoring, .Oxygen_Sensor_Monitoring_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(6), .Oxygen_Sensor_Monitoring_Heater, .Oxygen_Sensor_Monitoring_Heater_Not_Complete)
-            Me.SetTestRowValues(grdTestingNonContinuous.Rows(7), .Egr_Monitoring, .Egr_Monitoring_Not_Complete)
-            Me.grdTestingNonContinuous.Refresh()
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(0), .Catalyst_Monitoring, .Catalyst_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(1), .Heated_Catalyst_Monitoring, .Heated_Catalyst_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(2), .EVAP_System_Monitoring, .EVAP_System_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(3), .Secondary_Air_Monitoring, .Secondary_Air_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(4), .AC_Refigerant_Monitoring, .AC_Refigerant_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(5), .Oxygen_Sensor_Monitoring, .Oxygen_Sensor_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(6), .Oxygen_Sensor_Monitoring_Heater, .Oxygen_Sensor_Monitoring_Heater_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(7), .Egr_Monitoring, .Egr_Monitoring_Not_Complete)
+            Me.NonContinuousTestGrid.Refresh()
         End With
     End Sub
 
-    Private Sub OnMonitorStatusSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestingRefresh.Click
+    Private Sub OnMonitorStatusSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestingRefreshButton.Click
         ApplyMonitorStatus()
     End Sub
 
@@ -502,10 +493,10 @@ Partial Public Class frmMain
         ' Returns True only when a supported selector 1 or 65 was acted on. With no open
         ' reader or a non-numeric value, it returns False without a message.
         If Not (AppUtilities.ActiveReader Is Nothing OrElse Not AppUtilities.ActiveReader.IsOpen) Then
-            If IsNumeric(cboMonitorStatus.Value) Then
+            If IsNumeric(MonitorStatusCombo.Value) Then
                 Dim monitorStatus As Byte
                 Try
-                    monitorStatus = Byte.Parse(cboMonitorStatus.Value)
+                    monitorStatus = Byte.Parse(MonitorStatusCombo.Value)
                     If AppUtilities.ActiveReader.STID01PID01(monitorStatus).IsEnabled Then
                         ' Selector 1 re-reads the current trouble codes. Selector 65 asks the
                         ' reader to refresh that monitor status.
@@ -520,12 +511,12 @@ Partial Public Class frmMain
                                 AppUtilities.LogMessage(String.Format("Invalid monitor status value '{0}'", monitorStatus), "19.38.1", True)
                         End Select
                     Else
-                        MsgBox(String.Format("Monitor Status of '{0}' is not supported by this vehicle.", cboMonitorStatus.Text))
+                        MsgBox(String.Format("Monitor Status of '{0}' is not supported by this vehicle.", MonitorStatusCombo.Text))
                         ' Falls back to selector 1 only if the vehicle supports it. Otherwise
                         ' the unsupported choice stays selected.
                         If AppUtilities.ActiveReader.STID01PID01(1).IsEnabled Then
-                            cboMonitorStatus.Value = 1
-                            cboMonitorStatus.CloseUp()
+                            MonitorStatusCombo.Value = 1
+                            MonitorStatusCombo.CloseUp()
                         End If
                     End If
                 Catch except As Exception
@@ -545,10 +536,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Setting cboMonitorStatus.Value in code also raises this event, so resetting the combo to
+    ''' Setting MonitorStatusCombo.Value in code also raises this event, so resetting the combo to
     ''' 1 after an unsupported choice re-enters ApplyMonitorStatus with 1.
     ''' </summary>
-    Private Sub OnMonitorStatusChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMonitorStatus.ValueChanged
+    Private Sub OnMonitorStatusChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonitorStatusCombo.ValueChanged
         ApplyMonitorStatus()
     End Sub
 
@@ -556,7 +547,7 @@ Partial Public Class frmMain
 
 #Region " O2 Sensor Methods "
 
-    Private Sub OnO2SensorReadClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnO2SensorTestRead.Click
+    Private Sub OnO2SensorReadClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles O2SensorTestReadButton.Click
         Me.ReadO2SensorResults()
     End Sub
 
@@ -564,11 +555,11 @@ Partial Public Class frmMain
 
         Try
 
-            btnO2SensorTestRead.Enabled = False
+            O2SensorTestReadButton.Enabled = False
 
             ' The button caption holds the state. "Read" starts a test run, and any other
             ' caption, set to "Cancel" once a run starts, asks the running worker to stop.
-            If btnO2SensorTestRead.Text = "Read" Then
+            If O2SensorTestReadButton.Text = "Read" Then
 
                 If AppUtilities.ActiveReader Is Nothing Then
                     MsgBox("You must connect your scan tool to display oxygen sensor results.")
@@ -587,7 +578,7 @@ Partial Public Class frmMain
 
                 End Select
 
-                If cboO2Sensor.SelectedIndex >= 0 Then
+                If O2SensorCombo.SelectedIndex >= 0 Then
 
                     Dim bool As Boolean
 
@@ -614,7 +605,7 @@ Partial Public Class frmMain
                         Dim arry As Boolean()
 
                         SyncLock AppUtilities.ActiveReader
-                            arry = AppUtilities.ActiveReader.ReadSTID05PID1d(cboO2Sensor.Value)
+                            arry = AppUtilities.ActiveReader.ReadSTID05PID1d(O2SensorCombo.Value)
                         End SyncLock
 
                         bool = False
@@ -622,7 +613,7 @@ Partial Public Class frmMain
                         ' missing array leaves bool False, which leads to the prompt below.
                         If (arry IsNot Nothing) AndAlso (arry.Length > 9) Then
                             For i As Integer = 0 To 9
-                                grdO2Sensors.Rows(i).Cells("Supported").Value = arry(i)
+                                O2SensorsGrid.Rows(i).Cells("Supported").Value = arry(i)
                                 ' bool ends True if the ECU reports any test as supported.
                                 bool = bool Or arry(i)
                             Next
@@ -635,7 +626,7 @@ Partial Public Class frmMain
                             ' ten are tried.
                             If bool Then
                                 For i As Integer = 0 To 9
-                                    grdO2Sensors.Rows(i).Cells("Supported").Value = True
+                                    O2SensorsGrid.Rows(i).Cells("Supported").Value = True
                                 Next
                             End If
                         End If
@@ -649,7 +640,7 @@ Partial Public Class frmMain
                             ProgramStatus = AppUtilities.AppState.O2SensorTesting
                             SET_STATUS(True)
                             LoggingWorker.RunWorkerAsync()
-                            Me.btnO2SensorTestRead.Text = "Cancel"
+                            Me.O2SensorTestReadButton.Text = "Cancel"
                         End If
                     End If
                 Else
@@ -665,7 +656,7 @@ Partial Public Class frmMain
         Finally
             ' Runs on every path, including each Exit Sub inside the Try, so the button is
             ' never left disabled.
-            btnO2SensorTestRead.Enabled = True
+            O2SensorTestReadButton.Enabled = True
         End Try
 
     End Sub
@@ -693,7 +684,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.41", True)
         Finally
-            Me.btnO2SensorTestRead.Text = "Read"
+            Me.O2SensorTestReadButton.Text = "Read"
         End Try
 
     End Sub
@@ -711,11 +702,11 @@ Partial Public Class frmMain
 
                     ' The grid and the sensor list are read on the window's thread, outside the
                     ' reader's lock, and written there through g_o2SensorUpdateValue.
-                    Dim row As UltraGridRow = CType(Me.Invoke(New Func(Of Integer, UltraGridRow)(Function(i) grdO2Sensors.Rows(i)), index - 1), UltraGridRow)
+                    Dim row As UltraGridRow = CType(Me.Invoke(New Func(Of Integer, UltraGridRow)(Function(i) O2SensorsGrid.Rows(i)), index - 1), UltraGridRow)
 
                     If CBool(Me.Invoke(New Func(Of Object)(Function() row.Cells("Supported").Value))) Then
                         Dim o2Sensor As ObdDevice.TestResult
-                        Dim sensor As Object = Me.Invoke(New Func(Of Object)(Function() cboO2Sensor.Value))
+                        Dim sensor As Object = Me.Invoke(New Func(Of Object)(Function() O2SensorCombo.Value))
 
                         SyncLock AppUtilities.ActiveReader
                             o2Sensor = AppUtilities.ActiveReader.ReadSensor01hData(index, sensor)
@@ -764,15 +755,15 @@ Partial Public Class frmMain
         Try
             ' Items are cleared first so a reload does not duplicate entries. A Nothing sensor
             ' map leaves the list empty.
-            cboO2Sensor.Items.Clear()
-            cboO2Sensor.Clear()
+            O2SensorCombo.Items.Clear()
+            O2SensorCombo.Clear()
 
             If AppUtilities.ActiveReader.STID05SIDto01PIDS IsNot Nothing Then
                 ' Only recognised sensors are listed. PID1d is the item value passed to the
                 ' sensor reads, and Code is the text shown.
                 For Each sensor As OxygenSensor In AppUtilities.ActiveReader.STID05SIDto01PIDS.Values
                     If sensor.IsPresent Then
-                        Me.cboO2Sensor.Items.Add(sensor.Number, sensor.HexCodes)
+                        Me.O2SensorCombo.Items.Add(sensor.Number, sensor.HexCodes)
                     End If
                 Next
             End If
@@ -797,8 +788,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub SET_STATUS(ByVal _Busy As Boolean)
         If _Busy Then
-            sbMain.Panels("ProgramStatus").Style = UltraWinStatusBar.PanelStyle.Marquee
-            sbMain.Panels("ProgramStatus").MarqueeInfo.Start()
+            StatusBar.Panels("ProgramStatus").Style = UltraWinStatusBar.PanelStyle.Marquee
+            StatusBar.Panels("ProgramStatus").MarqueeInfo.Start()
         End If
     End Sub
 
@@ -814,8 +805,8 @@ Partial Public Class frmMain
         If AppUtilities.ActiveReader IsNot Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
             Cursor.Current = Cursors.WaitCursor
             Try
-                Dim frame As Byte = CByte(neFreezeFrameNo.Value)
-                Dim table As DataTable = grdFreezeFrame.DataSource
+                Dim frame As Byte = CByte(FreezeFrameNumberEditor.Value)
+                Dim table As DataTable = FreezeFrameGrid.DataSource
                 table.Rows.Clear()
                 SyncLock AppUtilities.ActiveReader
                     With AppUtilities.ActiveReader
@@ -838,7 +829,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnFreezeFramePrintClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFramePrintButton.Click
-        grdFreezeFrame.PrintPreview(grdFreezeFrame.DisplayLayout, New Printing.PrintDocument)
+        FreezeFrameGrid.PrintPreview(FreezeFrameGrid.DisplayLayout, New Printing.PrintDocument)
     End Sub
 
 #End Region

@@ -18,14 +18,6 @@ Imports Infragistics.Win.UltraWinGrid
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " Controls "
-
-    Friend WithEvents grdDataLog As Infragistics.Win.UltraWinGrid.UltraGrid
-    Friend WithEvents chkDataLogDirectFile As Infragistics.Win.UltraWinEditors.UltraCheckEditor
-    Friend WithEvents cboDataLogTimeStamp As Infragistics.Win.UltraWinEditors.UltraComboEditor
-
-#End Region
-
 #Region " Private Fields "
 
     ''' <summary>
@@ -52,7 +44,7 @@ Partial Public Class frmMain
             RemoveHandler LoggingWorker.RunWorkerCompleted, AddressOf QuarterMileWorkerCompleted
             ProgramStatus = AppUtilities.AppState.Ready
             If _Event.Cancelled = True Then
-                lblQuarterMile4Time.Text = "Cancelled"
+                Quarter4TimeLabel.Text = "Cancelled"
             End If
             EnableRealTimeDataAcquisition(False)
         Catch ex As Exception
@@ -60,7 +52,7 @@ Partial Public Class frmMain
         Finally
             ' In Finally so the button leaves its "Cancel" state even when the status update
             ' throws.
-            btnQuarterMileStart.Text = "Start"
+            QuarterMileStartButton.Text = "Start"
         End Try
 
     End Sub
@@ -130,7 +122,7 @@ Partial Public Class frmMain
 
                     ' "/" is floating-point division in VB, so 1234 ms becomes 1.234 and formats
                     ' as "01.234".
-                    Invoke_Update(lblQuarterMile60Time, Format(lTimeOffset / 1000, "00.000"))
+                    Invoke_Update(Quarter60TimeLabel, Format(lTimeOffset / 1000, "00.000"))
                     l60Recorded = True
                 End If
 
@@ -138,8 +130,8 @@ Partial Public Class frmMain
                 If l1_8MRecorded = False AndAlso _
                    lVehicleDistance >= 660.0F Then
 
-                    Invoke_Update(lblQuarterMile8Time, Format(lTimeOffset / 1000, "00.000"))
-                    Invoke_Update(lblQuarterMile8Speed, _
+                    Invoke_Update(Quarter8TimeLabel, Format(lTimeOffset / 1000, "00.000"))
+                    Invoke_Update(Quarter8SpeedLabel, _
                                   String.Format("{0:0.00} {1}", lVehicleSpeed, UnitConverter.UnitLabel(lPidData.UnitOfMeasureDefault, UnitConverter.MeasureKind.Speed)))
                     l1_8MRecorded = True
                 End If
@@ -149,14 +141,14 @@ Partial Public Class frmMain
 
                     ' 100000 ms is 100 s, the point where the time gains a third whole-second
                     ' digit (99.999 to 100.000). ResetQuarterMileDisplays puts the mask back to 5.
-                    Me.Invoke(New ActionHandler(Sub() gcQuarterMileTime.NumericIndicators(0).Digits = 6))
+                    Me.Invoke(New ActionHandler(Sub() QuarterMileTimeGauge.NumericIndicators(0).Digits = 6))
                 End If
 
                 'Display the elapsed time and speed
-                Invoke_Update(gcQuarterMileTime, 0, lTimeOffset / 1000)
-                Invoke_Update(gcQuarterMileSpeed, 0, lVehicleSpeed)
+                Invoke_Update(QuarterMileTimeGauge, 0, lTimeOffset / 1000)
+                Invoke_Update(QuarterMileSpeedGauge, 0, lVehicleSpeed)
 
-                Invoke_Update(lblQuarterMileCurrentSpeed, _
+                Invoke_Update(CurrentSpeedLabel, _
                               String.Format("{0:0.00} {1}", lVehicleSpeed, _
                               UnitConverter.UnitLabel(lPidData.UnitOfMeasureDefault, UnitConverter.MeasureKind.Speed)))
             Loop
@@ -174,12 +166,12 @@ Partial Public Class frmMain
             Else
 
                 'Display final quarter mile numbers
-                Invoke_Update(gcQuarterMileSpeed, 0, lVehicleSpeed)
+                Invoke_Update(QuarterMileSpeedGauge, 0, lVehicleSpeed)
                 ' Reached when the distance hits 1320 or ProgramStatus leaves QuarterMile. The
                 ' last sample's time and speed are shown as the final figures.
-                Invoke_Update(gcQuarterMileTime, 0, lTimeOffset / 1000)
-                Invoke_Update(lblQuarterMile4Time, Format(lTimeOffset / 1000, "00.000"))
-                Invoke_Update(lblQuarterMile4Speed, _
+                Invoke_Update(QuarterMileTimeGauge, 0, lTimeOffset / 1000)
+                Invoke_Update(Quarter4TimeLabel, Format(lTimeOffset / 1000, "00.000"))
+                Invoke_Update(Quarter4SpeedLabel, _
                               String.Format("{0:0.00} {1}", lVehicleSpeed, _
                               UnitConverter.UnitLabel(lPidData.UnitOfMeasureDefault, UnitConverter.MeasureKind.Speed)))
 
@@ -196,30 +188,30 @@ Partial Public Class frmMain
     '''
     Private Sub ResetQuarterMileDisplays()
 
-        Invoke_Update(lblQuarterMile60Time, String.Empty)
-        Invoke_Update(lblQuarterMile4Speed, String.Empty)
-        Invoke_Update(lblQuarterMile4Time, String.Empty)
-        Invoke_Update(lblQuarterMile8Speed, String.Empty)
-        Invoke_Update(lblQuarterMile8Time, String.Empty)
-        Invoke_Update(lblQuarterMileCurrentSpeed, String.Empty)
+        Invoke_Update(Quarter60TimeLabel, String.Empty)
+        Invoke_Update(Quarter4SpeedLabel, String.Empty)
+        Invoke_Update(Quarter4TimeLabel, String.Empty)
+        Invoke_Update(Quarter8SpeedLabel, String.Empty)
+        Invoke_Update(Quarter8TimeLabel, String.Empty)
+        Invoke_Update(CurrentSpeedLabel, String.Empty)
         ' Back to 5 digits, which QuarterMileWork raises to 6 once a run passes 100 seconds; set on
         ' the window's thread, as the run calls this from its worker.
-        Me.Invoke(New ActionHandler(Sub() gcQuarterMileTime.NumericIndicators(0).Digits = 5))
-        Invoke_Update(gcQuarterMileTime, 0, 0)
-        Invoke_Update(gcQuarterMileSpeed, 0, 0)
+        Me.Invoke(New ActionHandler(Sub() QuarterMileTimeGauge.NumericIndicators(0).Digits = 5))
+        Invoke_Update(QuarterMileTimeGauge, 0, 0)
+        Invoke_Update(QuarterMileSpeedGauge, 0, 0)
 
     End Sub
 
     ''' <summary>
-    ''' Bound to btnQuarterMileStart; as with the dyno, the button text is the state: "Start"
+    ''' Bound to QuarterMileStartButton; as with the dyno, the button text is the state: "Start"
     ''' starts a quarter mile run, "Cancel" cancels the running one.
     ''' </summary>
-    Private Sub OnQuarterMileRunClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnQuarterMileStart.Click
+    Private Sub OnQuarterMileRunClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles QuarterMileStartButton.Click
 
         Try
 
-            btnQuarterMileStart.Enabled = False
-            If btnQuarterMileStart.Text = "Start" Then
+            QuarterMileStartButton.Enabled = False
+            If QuarterMileStartButton.Text = "Start" Then
 
                 'Only start the quarter mile run if there is a valid OBD connection
                 If ConnectToInterface() = True Then
@@ -230,7 +222,7 @@ Partial Public Class frmMain
                     ProgramStatus = AppUtilities.AppState.QuarterMile
                     EnableRealTimeDataAcquisition(True)
                     LoggingWorker.RunWorkerAsync()
-                    btnQuarterMileStart.Text = "Cancel"
+                    QuarterMileStartButton.Text = "Cancel"
                 End If
             Else
 
@@ -239,7 +231,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.62.1", True)
         Finally
-            btnQuarterMileStart.Enabled = True
+            QuarterMileStartButton.Enabled = True
         End Try
 
     End Sub
@@ -255,9 +247,9 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Bound to btnDynoStart; each click either starts a dyno run or cancels the running one.
+    ''' Bound to DynoStartButton; each click either starts a dyno run or cancels the running one.
     ''' </summary>
-    Private Sub OnQuarterMileStartClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnDynoStart.Click
+    Private Sub OnQuarterMileStartClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles DynoStartButton.Click
 
         ToggleDynoTest()
 
@@ -272,34 +264,34 @@ Partial Public Class frmMain
 
             ' Disabled while the click is handled. The Finally block re-enables it, and it also
             ' runs for the Exit Sub on a validation failure.
-            btnDynoStart.Enabled = False
-            If btnDynoStart.Text = "Start" Then
+            DynoStartButton.Enabled = False
+            If DynoStartButton.Text = "Start" Then
 
                 'Ensure the user has entered the basic dyno information
-                If neDynoWeight.Value Is Nothing OrElse _
-                   CInt(neDynoWeight.Value) < 1 Then
+                If DynoWeightEditor.Value Is Nothing OrElse _
+                   CInt(DynoWeightEditor.Value) < 1 Then
 
                     MsgBox("Vehicle weight required.", MsgBoxStyle.Exclamation, "Dyno data required")
                     Exit Sub
                 End If
 
                 ' CInt rounds first, so a value such as 0.4 becomes 0 and is rejected.
-                If Not IsNumeric(txtDynoTireWidth.Text) OrElse _
-                   CInt(txtDynoTireWidth.Text) < 1 Then
+                If Not IsNumeric(TireWidthTextBox.Text) OrElse _
+                   CInt(TireWidthTextBox.Text) < 1 Then
 
                     MsgBox("Vehicle tire width required.", MsgBoxStyle.Exclamation, "Dyno data required")
                     Exit Sub
                 End If
 
-                If Not IsNumeric(txtDynoAspectRatio.Text) OrElse _
-                   CInt(txtDynoAspectRatio.Text) < 1 Then
+                If Not IsNumeric(AspectRatioTextBox.Text) OrElse _
+                   CInt(AspectRatioTextBox.Text) < 1 Then
 
                     MsgBox("Tire aspect ration required.", MsgBoxStyle.Exclamation, "Dyno data required")
                     Exit Sub
                 End If
 
-                If Not IsNumeric(txtDynoWheelDiameter.Text) OrElse _
-                   CInt(txtDynoWheelDiameter.Text) < 1 Then
+                If Not IsNumeric(WheelDiameterTextBox.Text) OrElse _
+                   CInt(WheelDiameterTextBox.Text) < 1 Then
 
                     MsgBox("Tire diameter required.", MsgBoxStyle.Exclamation, "Dyno data required")
                     Exit Sub
@@ -316,7 +308,7 @@ Partial Public Class frmMain
                     ProgramStatus = AppUtilities.AppState.Dyno
                     EnableRealTimeDataAcquisition(True)
                     LoggingWorker.RunWorkerAsync()
-                    btnDynoStart.Text = "Cancel"
+                    DynoStartButton.Text = "Cancel"
                 End If
             Else
 
@@ -327,7 +319,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.63", True)
         Finally
-            btnDynoStart.Enabled = True
+            DynoStartButton.Enabled = True
         End Try
     End Sub
 
@@ -359,14 +351,14 @@ Partial Public Class frmMain
             ' Cancelled reflects the _Event.Cancel set by RunDynoTest when CancellationPending was
             ' seen.
             If _Event.Cancelled = True Then
-                lblDynoTorque.Text = "Cancelled"
-                lblDynoHorsepower.Text = "Cancelled"
+                TorqueLabel.Text = "Cancelled"
+                HorsepowerLabel.Text = "Cancelled"
             End If
             EnableRealTimeDataAcquisition(False)
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.65", True)
         Finally
-            btnDynoStart.Text = "Start"
+            DynoStartButton.Text = "Start"
         End Try
 
     End Sub
@@ -399,10 +391,10 @@ Partial Public Class frmMain
         ' These reads sit outside the Try. A non-numeric text box makes the implicit Single
         ' conversion throw, and that is caught by DynoWorkHandler instead.
         lVehicleSpeedMeasurements = CType(AppUtilities.ActiveReader.PIDs(13S), ScaledPid).UnitOfMeasureDefault
-        lVehicleWeight = neDynoWeight.Value
-        lTireWidthInMillimeters = txtDynoTireWidth.Text
-        lTireAspectRatio = txtDynoAspectRatio.Text
-        lTireDiameterInInches = txtDynoWheelDiameter.Text
+        lVehicleWeight = DynoWeightEditor.Value
+        lTireWidthInMillimeters = TireWidthTextBox.Text
+        lTireAspectRatio = AspectRatioTextBox.Text
+        lTireDiameterInInches = WheelDiameterTextBox.Text
         lPeakHorsepower = 0
         lPeakTorque = 0
 
@@ -498,7 +490,7 @@ Partial Public Class frmMain
                             lPeakHorsepower = lDyno.HP
                             ' CInt rounds the peak and RPM to whole numbers for display, e.g.
                             ' 187.6 @ 4499.5 shows as "188 @ 4500" (VB rounds .5 to even).
-                            Invoke_Update(lblDynoHorsepower, _
+                            Invoke_Update(HorsepowerLabel, _
                                           String.Format("{0} @ {1} RPM", _
                                                         CInt(lPeakHorsepower), _
                                                         CInt(lRecordedEngineRpm)))
@@ -507,7 +499,7 @@ Partial Public Class frmMain
                         If lDyno.Torque > lPeakTorque Then
 
                             lPeakTorque = lDyno.Torque
-                            Invoke_Update(lblDynoTorque, _
+                            Invoke_Update(TorqueLabel, _
                                           String.Format("{0} @ {1} RPM", _
                                                         CInt(lPeakTorque), _
                                                         CInt(lRecordedEngineRpm)))
@@ -542,8 +534,8 @@ Partial Public Class frmMain
         ' to.
         Invoke_Update(DynoChart, 0)
         Invoke_Update(DynoChart, 1)
-        Invoke_Update(lblDynoHorsepower, "0 @ 0 RPM")
-        Invoke_Update(lblDynoTorque, "0 @ 0 RPM")
+        Invoke_Update(HorsepowerLabel, "0 @ 0 RPM")
+        Invoke_Update(TorqueLabel, "0 @ 0 RPM")
 
     End Sub
 
@@ -594,11 +586,11 @@ Partial Public Class frmMain
         ' Without a loaded profile the dyno fields keep their current values.
         If SessionInfo IsNot Nothing Then
 
-            neDynoWeight.Value = SessionInfo.VehicleWeight
-            cboDynoWeightMeasurement.Text = SessionInfo.VehicleWeightMeasurement
-            txtDynoTireWidth.Text = CStr(SessionInfo.VehicleTireWidth)
-            txtDynoAspectRatio.Text = CStr(SessionInfo.VehicleAspectRatio)
-            txtDynoWheelDiameter.Text = CStr(SessionInfo.VehicleTireDiameter)
+            DynoWeightEditor.Value = SessionInfo.VehicleWeight
+            DynoWeightUnitCombo.Text = SessionInfo.VehicleWeightMeasurement
+            TireWidthTextBox.Text = CStr(SessionInfo.VehicleTireWidth)
+            AspectRatioTextBox.Text = CStr(SessionInfo.VehicleAspectRatio)
+            WheelDiameterTextBox.Text = CStr(SessionInfo.VehicleTireDiameter)
         End If
 
     End Sub
@@ -607,13 +599,13 @@ Partial Public Class frmMain
     '''   Saves the vehicle weight.
     ''' </summary>
     '''
-    Private Sub OnDynoWeightChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles neDynoWeight.Validated
+    Private Sub OnDynoWeightChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles DynoWeightEditor.Validated
 
         Try
 
             ' CInt of an empty editor (Nothing) gives 0, so clearing the field saves a weight of
             ' 0.
-            SessionInfo.VehicleWeight = CInt(neDynoWeight.Value)
+            SessionInfo.VehicleWeight = CInt(DynoWeightEditor.Value)
             SessionInfo.SaveToXml()
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.67", True)
@@ -625,11 +617,11 @@ Partial Public Class frmMain
     '''   Saves the vehicle weight measurement.
     ''' </summary>
     '''
-    Private Sub OnDynoWeightUnitChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles cboDynoWeightMeasurement.Validated
+    Private Sub OnDynoWeightUnitChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles DynoWeightUnitCombo.Validated
 
         Try
 
-            SessionInfo.VehicleWeightMeasurement = cboDynoWeightMeasurement.Text
+            SessionInfo.VehicleWeightMeasurement = DynoWeightUnitCombo.Text
             SessionInfo.SaveToXml()
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.68", True)
@@ -641,20 +633,20 @@ Partial Public Class frmMain
     '''   Saves the tire width.
     ''' </summary>
     '''
-    Private Sub OnTireWidthChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles txtDynoTireWidth.Validated
+    Private Sub OnTireWidthChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles TireWidthTextBox.Validated
 
         Try
 
             ' Passing the property ByRef makes VB copy TryParse's result back. A failed parse
             ' therefore also sets VehicleTireWidth to 0, but that value is not saved here.
-            If Integer.TryParse(txtDynoTireWidth.Text, SessionInfo.VehicleTireWidth) = True Then
+            If Integer.TryParse(TireWidthTextBox.Text, SessionInfo.VehicleTireWidth) = True Then
 
                 'Save new tire width settings
                 SessionInfo.SaveToXml()
             Else
 
                 'Ignore entry and set to default
-                txtDynoTireWidth.Text = 0
+                TireWidthTextBox.Text = 0
             End If
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.69", True)
@@ -666,20 +658,20 @@ Partial Public Class frmMain
     '''   Saves the tire aspect ratio.
     ''' </summary>
     '''
-    Private Sub OnAspectRatioChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles txtDynoAspectRatio.Validated
+    Private Sub OnAspectRatioChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles AspectRatioTextBox.Validated
 
         Try
 
             ' As with tire width, a failed parse leaves VehicleAspectRatio at 0 in memory,
             ' unsaved.
-            If Integer.TryParse(txtDynoAspectRatio.Text, SessionInfo.VehicleAspectRatio) = True Then
+            If Integer.TryParse(AspectRatioTextBox.Text, SessionInfo.VehicleAspectRatio) = True Then
 
                 'Save new tire Ratio settings
                 SessionInfo.SaveToXml()
             Else
 
                 'Ignore entry and set to default
-                txtDynoAspectRatio.Text = 0
+                AspectRatioTextBox.Text = 0
             End If
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.70", True)
@@ -691,20 +683,20 @@ Partial Public Class frmMain
     '''   Saves the wheel diameter.
     ''' </summary>
     '''
-    Private Sub OnWheelDiameterChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles txtDynoWheelDiameter.Validated
+    Private Sub OnWheelDiameterChanged(ByVal _sender As Object, ByVal _e As EventArgs) Handles WheelDiameterTextBox.Validated
 
         Try
 
             ' As with tire width, a failed parse leaves VehicleTireDiameter at 0 in memory,
             ' unsaved.
-            If Integer.TryParse(txtDynoWheelDiameter.Text, SessionInfo.VehicleTireDiameter) = True Then
+            If Integer.TryParse(WheelDiameterTextBox.Text, SessionInfo.VehicleTireDiameter) = True Then
 
                 'Save new tire diameter settings
                 SessionInfo.SaveToXml()
             Else
 
                 'Ignore entry and set to default
-                txtDynoWheelDiameter.Text = 0
+                WheelDiameterTextBox.Text = 0
             End If
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.71", True)
@@ -768,7 +760,7 @@ Partial Public Class frmMain
     '''   Saves the data log to a file.
     ''' </summary>
     '''
-    Private Sub OnExportDataLogClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles btnDataLogSave.Click
+    Private Sub OnExportDataLogClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles DataLogSaveButton.Click
 
         ExportDataLogToFile()
 
@@ -839,7 +831,7 @@ Partial Public Class frmMain
 
             ' Index 1 gives the raw file time, 2 the file-time ticks since ElapsedTicks, and 3 the
             ' same interval in seconds. Any other index gives the local date/time text.
-            Select Case cboDataLogTimeStamp.SelectedIndex
+            Select Case DataLogTimeStampCombo.SelectedIndex
 
                 Case 1
 
@@ -873,7 +865,7 @@ Partial Public Class frmMain
 
             ' In direct mode rows go straight to the file and never reach LogTable, so grid
             ' export, clear and print do not see them.
-            If chkDataLogDirectFile.Checked = True Then
+            If DirectFileCheck.Checked = True Then
 
                 'Write the data directly to the selected file
                 If LogWriter Is Nothing Then
@@ -906,9 +898,9 @@ Partial Public Class frmMain
     '''   Stores whether the data log is written directly to a file.
     ''' </summary>
     '''
-    Private Sub OnDataLogDirectFileChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles chkDataLogDirectFile.CheckedChanged
+    Private Sub OnDataLogDirectFileChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles DirectFileCheck.CheckedChanged
 
-        IsDataLogging = chkDataLogDirectFile.Checked
+        IsDataLogging = DirectFileCheck.Checked
 
     End Sub
 
@@ -916,10 +908,10 @@ Partial Public Class frmMain
     '''   Stores the selected data log time stamp mode.
     ''' </summary>
     '''
-    Private Sub OnDataLogTimeStampChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles cboDataLogTimeStamp.ValueChanged
+    Private Sub OnDataLogTimeStampChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles DataLogTimeStampCombo.ValueChanged
 
         ' The combo value is converted to Short and then to TimeStampMode.
-        DataLogTimeStamp = CType(CShort(cboDataLogTimeStamp.Value), UnitConverter.TimeStampMode)
+        DataLogTimeStamp = CType(CShort(DataLogTimeStampCombo.Value), UnitConverter.TimeStampMode)
 
     End Sub
 
@@ -972,7 +964,7 @@ Partial Public Class frmMain
             If lFileName.Length > 0 Then
                 LogWriter = New StreamWriter(lFileName)
             Else
-                chkDataLogDirectFile.Checked = False
+                DirectFileCheck.Checked = False
             End If
         Catch ex As Exception
 
@@ -1009,7 +1001,7 @@ Partial Public Class frmMain
             If lPageSetup.ShowDialog(Me) = DialogResult.OK Then
 
                 'Setup print preview page setup
-                grdDataLog.PrintPreview(grdDataLog.DisplayLayout, lPrintDocument)
+                DataLogGrid.PrintPreview(DataLogGrid.DisplayLayout, lPrintDocument)
             End If
         Catch ex As Exception
 
@@ -1022,7 +1014,7 @@ Partial Public Class frmMain
     '''   Configures the print preview of the data log.
     ''' </summary>
     '''
-    Private Sub DataLogPrintPreviewSetup(ByVal _Sender As Object, ByVal _Event As CancelablePrintPreviewEventArgs) Handles grdDataLog.InitializePrintPreview, grdFreezeFrame.InitializePrintPreview
+    Private Sub DataLogPrintPreviewSetup(ByVal _Sender As Object, ByVal _Event As CancelablePrintPreviewEventArgs) Handles DataLogGrid.InitializePrintPreview, FreezeFrameGrid.InitializePrintPreview
 
         Try
 
@@ -1035,7 +1027,7 @@ Partial Public Class frmMain
             _Event.PrintPreviewSettings.DialogHeight = SystemInformation.WorkingArea.Height
 
             'Configure the print preview settings for the Data-log (or the freeze frame)
-            Dim lTitle As String = If(_Sender Is grdFreezeFrame, "Garleno Freeze Frame " & FreezeFrameDtcLabel.Text, "Garleno Data Log")
+            Dim lTitle As String = If(_Sender Is FreezeFrameGrid, "Garleno Freeze Frame " & FreezeFrameDtcLabel.Text, "Garleno Data Log")
             _Event.DefaultLogicalPageLayoutInfo.FitWidthToPages = 1
             _Event.DefaultLogicalPageLayoutInfo.PageHeader = lTitle
             _Event.DefaultLogicalPageLayoutInfo.PageHeaderHeight = 40

@@ -13,113 +13,113 @@ Partial Public Class frmMain
     Private Sub InitializeComponent()
         Me.Components = New System.ComponentModel.Container()
         Me.ToolbarsManager = New UltraToolbarsManager(Me.Components)
-        Me._frmMain_Fill_Panel = New System.Windows.Forms.Panel()
+        Me.FillPanel = New System.Windows.Forms.Panel()
         Me.LeftDockArea = New UltraToolbarsDockArea()
         Me.RightDockArea = New UltraToolbarsDockArea()
         Me.TopDockArea = New UltraToolbarsDockArea()
         Me.BottomDockArea = New UltraToolbarsDockArea()
-        Me.sbMain = New Infragistics.Win.UltraWinStatusBar.UltraStatusBar()
-        Me.tcMain = New UltraTabControl()
-        Me.UltraToolTipManager1 = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager()
-        Me.tpMainMain = New UltraTabPageControl()
+        Me.StatusBar = New Infragistics.Win.UltraWinStatusBar.UltraStatusBar()
+        Me.MainTabs = New UltraTabControl()
+        Me.ToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager()
+        Me.MainTab = New UltraTabPageControl()
         Me.MainPidGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.pnlMainBottom = New System.Windows.Forms.Panel()
-        Me.chkMainAllSupported = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
-        Me.chkMainShowNotSupported = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
-        Me.tpMainGauges = New UltraTabPageControl()
-        Me.tpMainCharts = New UltraTabPageControl()
-        Me.tpMainDataLog = New UltraTabPageControl()
-        Me.grdDataLog = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.BottomPanel = New System.Windows.Forms.Panel()
+        Me.AllSupportedCheck = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.ShowNotSupportedCheck = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.GaugesTab = New UltraTabPageControl()
+        Me.ChartsTab = New UltraTabPageControl()
+        Me.DataLogTab = New UltraTabPageControl()
+        Me.DataLogGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
         Me.DataLogBottomPanel = New System.Windows.Forms.Panel()
-        Me.btnDataLogSave = New Infragistics.Win.Misc.UltraButton()
+        Me.DataLogSaveButton = New Infragistics.Win.Misc.UltraButton()
         Me.DataLogClearButton = New Infragistics.Win.Misc.UltraButton()
-        Me.chkDataLogDirectFile = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.DirectFileCheck = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.DataLogTimeStampLabel = New System.Windows.Forms.Label()
-        Me.cboDataLogTimeStamp = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
-        Me.tpMainTroubleCodes = New UltraTabPageControl()
-        Me.pnlTroubleCodesLeft = New System.Windows.Forms.Panel()
-        Me.picTroubleCodesMIL = New System.Windows.Forms.PictureBox()
-        Me.lblTroubleCodesDTCCount = New Infragistics.Win.Misc.UltraLabel()
-        Me.txtTroubleCodesDTCCount = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.lblTroubleCodesPendingDTCCount = New Infragistics.Win.Misc.UltraLabel()
-        Me.txtTroubleCodesPendingDTCCount = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.btnTroubleCodesDTCRefresh = New Infragistics.Win.Misc.UltraButton()
-        Me.btnTroubleCodesPendingDTCRefresh = New Infragistics.Win.Misc.UltraButton()
-        Me.btnTroubleCodesDTCClear = New Infragistics.Win.Misc.UltraButton()
-        Me.spltTroubleCodes = New System.Windows.Forms.SplitContainer()
-        Me.gbTroubleCodesDTCs = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.grdTroubleCodesCurrent = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.gbTroubleCodesPendingDTCs = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.grdTroubleCodesPending = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.tpMainFreezeFrame = New UltraTabPageControl()
-        Me.pnlFreezeFrameTop = New System.Windows.Forms.Panel()
-        Me.lblFreezeFrameNumber = New Infragistics.Win.Misc.UltraLabel()
-        Me.neFreezeFrameNo = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
+        Me.DataLogTimeStampCombo = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
+        Me.TroubleCodesTab = New UltraTabPageControl()
+        Me.TroubleCodesLeftPanel = New System.Windows.Forms.Panel()
+        Me.TroubleCodesMilPicture = New System.Windows.Forms.PictureBox()
+        Me.DtcCountLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.DtcCountTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.PendingDtcCountLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.PendingDtcCountTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.DtcRefreshButton = New Infragistics.Win.Misc.UltraButton()
+        Me.PendingDtcRefreshButton = New Infragistics.Win.Misc.UltraButton()
+        Me.DtcClearButton = New Infragistics.Win.Misc.UltraButton()
+        Me.TroubleCodesSplitter = New System.Windows.Forms.SplitContainer()
+        Me.DtcsGroupBox = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.CurrentDtcGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.PendingDtcsGroupBox = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.PendingDtcGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.FreezeFrameTab = New UltraTabPageControl()
+        Me.FreezeFrameTopPanel = New System.Windows.Forms.Panel()
+        Me.FreezeFrameNumberLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.FreezeFrameNumberEditor = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.FreezeFrameReadButton = New Infragistics.Win.Misc.UltraButton()
         Me.FreezeFramePrintButton = New Infragistics.Win.Misc.UltraButton()
-        Me.lblFreezeFrameDTCFault = New Infragistics.Win.Misc.UltraLabel()
+        Me.FreezeFrameDtcFaultLabel = New Infragistics.Win.Misc.UltraLabel()
         Me.FreezeFrameDtcLabel = New Infragistics.Win.Misc.UltraLabel()
         Me.FreezeFrameDtcDescriptionLabel = New Infragistics.Win.Misc.UltraLabel()
-        Me.grdFreezeFrame = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.tpMainTesting = New UltraTabPageControl()
-        Me.spltTesting = New System.Windows.Forms.SplitContainer()
-        Me.grdTestingContinuous = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.grdTestingNonContinuous = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.pnlTestingBottom = New System.Windows.Forms.Panel()
-        Me.cboMonitorStatus = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
-        Me.btnTestingRefresh = New Infragistics.Win.Misc.UltraButton()
-        Me.lblTestingOBDTypeLabel = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblTestingOBDType = New Infragistics.Win.Misc.UltraLabel()
+        Me.FreezeFrameGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.TestingTab = New UltraTabPageControl()
+        Me.TestingSplitter = New System.Windows.Forms.SplitContainer()
+        Me.ContinuousTestGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.NonContinuousTestGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.TestingBottomPanel = New System.Windows.Forms.Panel()
+        Me.MonitorStatusCombo = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
+        Me.TestingRefreshButton = New Infragistics.Win.Misc.UltraButton()
+        Me.ObdTypeCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.ObdTypeLabel = New Infragistics.Win.Misc.UltraLabel()
         Me.O2SensorsTab = New UltraTabPageControl()
         Me.O2SensorTopPanel = New System.Windows.Forms.Panel()
-        Me.cboO2Sensor = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
-        Me.btnO2SensorTestRead = New Infragistics.Win.Misc.UltraButton()
+        Me.O2SensorCombo = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
+        Me.O2SensorTestReadButton = New Infragistics.Win.Misc.UltraButton()
         Me.O2SensorTestResultsLabel = New Infragistics.Win.Misc.UltraLabel()
-        Me.grdO2Sensors = New Infragistics.Win.UltraWinGrid.UltraGrid()
-        Me.tpMainQuarterMile = New UltraTabPageControl()
-        Me.gcQuarterMileTime = New Dundas.Gauges.WinControl.GaugeContainer()
-        Me.gcQuarterMileSpeed = New Dundas.Gauges.WinControl.GaugeContainer()
+        Me.O2SensorsGrid = New Infragistics.Win.UltraWinGrid.UltraGrid()
+        Me.QuarterMileTab = New UltraTabPageControl()
+        Me.QuarterMileTimeGauge = New Dundas.Gauges.WinControl.GaugeContainer()
+        Me.QuarterMileSpeedGauge = New Dundas.Gauges.WinControl.GaugeContainer()
         Me.QuarterMileRightPanel = New System.Windows.Forms.Panel()
-        Me.gbQuarterMileTimes = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblQuarterMileCurrentSpeed = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel3 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblQuarterMile60Time = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel4 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblQuarterMile8Time = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel5 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblQuarterMile8Speed = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel6 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblQuarterMile4Time = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel7 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblQuarterMile4Speed = New Infragistics.Win.Misc.UltraLabel()
-        Me.btnQuarterMileStart = New Infragistics.Win.Misc.UltraButton()
-        Me.tpMainDyno = New UltraTabPageControl()
+        Me.QuarterMileTimesGroupBox = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.CurrentSpeedCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.CurrentSpeedLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter60TimeCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter60TimeLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter8TimeCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter8TimeLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter8SpeedCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter8SpeedLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter4TimeCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter4TimeLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter4SpeedCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.Quarter4SpeedLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.QuarterMileStartButton = New Infragistics.Win.Misc.UltraButton()
+        Me.DynoTab = New UltraTabPageControl()
         Me.DynoChart = New Dundas.Charting.WinControl.Chart()
         Me.DynoRightPanel = New System.Windows.Forms.Panel()
-        Me.gbDynoData = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.UltraLabel8 = New Infragistics.Win.Misc.UltraLabel()
-        Me.neDynoWeight = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
-        Me.cboDynoWeightMeasurement = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
-        Me.UltraLabel11 = New Infragistics.Win.Misc.UltraLabel()
-        Me.txtDynoTireWidth = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.UltraLabel10 = New Infragistics.Win.Misc.UltraLabel()
-        Me.txtDynoAspectRatio = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.UltraLabel9 = New Infragistics.Win.Misc.UltraLabel()
-        Me.txtDynoWheelDiameter = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.UltraLabel12 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblDynoHorsepower = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel13 = New Infragistics.Win.Misc.UltraLabel()
-        Me.lblDynoTorque = New Infragistics.Win.Misc.UltraLabel()
-        Me.btnDynoStart = New Infragistics.Win.Misc.UltraButton()
-        Me.tpMainTerminal = New UltraTabPageControl()
-        Me.txtTerminal = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.DynoDataGroupBox = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.DynoWeightCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.DynoWeightEditor = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
+        Me.DynoWeightUnitCombo = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
+        Me.TireWidthCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.TireWidthTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.AspectRatioCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.AspectRatioTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.WheelDiameterCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.WheelDiameterTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.HorsepowerCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.HorsepowerLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.TorqueCaptionLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.TorqueLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.DynoStartButton = New Infragistics.Win.Misc.UltraButton()
+        Me.TerminalTab = New UltraTabPageControl()
+        Me.TerminalTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.TerminalBottomPanel = New System.Windows.Forms.Panel()
         Me.TerminalSendTextBox = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.TerminalSendButton = New Infragistics.Win.Misc.UltraButton()
         Me.ToolbarsManager.BeginInit()
-        Me.tcMain.BeginInit()
-        Me._frmMain_Fill_Panel.SuspendLayout()
+        Me.MainTabs.BeginInit()
+        Me.FillPanel.SuspendLayout()
         Me.SuspendLayout()
         '
         'ToolbarsManager
@@ -297,51 +297,51 @@ Partial Public Class frmMain
         Me.BottomDockArea.ToolbarsManager = Me.ToolbarsManager
         Me.BottomDockArea.Height = 0
         '
-        'sbMain
+        'StatusBar
         '
-        Me.sbMain.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.sbMain.Name = "sbMain"
-        Me.sbMain.Panels("ProgramStatus").Text = ""
+        Me.StatusBar.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.StatusBar.Name = "StatusBar"
+        Me.StatusBar.Panels("ProgramStatus").Text = ""
         '
-        '_frmMain_Fill_Panel
+        'FillPanel
         '
-        Me._frmMain_Fill_Panel.Controls.Add(Me.tcMain)
-        Me._frmMain_Fill_Panel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me._frmMain_Fill_Panel.Name = "_frmMain_Fill_Panel"
+        Me.FillPanel.Controls.Add(Me.MainTabs)
+        Me.FillPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.FillPanel.Name = "FillPanel"
         '
-        'tcMain
+        'MainTabs
         '
-        Me.tcMain.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.tcMain.Name = "tcMain"
+        Me.MainTabs.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MainTabs.Name = "MainTabs"
         Dim TabMain As New UltraTab()
         TabMain.Key = "Main"
         TabMain.Text = "Main"
-        TabMain.TabPage = Me.tpMainMain
+        TabMain.TabPage = Me.MainTab
         Dim TabGauges As New UltraTab()
         TabGauges.Key = "Gauges"
         TabGauges.Text = "Gauges"
-        TabGauges.TabPage = Me.tpMainGauges
+        TabGauges.TabPage = Me.GaugesTab
         Dim TabCharts As New UltraTab()
         TabCharts.Key = "Charts"
         TabCharts.Text = "Charts"
-        TabCharts.TabPage = Me.tpMainCharts
+        TabCharts.TabPage = Me.ChartsTab
         Dim TabDataLog As New UltraTab()
         TabDataLog.Key = "DataLog"
         TabDataLog.Text = "Data Log"
-        TabDataLog.TabPage = Me.tpMainDataLog
+        TabDataLog.TabPage = Me.DataLogTab
         Dim TabTroubleCodes As New UltraTab()
         TabTroubleCodes.Key = "TroubleCodes"
         TabTroubleCodes.Text = "Trouble Codes"
         TabTroubleCodes.ToolTipText = "Trouble Codes"
-        TabTroubleCodes.TabPage = Me.tpMainTroubleCodes
+        TabTroubleCodes.TabPage = Me.TroubleCodesTab
         Dim TabFreezeFrame As New UltraTab()
         TabFreezeFrame.Key = "FreezeFrame"
         TabFreezeFrame.Text = "Freeze Frame"
-        TabFreezeFrame.TabPage = Me.tpMainFreezeFrame
+        TabFreezeFrame.TabPage = Me.FreezeFrameTab
         Dim TabTesting As New UltraTab()
         TabTesting.Key = "Testing"
         TabTesting.Text = "Testing"
-        TabTesting.TabPage = Me.tpMainTesting
+        TabTesting.TabPage = Me.TestingTab
         Dim TabO2Sensors As New UltraTab()
         TabO2Sensors.Key = "O2Sensors"
         TabO2Sensors.Text = "O2 Sensors"
@@ -349,23 +349,23 @@ Partial Public Class frmMain
         Dim TabQuarterMile As New UltraTab()
         TabQuarterMile.Key = "QuarterMile"
         TabQuarterMile.Text = "Quarter Mile"
-        TabQuarterMile.TabPage = Me.tpMainQuarterMile
+        TabQuarterMile.TabPage = Me.QuarterMileTab
         Dim TabDyno As New UltraTab()
         TabDyno.Key = "Dyno"
         TabDyno.Text = "Dyno"
-        TabDyno.TabPage = Me.tpMainDyno
+        TabDyno.TabPage = Me.DynoTab
         Dim TabTerminal As New UltraTab()
         TabTerminal.Key = "Terminal"
         TabTerminal.Text = "Terminal"
-        TabTerminal.TabPage = Me.tpMainTerminal
-        Me.tcMain.Tabs.AddRange(New UltraTab() {TabMain, TabGauges, TabCharts, TabDataLog, TabTroubleCodes, TabFreezeFrame, TabTesting, _
+        TabTerminal.TabPage = Me.TerminalTab
+        Me.MainTabs.Tabs.AddRange(New UltraTab() {TabMain, TabGauges, TabCharts, TabDataLog, TabTroubleCodes, TabFreezeFrame, TabTesting, _
             TabO2Sensors, TabQuarterMile, TabDyno, TabTerminal})
         '
-        'tpMainMain
+        'MainTab
         '
-        Me.tpMainMain.Controls.Add(Me.MainPidGrid)
-        Me.tpMainMain.Controls.Add(Me.pnlMainBottom)
-        Me.tpMainMain.Name = "tpMainMain"
+        Me.MainTab.Controls.Add(Me.MainPidGrid)
+        Me.MainTab.Controls.Add(Me.BottomPanel)
+        Me.MainTab.Name = "MainTab"
         '
         'MainPidGrid
         '
@@ -383,171 +383,171 @@ Partial Public Class frmMain
         Me.MainPidGrid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainPidGrid.Name = "MainPidGrid"
         '
-        'pnlMainBottom
+        'BottomPanel
         '
-        Me.pnlMainBottom.Controls.Add(Me.chkMainAllSupported)
-        Me.pnlMainBottom.Controls.Add(Me.chkMainShowNotSupported)
-        Me.pnlMainBottom.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.pnlMainBottom.Height = 32
-        Me.pnlMainBottom.Name = "pnlMainBottom"
-        Me.chkMainAllSupported.Location = New System.Drawing.Point(8, 6)
-        Me.chkMainAllSupported.Name = "chkMainAllSupported"
-        Me.chkMainAllSupported.Size = New System.Drawing.Size(200, 20)
-        Me.chkMainAllSupported.Text = "Check all supported PIDs"
-        Me.chkMainShowNotSupported.Location = New System.Drawing.Point(220, 6)
-        Me.chkMainShowNotSupported.Name = "chkMainShowNotSupported"
-        Me.chkMainShowNotSupported.Size = New System.Drawing.Size(200, 20)
-        Me.chkMainShowNotSupported.Text = "Show not supported PIDs"
+        Me.BottomPanel.Controls.Add(Me.AllSupportedCheck)
+        Me.BottomPanel.Controls.Add(Me.ShowNotSupportedCheck)
+        Me.BottomPanel.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.BottomPanel.Height = 32
+        Me.BottomPanel.Name = "BottomPanel"
+        Me.AllSupportedCheck.Location = New System.Drawing.Point(8, 6)
+        Me.AllSupportedCheck.Name = "AllSupportedCheck"
+        Me.AllSupportedCheck.Size = New System.Drawing.Size(200, 20)
+        Me.AllSupportedCheck.Text = "Check all supported PIDs"
+        Me.ShowNotSupportedCheck.Location = New System.Drawing.Point(220, 6)
+        Me.ShowNotSupportedCheck.Name = "ShowNotSupportedCheck"
+        Me.ShowNotSupportedCheck.Size = New System.Drawing.Size(200, 20)
+        Me.ShowNotSupportedCheck.Text = "Show not supported PIDs"
         '
-        'tpMainGauges, tpMainCharts
+        'GaugesTab, ChartsTab
         '
-        Me.tpMainGauges.AutoScroll = True
-        Me.tpMainGauges.Name = "tpMainGauges"
-        Me.tpMainCharts.AutoScroll = True
-        Me.tpMainCharts.Name = "tpMainCharts"
+        Me.GaugesTab.AutoScroll = True
+        Me.GaugesTab.Name = "GaugesTab"
+        Me.ChartsTab.AutoScroll = True
+        Me.ChartsTab.Name = "ChartsTab"
         '
-        'tpMainDataLog
+        'DataLogTab
         '
-        Me.tpMainDataLog.Controls.Add(Me.grdDataLog)
-        Me.tpMainDataLog.Controls.Add(Me.DataLogBottomPanel)
-        Me.tpMainDataLog.Name = "tpMainDataLog"
+        Me.DataLogTab.Controls.Add(Me.DataLogGrid)
+        Me.DataLogTab.Controls.Add(Me.DataLogBottomPanel)
+        Me.DataLogTab.Name = "DataLogTab"
         Me.LogTable = New DataTable("DataLog")
         Me.LogTable.Columns.Add("Query", GetType(String))
         Me.LogTable.Columns.Add("Value", GetType(String))
         Me.LogTable.Columns.Add("Metric", GetType(Boolean))
         Me.LogTable.Columns.Add("TimeStamp", GetType(String))
-        Me.grdDataLog.DisplayLayout.Bands(0).Columns("TimeStamp").Header.Caption = "Time Stamp"
-        Me.grdDataLog.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
-        Me.grdDataLog.DataSource = Me.LogTable
-        Me.grdDataLog.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdDataLog.Name = "grdDataLog"
-        Me.DataLogBottomPanel.Controls.Add(Me.btnDataLogSave)
+        Me.DataLogGrid.DisplayLayout.Bands(0).Columns("TimeStamp").Header.Caption = "Time Stamp"
+        Me.DataLogGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
+        Me.DataLogGrid.DataSource = Me.LogTable
+        Me.DataLogGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataLogGrid.Name = "DataLogGrid"
+        Me.DataLogBottomPanel.Controls.Add(Me.DataLogSaveButton)
         Me.DataLogBottomPanel.Controls.Add(Me.DataLogClearButton)
-        Me.DataLogBottomPanel.Controls.Add(Me.chkDataLogDirectFile)
+        Me.DataLogBottomPanel.Controls.Add(Me.DirectFileCheck)
         Me.DataLogBottomPanel.Controls.Add(Me.DataLogTimeStampLabel)
-        Me.DataLogBottomPanel.Controls.Add(Me.cboDataLogTimeStamp)
+        Me.DataLogBottomPanel.Controls.Add(Me.DataLogTimeStampCombo)
         Me.DataLogBottomPanel.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.DataLogBottomPanel.Height = 36
         Me.DataLogBottomPanel.Name = "DataLogBottomPanel"
-        Me.btnDataLogSave.Location = New System.Drawing.Point(8, 6)
-        Me.btnDataLogSave.Name = "btnDataLogSave"
-        Me.btnDataLogSave.Size = New System.Drawing.Size(80, 24)
-        Me.btnDataLogSave.Text = "Save..."
+        Me.DataLogSaveButton.Location = New System.Drawing.Point(8, 6)
+        Me.DataLogSaveButton.Name = "DataLogSaveButton"
+        Me.DataLogSaveButton.Size = New System.Drawing.Size(80, 24)
+        Me.DataLogSaveButton.Text = "Save..."
         Me.DataLogClearButton.Location = New System.Drawing.Point(96, 6)
         Me.DataLogClearButton.Name = "DataLogClearButton"
         Me.DataLogClearButton.Size = New System.Drawing.Size(80, 24)
         Me.DataLogClearButton.Text = "Clear"
-        Me.chkDataLogDirectFile.Location = New System.Drawing.Point(190, 8)
-        Me.chkDataLogDirectFile.Name = "chkDataLogDirectFile"
-        Me.chkDataLogDirectFile.Size = New System.Drawing.Size(180, 20)
-        Me.chkDataLogDirectFile.Text = "Log straight to a file"
+        Me.DirectFileCheck.Location = New System.Drawing.Point(190, 8)
+        Me.DirectFileCheck.Name = "DirectFileCheck"
+        Me.DirectFileCheck.Size = New System.Drawing.Size(180, 20)
+        Me.DirectFileCheck.Text = "Log straight to a file"
         Me.DataLogTimeStampLabel.Location = New System.Drawing.Point(380, 10)
         Me.DataLogTimeStampLabel.Name = "DataLogTimeStampLabel"
         Me.DataLogTimeStampLabel.Size = New System.Drawing.Size(80, 20)
         Me.DataLogTimeStampLabel.Text = "Time stamp:"
-        Me.cboDataLogTimeStamp.Items.Add(CShort(0), "Date and Time")
-        Me.cboDataLogTimeStamp.Items.Add(CShort(1), "File Time")
-        Me.cboDataLogTimeStamp.Items.Add(CShort(2), "Ticks Since Start")
-        Me.cboDataLogTimeStamp.Items.Add(CShort(3), "Seconds Since Start")
-        Me.cboDataLogTimeStamp.Location = New System.Drawing.Point(460, 6)
-        Me.cboDataLogTimeStamp.Name = "cboDataLogTimeStamp"
-        Me.cboDataLogTimeStamp.Size = New System.Drawing.Size(180, 24)
+        Me.DataLogTimeStampCombo.Items.Add(CShort(0), "Date and Time")
+        Me.DataLogTimeStampCombo.Items.Add(CShort(1), "File Time")
+        Me.DataLogTimeStampCombo.Items.Add(CShort(2), "Ticks Since Start")
+        Me.DataLogTimeStampCombo.Items.Add(CShort(3), "Seconds Since Start")
+        Me.DataLogTimeStampCombo.Location = New System.Drawing.Point(460, 6)
+        Me.DataLogTimeStampCombo.Name = "DataLogTimeStampCombo"
+        Me.DataLogTimeStampCombo.Size = New System.Drawing.Size(180, 24)
         '
-        'tpMainTroubleCodes
+        'TroubleCodesTab
         '
-        Me.tpMainTroubleCodes.Controls.Add(Me.spltTroubleCodes)
-        Me.tpMainTroubleCodes.Controls.Add(Me.pnlTroubleCodesLeft)
-        Me.tpMainTroubleCodes.Name = "tpMainTroubleCodes"
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.picTroubleCodesMIL)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.lblTroubleCodesDTCCount)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.txtTroubleCodesDTCCount)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.lblTroubleCodesPendingDTCCount)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.txtTroubleCodesPendingDTCCount)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.btnTroubleCodesDTCRefresh)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.btnTroubleCodesPendingDTCRefresh)
-        Me.pnlTroubleCodesLeft.Controls.Add(Me.btnTroubleCodesDTCClear)
-        Me.pnlTroubleCodesLeft.Dock = System.Windows.Forms.DockStyle.Left
-        Me.pnlTroubleCodesLeft.Name = "pnlTroubleCodesLeft"
-        Me.pnlTroubleCodesLeft.Width = 200
-        Me.picTroubleCodesMIL.Location = New System.Drawing.Point(8, 8)
-        Me.picTroubleCodesMIL.Name = "picTroubleCodesMIL"
-        Me.picTroubleCodesMIL.Size = New System.Drawing.Size(50, 50)
-        Me.lblTroubleCodesDTCCount.Location = New System.Drawing.Point(8, 70)
-        Me.lblTroubleCodesDTCCount.Name = "lblTroubleCodesDTCCount"
-        Me.lblTroubleCodesDTCCount.Size = New System.Drawing.Size(110, 20)
-        Me.lblTroubleCodesDTCCount.Text = "Trouble codes:"
-        Me.txtTroubleCodesDTCCount.Location = New System.Drawing.Point(120, 68)
-        Me.txtTroubleCodesDTCCount.Name = "txtTroubleCodesDTCCount"
-        Me.txtTroubleCodesDTCCount.ReadOnly = True
-        Me.txtTroubleCodesDTCCount.Size = New System.Drawing.Size(60, 20)
-        Me.lblTroubleCodesPendingDTCCount.Location = New System.Drawing.Point(8, 96)
-        Me.lblTroubleCodesPendingDTCCount.Name = "lblTroubleCodesPendingDTCCount"
-        Me.lblTroubleCodesPendingDTCCount.Size = New System.Drawing.Size(110, 20)
-        Me.lblTroubleCodesPendingDTCCount.Text = "Pending codes:"
-        Me.txtTroubleCodesPendingDTCCount.Location = New System.Drawing.Point(120, 94)
-        Me.txtTroubleCodesPendingDTCCount.Name = "txtTroubleCodesPendingDTCCount"
-        Me.txtTroubleCodesPendingDTCCount.ReadOnly = True
-        Me.txtTroubleCodesPendingDTCCount.Size = New System.Drawing.Size(60, 20)
-        Me.btnTroubleCodesDTCRefresh.Location = New System.Drawing.Point(8, 130)
-        Me.btnTroubleCodesDTCRefresh.Name = "btnTroubleCodesDTCRefresh"
-        Me.btnTroubleCodesDTCRefresh.Size = New System.Drawing.Size(172, 26)
-        Me.btnTroubleCodesDTCRefresh.Text = "Read Trouble Codes"
-        Me.btnTroubleCodesPendingDTCRefresh.Location = New System.Drawing.Point(8, 162)
-        Me.btnTroubleCodesPendingDTCRefresh.Name = "btnTroubleCodesPendingDTCRefresh"
-        Me.btnTroubleCodesPendingDTCRefresh.Size = New System.Drawing.Size(172, 26)
-        Me.btnTroubleCodesPendingDTCRefresh.Text = "Read Pending Codes"
-        Me.btnTroubleCodesDTCClear.Location = New System.Drawing.Point(8, 194)
-        Me.btnTroubleCodesDTCClear.Name = "btnTroubleCodesDTCClear"
-        Me.btnTroubleCodesDTCClear.Size = New System.Drawing.Size(172, 26)
-        Me.btnTroubleCodesDTCClear.Text = "Clear Trouble Codes..."
-        Me.spltTroubleCodes.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.spltTroubleCodes.Name = "spltTroubleCodes"
-        Me.spltTroubleCodes.Orientation = System.Windows.Forms.Orientation.Horizontal
-        Me.spltTroubleCodes.Panel1.Controls.Add(Me.gbTroubleCodesDTCs)
-        Me.spltTroubleCodes.Panel2.Controls.Add(Me.gbTroubleCodesPendingDTCs)
-        Me.gbTroubleCodesDTCs.Controls.Add(Me.grdTroubleCodesCurrent)
-        Me.gbTroubleCodesDTCs.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gbTroubleCodesDTCs.Name = "gbTroubleCodesDTCs"
-        Me.gbTroubleCodesDTCs.Text = "Trouble Codes"
-        Me.gbTroubleCodesPendingDTCs.Controls.Add(Me.grdTroubleCodesPending)
-        Me.gbTroubleCodesPendingDTCs.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gbTroubleCodesPendingDTCs.Name = "gbTroubleCodesPendingDTCs"
-        Me.gbTroubleCodesPendingDTCs.Text = "Pending Trouble Codes"
+        Me.TroubleCodesTab.Controls.Add(Me.TroubleCodesSplitter)
+        Me.TroubleCodesTab.Controls.Add(Me.TroubleCodesLeftPanel)
+        Me.TroubleCodesTab.Name = "TroubleCodesTab"
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.TroubleCodesMilPicture)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.DtcCountLabel)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.DtcCountTextBox)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.PendingDtcCountLabel)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.PendingDtcCountTextBox)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.DtcRefreshButton)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.PendingDtcRefreshButton)
+        Me.TroubleCodesLeftPanel.Controls.Add(Me.DtcClearButton)
+        Me.TroubleCodesLeftPanel.Dock = System.Windows.Forms.DockStyle.Left
+        Me.TroubleCodesLeftPanel.Name = "TroubleCodesLeftPanel"
+        Me.TroubleCodesLeftPanel.Width = 200
+        Me.TroubleCodesMilPicture.Location = New System.Drawing.Point(8, 8)
+        Me.TroubleCodesMilPicture.Name = "TroubleCodesMilPicture"
+        Me.TroubleCodesMilPicture.Size = New System.Drawing.Size(50, 50)
+        Me.DtcCountLabel.Location = New System.Drawing.Point(8, 70)
+        Me.DtcCountLabel.Name = "DtcCountLabel"
+        Me.DtcCountLabel.Size = New System.Drawing.Size(110, 20)
+        Me.DtcCountLabel.Text = "Trouble codes:"
+        Me.DtcCountTextBox.Location = New System.Drawing.Point(120, 68)
+        Me.DtcCountTextBox.Name = "DtcCountTextBox"
+        Me.DtcCountTextBox.ReadOnly = True
+        Me.DtcCountTextBox.Size = New System.Drawing.Size(60, 20)
+        Me.PendingDtcCountLabel.Location = New System.Drawing.Point(8, 96)
+        Me.PendingDtcCountLabel.Name = "PendingDtcCountLabel"
+        Me.PendingDtcCountLabel.Size = New System.Drawing.Size(110, 20)
+        Me.PendingDtcCountLabel.Text = "Pending codes:"
+        Me.PendingDtcCountTextBox.Location = New System.Drawing.Point(120, 94)
+        Me.PendingDtcCountTextBox.Name = "PendingDtcCountTextBox"
+        Me.PendingDtcCountTextBox.ReadOnly = True
+        Me.PendingDtcCountTextBox.Size = New System.Drawing.Size(60, 20)
+        Me.DtcRefreshButton.Location = New System.Drawing.Point(8, 130)
+        Me.DtcRefreshButton.Name = "DtcRefreshButton"
+        Me.DtcRefreshButton.Size = New System.Drawing.Size(172, 26)
+        Me.DtcRefreshButton.Text = "Read Trouble Codes"
+        Me.PendingDtcRefreshButton.Location = New System.Drawing.Point(8, 162)
+        Me.PendingDtcRefreshButton.Name = "PendingDtcRefreshButton"
+        Me.PendingDtcRefreshButton.Size = New System.Drawing.Size(172, 26)
+        Me.PendingDtcRefreshButton.Text = "Read Pending Codes"
+        Me.DtcClearButton.Location = New System.Drawing.Point(8, 194)
+        Me.DtcClearButton.Name = "DtcClearButton"
+        Me.DtcClearButton.Size = New System.Drawing.Size(172, 26)
+        Me.DtcClearButton.Text = "Clear Trouble Codes..."
+        Me.TroubleCodesSplitter.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TroubleCodesSplitter.Name = "TroubleCodesSplitter"
+        Me.TroubleCodesSplitter.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.TroubleCodesSplitter.Panel1.Controls.Add(Me.DtcsGroupBox)
+        Me.TroubleCodesSplitter.Panel2.Controls.Add(Me.PendingDtcsGroupBox)
+        Me.DtcsGroupBox.Controls.Add(Me.CurrentDtcGrid)
+        Me.DtcsGroupBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DtcsGroupBox.Name = "DtcsGroupBox"
+        Me.DtcsGroupBox.Text = "Trouble Codes"
+        Me.PendingDtcsGroupBox.Controls.Add(Me.PendingDtcGrid)
+        Me.PendingDtcsGroupBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PendingDtcsGroupBox.Name = "PendingDtcsGroupBox"
+        Me.PendingDtcsGroupBox.Text = "Pending Trouble Codes"
         Dim CurrentCodesTable As New DataTable("TroubleCodes")
         CurrentCodesTable.Columns.Add("Code", GetType(String))
         CurrentCodesTable.Columns.Add("Description", GetType(String))
         CurrentCodesTable.Columns.Add("Status", GetType(String))
-        Me.grdTroubleCodesCurrent.DataSource = CurrentCodesTable
-        Me.grdTroubleCodesCurrent.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdTroubleCodesCurrent.Name = "grdTroubleCodesCurrent"
-        Me.grdTroubleCodesPending.DataSource = CurrentCodesTable.Clone()
-        Me.grdTroubleCodesPending.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdTroubleCodesPending.Name = "grdTroubleCodesPending"
+        Me.CurrentDtcGrid.DataSource = CurrentCodesTable
+        Me.CurrentDtcGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CurrentDtcGrid.Name = "CurrentDtcGrid"
+        Me.PendingDtcGrid.DataSource = CurrentCodesTable.Clone()
+        Me.PendingDtcGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PendingDtcGrid.Name = "PendingDtcGrid"
         '
-        'tpMainFreezeFrame
+        'FreezeFrameTab
         '
-        Me.tpMainFreezeFrame.Controls.Add(Me.grdFreezeFrame)
-        Me.tpMainFreezeFrame.Controls.Add(Me.pnlFreezeFrameTop)
-        Me.tpMainFreezeFrame.Name = "tpMainFreezeFrame"
-        Me.pnlFreezeFrameTop.Controls.Add(Me.lblFreezeFrameNumber)
-        Me.pnlFreezeFrameTop.Controls.Add(Me.neFreezeFrameNo)
-        Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFrameReadButton)
-        Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFramePrintButton)
-        Me.pnlFreezeFrameTop.Controls.Add(Me.lblFreezeFrameDTCFault)
-        Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFrameDtcLabel)
-        Me.pnlFreezeFrameTop.Controls.Add(Me.FreezeFrameDtcDescriptionLabel)
-        Me.pnlFreezeFrameTop.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlFreezeFrameTop.Height = 64
-        Me.pnlFreezeFrameTop.Name = "pnlFreezeFrameTop"
-        Me.lblFreezeFrameNumber.Location = New System.Drawing.Point(8, 10)
-        Me.lblFreezeFrameNumber.Name = "lblFreezeFrameNumber"
-        Me.lblFreezeFrameNumber.Size = New System.Drawing.Size(90, 20)
-        Me.lblFreezeFrameNumber.Text = "Frame number:"
-        Me.neFreezeFrameNo.Location = New System.Drawing.Point(100, 8)
-        Me.neFreezeFrameNo.MaxValue = 255
-        Me.neFreezeFrameNo.MinValue = 0
-        Me.neFreezeFrameNo.Name = "neFreezeFrameNo"
-        Me.neFreezeFrameNo.Size = New System.Drawing.Size(60, 22)
+        Me.FreezeFrameTab.Controls.Add(Me.FreezeFrameGrid)
+        Me.FreezeFrameTab.Controls.Add(Me.FreezeFrameTopPanel)
+        Me.FreezeFrameTab.Name = "FreezeFrameTab"
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFrameNumberLabel)
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFrameNumberEditor)
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFrameReadButton)
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFramePrintButton)
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFrameDtcFaultLabel)
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFrameDtcLabel)
+        Me.FreezeFrameTopPanel.Controls.Add(Me.FreezeFrameDtcDescriptionLabel)
+        Me.FreezeFrameTopPanel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.FreezeFrameTopPanel.Height = 64
+        Me.FreezeFrameTopPanel.Name = "FreezeFrameTopPanel"
+        Me.FreezeFrameNumberLabel.Location = New System.Drawing.Point(8, 10)
+        Me.FreezeFrameNumberLabel.Name = "FreezeFrameNumberLabel"
+        Me.FreezeFrameNumberLabel.Size = New System.Drawing.Size(90, 20)
+        Me.FreezeFrameNumberLabel.Text = "Frame number:"
+        Me.FreezeFrameNumberEditor.Location = New System.Drawing.Point(100, 8)
+        Me.FreezeFrameNumberEditor.MaxValue = 255
+        Me.FreezeFrameNumberEditor.MinValue = 0
+        Me.FreezeFrameNumberEditor.Name = "FreezeFrameNumberEditor"
+        Me.FreezeFrameNumberEditor.Size = New System.Drawing.Size(60, 22)
         Me.FreezeFrameReadButton.Location = New System.Drawing.Point(170, 6)
         Me.FreezeFrameReadButton.Name = "FreezeFrameReadButton"
         Me.FreezeFrameReadButton.Size = New System.Drawing.Size(80, 26)
@@ -556,10 +556,10 @@ Partial Public Class frmMain
         Me.FreezeFramePrintButton.Name = "FreezeFramePrintButton"
         Me.FreezeFramePrintButton.Size = New System.Drawing.Size(80, 26)
         Me.FreezeFramePrintButton.Text = "Print..."
-        Me.lblFreezeFrameDTCFault.Location = New System.Drawing.Point(8, 38)
-        Me.lblFreezeFrameDTCFault.Name = "lblFreezeFrameDTCFault"
-        Me.lblFreezeFrameDTCFault.Size = New System.Drawing.Size(90, 20)
-        Me.lblFreezeFrameDTCFault.Text = "Stored by:"
+        Me.FreezeFrameDtcFaultLabel.Location = New System.Drawing.Point(8, 38)
+        Me.FreezeFrameDtcFaultLabel.Name = "FreezeFrameDtcFaultLabel"
+        Me.FreezeFrameDtcFaultLabel.Size = New System.Drawing.Size(90, 20)
+        Me.FreezeFrameDtcFaultLabel.Text = "Stored by:"
         Me.FreezeFrameDtcLabel.Location = New System.Drawing.Point(100, 38)
         Me.FreezeFrameDtcLabel.Name = "FreezeFrameDtcLabel"
         Me.FreezeFrameDtcLabel.Size = New System.Drawing.Size(60, 20)
@@ -568,22 +568,22 @@ Partial Public Class frmMain
         Me.FreezeFrameDtcDescriptionLabel.Size = New System.Drawing.Size(500, 20)
         Dim FreezeFrameTable As DataTable = ObdDevice.GetSupportedPIDs()
         FreezeFrameTable.Columns.Add("Value", GetType(String))
-        Me.grdFreezeFrame.DisplayLayout.Bands(0).Columns("SensorName").Header.Caption = "Sensor"
-        Me.grdFreezeFrame.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
-        Me.grdFreezeFrame.DataSource = FreezeFrameTable
-        Me.grdFreezeFrame.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdFreezeFrame.Name = "grdFreezeFrame"
+        Me.FreezeFrameGrid.DisplayLayout.Bands(0).Columns("SensorName").Header.Caption = "Sensor"
+        Me.FreezeFrameGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
+        Me.FreezeFrameGrid.DataSource = FreezeFrameTable
+        Me.FreezeFrameGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.FreezeFrameGrid.Name = "FreezeFrameGrid"
         '
-        'tpMainTesting
+        'TestingTab
         '
-        Me.tpMainTesting.Controls.Add(Me.spltTesting)
-        Me.tpMainTesting.Controls.Add(Me.pnlTestingBottom)
-        Me.tpMainTesting.Name = "tpMainTesting"
-        Me.spltTesting.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.spltTesting.Name = "spltTesting"
-        Me.spltTesting.Orientation = System.Windows.Forms.Orientation.Horizontal
-        Me.spltTesting.Panel1.Controls.Add(Me.grdTestingContinuous)
-        Me.spltTesting.Panel2.Controls.Add(Me.grdTestingNonContinuous)
+        Me.TestingTab.Controls.Add(Me.TestingSplitter)
+        Me.TestingTab.Controls.Add(Me.TestingBottomPanel)
+        Me.TestingTab.Name = "TestingTab"
+        Me.TestingSplitter.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TestingSplitter.Name = "TestingSplitter"
+        Me.TestingSplitter.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.TestingSplitter.Panel1.Controls.Add(Me.ContinuousTestGrid)
+        Me.TestingSplitter.Panel2.Controls.Add(Me.NonContinuousTestGrid)
         Dim ContinuousTestTable As New DataTable("ContinuousTests")
         ContinuousTestTable.Columns.Add("Supported", GetType(String))
         ContinuousTestTable.Columns.Add("Completed", GetType(String))
@@ -596,60 +596,60 @@ Partial Public Class frmMain
         For Each TestName As String In New String() {"Catalyst", "Heated Catalyst", "EVAP", "Secondary Air", "A/C Refrigerant", "O2 Sensor", "O2 Heater", "EGR"}
             NonContinuousTestTable.Rows.Add("", "", TestName)
         Next
-        Me.grdTestingContinuous.DisplayLayout.Bands(0).Columns("Test").Header.Caption = "Continuous Test"
-        Me.grdTestingContinuous.DisplayLayout.Bands(0).Columns("Test").Header.VisiblePosition = 0
-        Me.grdTestingContinuous.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
-        Me.grdTestingContinuous.DataSource = ContinuousTestTable
-        Me.grdTestingContinuous.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdTestingContinuous.Name = "grdTestingContinuous"
-        Me.grdTestingNonContinuous.DisplayLayout.Bands(0).Columns("Test").Header.Caption = "Non-Continuous Test"
-        Me.grdTestingNonContinuous.DisplayLayout.Bands(0).Columns("Test").Header.VisiblePosition = 0
-        Me.grdTestingNonContinuous.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
-        Me.grdTestingNonContinuous.DataSource = NonContinuousTestTable
-        Me.grdTestingNonContinuous.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdTestingNonContinuous.Name = "grdTestingNonContinuous"
-        Me.pnlTestingBottom.Controls.Add(Me.cboMonitorStatus)
-        Me.pnlTestingBottom.Controls.Add(Me.btnTestingRefresh)
-        Me.pnlTestingBottom.Controls.Add(Me.lblTestingOBDTypeLabel)
-        Me.pnlTestingBottom.Controls.Add(Me.lblTestingOBDType)
-        Me.pnlTestingBottom.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.pnlTestingBottom.Height = 36
-        Me.pnlTestingBottom.Name = "pnlTestingBottom"
-        Me.cboMonitorStatus.Items.Add(CByte(1), "Since Trouble Codes Cleared")
-        Me.cboMonitorStatus.Items.Add(CByte(65), "This Drive Cycle")
-        Me.cboMonitorStatus.Location = New System.Drawing.Point(8, 6)
-        Me.cboMonitorStatus.Name = "cboMonitorStatus"
-        Me.cboMonitorStatus.Size = New System.Drawing.Size(200, 24)
-        Me.btnTestingRefresh.Location = New System.Drawing.Point(216, 5)
-        Me.btnTestingRefresh.Name = "btnTestingRefresh"
-        Me.btnTestingRefresh.Size = New System.Drawing.Size(80, 26)
-        Me.btnTestingRefresh.Text = "Refresh"
-        Me.lblTestingOBDTypeLabel.Location = New System.Drawing.Point(320, 10)
-        Me.lblTestingOBDTypeLabel.Name = "lblTestingOBDTypeLabel"
-        Me.lblTestingOBDTypeLabel.Size = New System.Drawing.Size(70, 20)
-        Me.lblTestingOBDTypeLabel.Text = "OBD type:"
-        Me.lblTestingOBDType.Location = New System.Drawing.Point(390, 10)
-        Me.lblTestingOBDType.Name = "lblTestingOBDType"
-        Me.lblTestingOBDType.Size = New System.Drawing.Size(400, 20)
+        Me.ContinuousTestGrid.DisplayLayout.Bands(0).Columns("Test").Header.Caption = "Continuous Test"
+        Me.ContinuousTestGrid.DisplayLayout.Bands(0).Columns("Test").Header.VisiblePosition = 0
+        Me.ContinuousTestGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
+        Me.ContinuousTestGrid.DataSource = ContinuousTestTable
+        Me.ContinuousTestGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ContinuousTestGrid.Name = "ContinuousTestGrid"
+        Me.NonContinuousTestGrid.DisplayLayout.Bands(0).Columns("Test").Header.Caption = "Non-Continuous Test"
+        Me.NonContinuousTestGrid.DisplayLayout.Bands(0).Columns("Test").Header.VisiblePosition = 0
+        Me.NonContinuousTestGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
+        Me.NonContinuousTestGrid.DataSource = NonContinuousTestTable
+        Me.NonContinuousTestGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NonContinuousTestGrid.Name = "NonContinuousTestGrid"
+        Me.TestingBottomPanel.Controls.Add(Me.MonitorStatusCombo)
+        Me.TestingBottomPanel.Controls.Add(Me.TestingRefreshButton)
+        Me.TestingBottomPanel.Controls.Add(Me.ObdTypeCaptionLabel)
+        Me.TestingBottomPanel.Controls.Add(Me.ObdTypeLabel)
+        Me.TestingBottomPanel.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.TestingBottomPanel.Height = 36
+        Me.TestingBottomPanel.Name = "TestingBottomPanel"
+        Me.MonitorStatusCombo.Items.Add(CByte(1), "Since Trouble Codes Cleared")
+        Me.MonitorStatusCombo.Items.Add(CByte(65), "This Drive Cycle")
+        Me.MonitorStatusCombo.Location = New System.Drawing.Point(8, 6)
+        Me.MonitorStatusCombo.Name = "MonitorStatusCombo"
+        Me.MonitorStatusCombo.Size = New System.Drawing.Size(200, 24)
+        Me.TestingRefreshButton.Location = New System.Drawing.Point(216, 5)
+        Me.TestingRefreshButton.Name = "TestingRefreshButton"
+        Me.TestingRefreshButton.Size = New System.Drawing.Size(80, 26)
+        Me.TestingRefreshButton.Text = "Refresh"
+        Me.ObdTypeCaptionLabel.Location = New System.Drawing.Point(320, 10)
+        Me.ObdTypeCaptionLabel.Name = "ObdTypeCaptionLabel"
+        Me.ObdTypeCaptionLabel.Size = New System.Drawing.Size(70, 20)
+        Me.ObdTypeCaptionLabel.Text = "OBD type:"
+        Me.ObdTypeLabel.Location = New System.Drawing.Point(390, 10)
+        Me.ObdTypeLabel.Name = "ObdTypeLabel"
+        Me.ObdTypeLabel.Size = New System.Drawing.Size(400, 20)
         '
         'O2SensorsTab
         '
-        Me.O2SensorsTab.Controls.Add(Me.grdO2Sensors)
+        Me.O2SensorsTab.Controls.Add(Me.O2SensorsGrid)
         Me.O2SensorsTab.Controls.Add(Me.O2SensorTopPanel)
         Me.O2SensorsTab.Name = "O2SensorsTab"
-        Me.O2SensorTopPanel.Controls.Add(Me.cboO2Sensor)
-        Me.O2SensorTopPanel.Controls.Add(Me.btnO2SensorTestRead)
+        Me.O2SensorTopPanel.Controls.Add(Me.O2SensorCombo)
+        Me.O2SensorTopPanel.Controls.Add(Me.O2SensorTestReadButton)
         Me.O2SensorTopPanel.Controls.Add(Me.O2SensorTestResultsLabel)
         Me.O2SensorTopPanel.Dock = System.Windows.Forms.DockStyle.Top
         Me.O2SensorTopPanel.Height = 36
         Me.O2SensorTopPanel.Name = "O2SensorTopPanel"
-        Me.cboO2Sensor.Location = New System.Drawing.Point(8, 6)
-        Me.cboO2Sensor.Name = "cboO2Sensor"
-        Me.cboO2Sensor.Size = New System.Drawing.Size(200, 24)
-        Me.btnO2SensorTestRead.Location = New System.Drawing.Point(216, 5)
-        Me.btnO2SensorTestRead.Name = "btnO2SensorTestRead"
-        Me.btnO2SensorTestRead.Size = New System.Drawing.Size(80, 26)
-        Me.btnO2SensorTestRead.Text = "Read"
+        Me.O2SensorCombo.Location = New System.Drawing.Point(8, 6)
+        Me.O2SensorCombo.Name = "O2SensorCombo"
+        Me.O2SensorCombo.Size = New System.Drawing.Size(200, 24)
+        Me.O2SensorTestReadButton.Location = New System.Drawing.Point(216, 5)
+        Me.O2SensorTestReadButton.Name = "O2SensorTestReadButton"
+        Me.O2SensorTestReadButton.Size = New System.Drawing.Size(80, 26)
+        Me.O2SensorTestReadButton.Text = "Read"
         Me.O2SensorTestResultsLabel.Location = New System.Drawing.Point(310, 10)
         Me.O2SensorTestResultsLabel.Name = "O2SensorTestResultsLabel"
         Me.O2SensorTestResultsLabel.Size = New System.Drawing.Size(300, 20)
@@ -665,18 +665,18 @@ Partial Public Class frmMain
             "$08 Maximum sensor voltage for test cycle", "$09 Time between sensor transitions", "$0A Sensor period"}
             O2SensorTable.Rows.Add(TestName)
         Next
-        Me.grdO2Sensors.DisplayLayout.Bands(0).Columns("MinMaxLimits").Header.Caption = "Min / Max Limits"
-        Me.grdO2Sensors.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
-        Me.grdO2Sensors.DataSource = O2SensorTable
-        Me.grdO2Sensors.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.grdO2Sensors.Name = "grdO2Sensors"
+        Me.O2SensorsGrid.DisplayLayout.Bands(0).Columns("MinMaxLimits").Header.Caption = "Min / Max Limits"
+        Me.O2SensorsGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
+        Me.O2SensorsGrid.DataSource = O2SensorTable
+        Me.O2SensorsGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.O2SensorsGrid.Name = "O2SensorsGrid"
         '
-        'tpMainQuarterMile
+        'QuarterMileTab
         '
-        Me.tpMainQuarterMile.Controls.Add(Me.gcQuarterMileSpeed)
-        Me.tpMainQuarterMile.Controls.Add(Me.gcQuarterMileTime)
-        Me.tpMainQuarterMile.Controls.Add(Me.QuarterMileRightPanel)
-        Me.tpMainQuarterMile.Name = "tpMainQuarterMile"
+        Me.QuarterMileTab.Controls.Add(Me.QuarterMileSpeedGauge)
+        Me.QuarterMileTab.Controls.Add(Me.QuarterMileTimeGauge)
+        Me.QuarterMileTab.Controls.Add(Me.QuarterMileRightPanel)
+        Me.QuarterMileTab.Name = "QuarterMileTab"
         Dim QuarterMileTimeIndicator As New Dundas.Gauges.WinControl.NumericIndicator()
         QuarterMileTimeIndicator.Digits = 5
         QuarterMileTimeIndicator.Decimals = 3
@@ -684,85 +684,85 @@ Partial Public Class frmMain
         QuarterMileTimeIndicator.Location.Y = 10
         QuarterMileTimeIndicator.Size.Width = 90
         QuarterMileTimeIndicator.Size.Height = 80
-        Me.gcQuarterMileTime.NumericIndicators.Add(QuarterMileTimeIndicator)
-        Me.gcQuarterMileTime.Values.Add(New Dundas.Gauges.WinControl.InputValue() With {.Name = "Time"})
-        Me.gcQuarterMileTime.Dock = System.Windows.Forms.DockStyle.Top
-        Me.gcQuarterMileTime.Height = 100
-        Me.gcQuarterMileTime.Name = "gcQuarterMileTime"
+        Me.QuarterMileTimeGauge.NumericIndicators.Add(QuarterMileTimeIndicator)
+        Me.QuarterMileTimeGauge.Values.Add(New Dundas.Gauges.WinControl.InputValue() With {.Name = "Time"})
+        Me.QuarterMileTimeGauge.Dock = System.Windows.Forms.DockStyle.Top
+        Me.QuarterMileTimeGauge.Height = 100
+        Me.QuarterMileTimeGauge.Name = "QuarterMileTimeGauge"
         Dim QuarterMileSpeedGauge As New Dundas.Gauges.WinControl.CircularGauge() With {.Name = "Speed"}
         QuarterMileSpeedGauge.Scales.Add(New Dundas.Gauges.WinControl.CircularScale() With {.Name = "Speed", .Minimum = 0, .Maximum = 200})
         QuarterMileSpeedGauge.Scales(0).CustomLabels.Add(New Dundas.Gauges.WinControl.CustomLabel() With {.Name = "Title", .Text = "Speed"})
         QuarterMileSpeedGauge.Pointers.Add(New Dundas.Gauges.WinControl.CircularPointer() With {.Name = "Speed"})
-        Me.gcQuarterMileSpeed.CircularGauges.Add(QuarterMileSpeedGauge)
-        Me.gcQuarterMileSpeed.Values.Add(New Dundas.Gauges.WinControl.InputValue() With {.Name = "Speed"})
-        Me.gcQuarterMileSpeed.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gcQuarterMileSpeed.Name = "gcQuarterMileSpeed"
-        Me.QuarterMileRightPanel.Controls.Add(Me.gbQuarterMileTimes)
+        Me.QuarterMileSpeedGauge.CircularGauges.Add(QuarterMileSpeedGauge)
+        Me.QuarterMileSpeedGauge.Values.Add(New Dundas.Gauges.WinControl.InputValue() With {.Name = "Speed"})
+        Me.QuarterMileSpeedGauge.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.QuarterMileSpeedGauge.Name = "QuarterMileSpeedGauge"
+        Me.QuarterMileRightPanel.Controls.Add(Me.QuarterMileTimesGroupBox)
         Me.QuarterMileRightPanel.Dock = System.Windows.Forms.DockStyle.Right
         Me.QuarterMileRightPanel.Name = "QuarterMileRightPanel"
         Me.QuarterMileRightPanel.Width = 280
-        Me.gbQuarterMileTimes.Controls.Add(Me.UltraLabel2)
-        Me.gbQuarterMileTimes.Controls.Add(Me.lblQuarterMileCurrentSpeed)
-        Me.gbQuarterMileTimes.Controls.Add(Me.UltraLabel3)
-        Me.gbQuarterMileTimes.Controls.Add(Me.lblQuarterMile60Time)
-        Me.gbQuarterMileTimes.Controls.Add(Me.UltraLabel4)
-        Me.gbQuarterMileTimes.Controls.Add(Me.lblQuarterMile8Time)
-        Me.gbQuarterMileTimes.Controls.Add(Me.UltraLabel5)
-        Me.gbQuarterMileTimes.Controls.Add(Me.lblQuarterMile8Speed)
-        Me.gbQuarterMileTimes.Controls.Add(Me.UltraLabel6)
-        Me.gbQuarterMileTimes.Controls.Add(Me.lblQuarterMile4Time)
-        Me.gbQuarterMileTimes.Controls.Add(Me.UltraLabel7)
-        Me.gbQuarterMileTimes.Controls.Add(Me.lblQuarterMile4Speed)
-        Me.gbQuarterMileTimes.Controls.Add(Me.btnQuarterMileStart)
-        Me.gbQuarterMileTimes.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gbQuarterMileTimes.Name = "gbQuarterMileTimes"
-        Me.gbQuarterMileTimes.Text = "Quarter Mile"
-        Me.UltraLabel2.Location = New System.Drawing.Point(10, 24)
-        Me.UltraLabel2.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel2.Text = "Current speed:"
-        Me.lblQuarterMileCurrentSpeed.Location = New System.Drawing.Point(140, 24)
-        Me.lblQuarterMileCurrentSpeed.Name = "lblQuarterMileCurrentSpeed"
-        Me.lblQuarterMileCurrentSpeed.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel3.Location = New System.Drawing.Point(10, 50)
-        Me.UltraLabel3.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel3.Text = "0-60 time:"
-        Me.lblQuarterMile60Time.Location = New System.Drawing.Point(140, 50)
-        Me.lblQuarterMile60Time.Name = "lblQuarterMile60Time"
-        Me.lblQuarterMile60Time.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel4.Location = New System.Drawing.Point(10, 76)
-        Me.UltraLabel4.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel4.Text = "1/8 mile time:"
-        Me.lblQuarterMile8Time.Location = New System.Drawing.Point(140, 76)
-        Me.lblQuarterMile8Time.Name = "lblQuarterMile8Time"
-        Me.lblQuarterMile8Time.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel5.Location = New System.Drawing.Point(10, 102)
-        Me.UltraLabel5.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel5.Text = "1/8 mile speed:"
-        Me.lblQuarterMile8Speed.Location = New System.Drawing.Point(140, 102)
-        Me.lblQuarterMile8Speed.Name = "lblQuarterMile8Speed"
-        Me.lblQuarterMile8Speed.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel6.Location = New System.Drawing.Point(10, 128)
-        Me.UltraLabel6.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel6.Text = "1/4 mile time:"
-        Me.lblQuarterMile4Time.Location = New System.Drawing.Point(140, 128)
-        Me.lblQuarterMile4Time.Name = "lblQuarterMile4Time"
-        Me.lblQuarterMile4Time.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel7.Location = New System.Drawing.Point(10, 154)
-        Me.UltraLabel7.Size = New System.Drawing.Size(120, 20)
-        Me.UltraLabel7.Text = "1/4 mile speed:"
-        Me.lblQuarterMile4Speed.Location = New System.Drawing.Point(140, 154)
-        Me.lblQuarterMile4Speed.Name = "lblQuarterMile4Speed"
-        Me.lblQuarterMile4Speed.Size = New System.Drawing.Size(120, 20)
-        Me.btnQuarterMileStart.Location = New System.Drawing.Point(10, 190)
-        Me.btnQuarterMileStart.Name = "btnQuarterMileStart"
-        Me.btnQuarterMileStart.Size = New System.Drawing.Size(100, 28)
-        Me.btnQuarterMileStart.Text = "Start"
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.CurrentSpeedCaptionLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.CurrentSpeedLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter60TimeCaptionLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter60TimeLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter8TimeCaptionLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter8TimeLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter8SpeedCaptionLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter8SpeedLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter4TimeCaptionLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter4TimeLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter4SpeedCaptionLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.Quarter4SpeedLabel)
+        Me.QuarterMileTimesGroupBox.Controls.Add(Me.QuarterMileStartButton)
+        Me.QuarterMileTimesGroupBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.QuarterMileTimesGroupBox.Name = "QuarterMileTimesGroupBox"
+        Me.QuarterMileTimesGroupBox.Text = "Quarter Mile"
+        Me.CurrentSpeedCaptionLabel.Location = New System.Drawing.Point(10, 24)
+        Me.CurrentSpeedCaptionLabel.Size = New System.Drawing.Size(120, 20)
+        Me.CurrentSpeedCaptionLabel.Text = "Current speed:"
+        Me.CurrentSpeedLabel.Location = New System.Drawing.Point(140, 24)
+        Me.CurrentSpeedLabel.Name = "CurrentSpeedLabel"
+        Me.CurrentSpeedLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter60TimeCaptionLabel.Location = New System.Drawing.Point(10, 50)
+        Me.Quarter60TimeCaptionLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter60TimeCaptionLabel.Text = "0-60 time:"
+        Me.Quarter60TimeLabel.Location = New System.Drawing.Point(140, 50)
+        Me.Quarter60TimeLabel.Name = "Quarter60TimeLabel"
+        Me.Quarter60TimeLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter8TimeCaptionLabel.Location = New System.Drawing.Point(10, 76)
+        Me.Quarter8TimeCaptionLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter8TimeCaptionLabel.Text = "1/8 mile time:"
+        Me.Quarter8TimeLabel.Location = New System.Drawing.Point(140, 76)
+        Me.Quarter8TimeLabel.Name = "Quarter8TimeLabel"
+        Me.Quarter8TimeLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter8SpeedCaptionLabel.Location = New System.Drawing.Point(10, 102)
+        Me.Quarter8SpeedCaptionLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter8SpeedCaptionLabel.Text = "1/8 mile speed:"
+        Me.Quarter8SpeedLabel.Location = New System.Drawing.Point(140, 102)
+        Me.Quarter8SpeedLabel.Name = "Quarter8SpeedLabel"
+        Me.Quarter8SpeedLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter4TimeCaptionLabel.Location = New System.Drawing.Point(10, 128)
+        Me.Quarter4TimeCaptionLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter4TimeCaptionLabel.Text = "1/4 mile time:"
+        Me.Quarter4TimeLabel.Location = New System.Drawing.Point(140, 128)
+        Me.Quarter4TimeLabel.Name = "Quarter4TimeLabel"
+        Me.Quarter4TimeLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter4SpeedCaptionLabel.Location = New System.Drawing.Point(10, 154)
+        Me.Quarter4SpeedCaptionLabel.Size = New System.Drawing.Size(120, 20)
+        Me.Quarter4SpeedCaptionLabel.Text = "1/4 mile speed:"
+        Me.Quarter4SpeedLabel.Location = New System.Drawing.Point(140, 154)
+        Me.Quarter4SpeedLabel.Name = "Quarter4SpeedLabel"
+        Me.Quarter4SpeedLabel.Size = New System.Drawing.Size(120, 20)
+        Me.QuarterMileStartButton.Location = New System.Drawing.Point(10, 190)
+        Me.QuarterMileStartButton.Name = "QuarterMileStartButton"
+        Me.QuarterMileStartButton.Size = New System.Drawing.Size(100, 28)
+        Me.QuarterMileStartButton.Text = "Start"
         '
-        'tpMainDyno
+        'DynoTab
         '
-        Me.tpMainDyno.Controls.Add(Me.DynoChart)
-        Me.tpMainDyno.Controls.Add(Me.DynoRightPanel)
-        Me.tpMainDyno.Name = "tpMainDyno"
+        Me.DynoTab.Controls.Add(Me.DynoChart)
+        Me.DynoTab.Controls.Add(Me.DynoRightPanel)
+        Me.DynoTab.Name = "DynoTab"
         Me.DynoChart.ChartAreas.Add(New Dundas.Charting.WinControl.ChartArea() With {.Name = "Dyno"})
         Me.DynoChart.ChartAreas(0).AxisX.Title = "RPM"
         Me.DynoChart.Legends.Add(New Dundas.Charting.WinControl.Legend() With {.Name = "Dyno"})
@@ -771,86 +771,86 @@ Partial Public Class frmMain
         Me.DynoChart.Titles.Add(New Dundas.Charting.WinControl.Title() With {.Name = "Dyno", .Text = "Dyno"})
         Me.DynoChart.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DynoChart.Name = "DynoChart"
-        Me.DynoRightPanel.Controls.Add(Me.gbDynoData)
+        Me.DynoRightPanel.Controls.Add(Me.DynoDataGroupBox)
         Me.DynoRightPanel.Dock = System.Windows.Forms.DockStyle.Right
         Me.DynoRightPanel.Name = "DynoRightPanel"
         Me.DynoRightPanel.Width = 280
-        Me.gbDynoData.Controls.Add(Me.UltraLabel8)
-        Me.gbDynoData.Controls.Add(Me.neDynoWeight)
-        Me.gbDynoData.Controls.Add(Me.cboDynoWeightMeasurement)
-        Me.gbDynoData.Controls.Add(Me.UltraLabel11)
-        Me.gbDynoData.Controls.Add(Me.txtDynoTireWidth)
-        Me.gbDynoData.Controls.Add(Me.UltraLabel10)
-        Me.gbDynoData.Controls.Add(Me.txtDynoAspectRatio)
-        Me.gbDynoData.Controls.Add(Me.UltraLabel9)
-        Me.gbDynoData.Controls.Add(Me.txtDynoWheelDiameter)
-        Me.gbDynoData.Controls.Add(Me.UltraLabel12)
-        Me.gbDynoData.Controls.Add(Me.lblDynoHorsepower)
-        Me.gbDynoData.Controls.Add(Me.UltraLabel13)
-        Me.gbDynoData.Controls.Add(Me.lblDynoTorque)
-        Me.gbDynoData.Controls.Add(Me.btnDynoStart)
-        Me.gbDynoData.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gbDynoData.Name = "gbDynoData"
-        Me.gbDynoData.Text = "Dyno"
-        Me.UltraLabel8.Location = New System.Drawing.Point(10, 26)
-        Me.UltraLabel8.Size = New System.Drawing.Size(110, 20)
-        Me.UltraLabel8.Text = "Vehicle weight:"
-        Me.neDynoWeight.Location = New System.Drawing.Point(124, 24)
-        Me.neDynoWeight.MaxValue = 100000
-        Me.neDynoWeight.MinValue = 0
-        Me.neDynoWeight.Name = "neDynoWeight"
-        Me.neDynoWeight.Size = New System.Drawing.Size(80, 22)
-        Me.cboDynoWeightMeasurement.Items.Add("lbs", "lbs")
-        Me.cboDynoWeightMeasurement.Items.Add("kg", "kg")
-        Me.cboDynoWeightMeasurement.Location = New System.Drawing.Point(208, 24)
-        Me.cboDynoWeightMeasurement.Name = "cboDynoWeightMeasurement"
-        Me.cboDynoWeightMeasurement.Size = New System.Drawing.Size(60, 22)
-        Me.UltraLabel11.Location = New System.Drawing.Point(10, 54)
-        Me.UltraLabel11.Size = New System.Drawing.Size(110, 20)
-        Me.UltraLabel11.Text = "Tire width (mm):"
-        Me.txtDynoTireWidth.Location = New System.Drawing.Point(124, 52)
-        Me.txtDynoTireWidth.Name = "txtDynoTireWidth"
-        Me.txtDynoTireWidth.Size = New System.Drawing.Size(80, 22)
-        Me.UltraLabel10.Location = New System.Drawing.Point(10, 82)
-        Me.UltraLabel10.Size = New System.Drawing.Size(110, 20)
-        Me.UltraLabel10.Text = "Aspect ratio (%):"
-        Me.txtDynoAspectRatio.Location = New System.Drawing.Point(124, 80)
-        Me.txtDynoAspectRatio.Name = "txtDynoAspectRatio"
-        Me.txtDynoAspectRatio.Size = New System.Drawing.Size(80, 22)
-        Me.UltraLabel9.Location = New System.Drawing.Point(10, 110)
-        Me.UltraLabel9.Size = New System.Drawing.Size(110, 20)
-        Me.UltraLabel9.Text = "Wheel (in):"
-        Me.txtDynoWheelDiameter.Location = New System.Drawing.Point(124, 108)
-        Me.txtDynoWheelDiameter.Name = "txtDynoWheelDiameter"
-        Me.txtDynoWheelDiameter.Size = New System.Drawing.Size(80, 22)
-        Me.UltraLabel12.Location = New System.Drawing.Point(10, 146)
-        Me.UltraLabel12.Size = New System.Drawing.Size(110, 20)
-        Me.UltraLabel12.Text = "Peak power:"
-        Me.lblDynoHorsepower.Location = New System.Drawing.Point(124, 146)
-        Me.lblDynoHorsepower.Name = "lblDynoHorsepower"
-        Me.lblDynoHorsepower.Size = New System.Drawing.Size(140, 20)
-        Me.UltraLabel13.Location = New System.Drawing.Point(10, 172)
-        Me.UltraLabel13.Size = New System.Drawing.Size(110, 20)
-        Me.UltraLabel13.Text = "Peak torque:"
-        Me.lblDynoTorque.Location = New System.Drawing.Point(124, 172)
-        Me.lblDynoTorque.Name = "lblDynoTorque"
-        Me.lblDynoTorque.Size = New System.Drawing.Size(140, 20)
-        Me.btnDynoStart.Location = New System.Drawing.Point(10, 206)
-        Me.btnDynoStart.Name = "btnDynoStart"
-        Me.btnDynoStart.Size = New System.Drawing.Size(100, 28)
-        Me.btnDynoStart.Text = "Start"
+        Me.DynoDataGroupBox.Controls.Add(Me.DynoWeightCaptionLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.DynoWeightEditor)
+        Me.DynoDataGroupBox.Controls.Add(Me.DynoWeightUnitCombo)
+        Me.DynoDataGroupBox.Controls.Add(Me.TireWidthCaptionLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.TireWidthTextBox)
+        Me.DynoDataGroupBox.Controls.Add(Me.AspectRatioCaptionLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.AspectRatioTextBox)
+        Me.DynoDataGroupBox.Controls.Add(Me.WheelDiameterCaptionLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.WheelDiameterTextBox)
+        Me.DynoDataGroupBox.Controls.Add(Me.HorsepowerCaptionLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.HorsepowerLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.TorqueCaptionLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.TorqueLabel)
+        Me.DynoDataGroupBox.Controls.Add(Me.DynoStartButton)
+        Me.DynoDataGroupBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DynoDataGroupBox.Name = "DynoDataGroupBox"
+        Me.DynoDataGroupBox.Text = "Dyno"
+        Me.DynoWeightCaptionLabel.Location = New System.Drawing.Point(10, 26)
+        Me.DynoWeightCaptionLabel.Size = New System.Drawing.Size(110, 20)
+        Me.DynoWeightCaptionLabel.Text = "Vehicle weight:"
+        Me.DynoWeightEditor.Location = New System.Drawing.Point(124, 24)
+        Me.DynoWeightEditor.MaxValue = 100000
+        Me.DynoWeightEditor.MinValue = 0
+        Me.DynoWeightEditor.Name = "DynoWeightEditor"
+        Me.DynoWeightEditor.Size = New System.Drawing.Size(80, 22)
+        Me.DynoWeightUnitCombo.Items.Add("lbs", "lbs")
+        Me.DynoWeightUnitCombo.Items.Add("kg", "kg")
+        Me.DynoWeightUnitCombo.Location = New System.Drawing.Point(208, 24)
+        Me.DynoWeightUnitCombo.Name = "DynoWeightUnitCombo"
+        Me.DynoWeightUnitCombo.Size = New System.Drawing.Size(60, 22)
+        Me.TireWidthCaptionLabel.Location = New System.Drawing.Point(10, 54)
+        Me.TireWidthCaptionLabel.Size = New System.Drawing.Size(110, 20)
+        Me.TireWidthCaptionLabel.Text = "Tire width (mm):"
+        Me.TireWidthTextBox.Location = New System.Drawing.Point(124, 52)
+        Me.TireWidthTextBox.Name = "TireWidthTextBox"
+        Me.TireWidthTextBox.Size = New System.Drawing.Size(80, 22)
+        Me.AspectRatioCaptionLabel.Location = New System.Drawing.Point(10, 82)
+        Me.AspectRatioCaptionLabel.Size = New System.Drawing.Size(110, 20)
+        Me.AspectRatioCaptionLabel.Text = "Aspect ratio (%):"
+        Me.AspectRatioTextBox.Location = New System.Drawing.Point(124, 80)
+        Me.AspectRatioTextBox.Name = "AspectRatioTextBox"
+        Me.AspectRatioTextBox.Size = New System.Drawing.Size(80, 22)
+        Me.WheelDiameterCaptionLabel.Location = New System.Drawing.Point(10, 110)
+        Me.WheelDiameterCaptionLabel.Size = New System.Drawing.Size(110, 20)
+        Me.WheelDiameterCaptionLabel.Text = "Wheel (in):"
+        Me.WheelDiameterTextBox.Location = New System.Drawing.Point(124, 108)
+        Me.WheelDiameterTextBox.Name = "WheelDiameterTextBox"
+        Me.WheelDiameterTextBox.Size = New System.Drawing.Size(80, 22)
+        Me.HorsepowerCaptionLabel.Location = New System.Drawing.Point(10, 146)
+        Me.HorsepowerCaptionLabel.Size = New System.Drawing.Size(110, 20)
+        Me.HorsepowerCaptionLabel.Text = "Peak power:"
+        Me.HorsepowerLabel.Location = New System.Drawing.Point(124, 146)
+        Me.HorsepowerLabel.Name = "HorsepowerLabel"
+        Me.HorsepowerLabel.Size = New System.Drawing.Size(140, 20)
+        Me.TorqueCaptionLabel.Location = New System.Drawing.Point(10, 172)
+        Me.TorqueCaptionLabel.Size = New System.Drawing.Size(110, 20)
+        Me.TorqueCaptionLabel.Text = "Peak torque:"
+        Me.TorqueLabel.Location = New System.Drawing.Point(124, 172)
+        Me.TorqueLabel.Name = "TorqueLabel"
+        Me.TorqueLabel.Size = New System.Drawing.Size(140, 20)
+        Me.DynoStartButton.Location = New System.Drawing.Point(10, 206)
+        Me.DynoStartButton.Name = "DynoStartButton"
+        Me.DynoStartButton.Size = New System.Drawing.Size(100, 28)
+        Me.DynoStartButton.Text = "Start"
         '
-        'tpMainTerminal
+        'TerminalTab
         '
-        Me.tpMainTerminal.Controls.Add(Me.txtTerminal)
-        Me.tpMainTerminal.Controls.Add(Me.TerminalBottomPanel)
-        Me.tpMainTerminal.Name = "tpMainTerminal"
-        Me.txtTerminal.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.txtTerminal.Font = New System.Drawing.Font("Courier New", 9.0!)
-        Me.txtTerminal.Multiline = True
-        Me.txtTerminal.Name = "txtTerminal"
-        Me.txtTerminal.ReadOnly = True
-        Me.txtTerminal.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TerminalTab.Controls.Add(Me.TerminalTextBox)
+        Me.TerminalTab.Controls.Add(Me.TerminalBottomPanel)
+        Me.TerminalTab.Name = "TerminalTab"
+        Me.TerminalTextBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TerminalTextBox.Font = New System.Drawing.Font("Courier New", 9.0!)
+        Me.TerminalTextBox.Multiline = True
+        Me.TerminalTextBox.Name = "TerminalTextBox"
+        Me.TerminalTextBox.ReadOnly = True
+        Me.TerminalTextBox.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.TerminalBottomPanel.Controls.Add(Me.TerminalSendTextBox)
         Me.TerminalBottomPanel.Controls.Add(Me.TerminalSendButton)
         Me.TerminalBottomPanel.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -867,19 +867,19 @@ Partial Public Class frmMain
         'frmMain
         '
         Me.ClientSize = New System.Drawing.Size(1016, 734)
-        Me.Controls.Add(Me._frmMain_Fill_Panel)
+        Me.Controls.Add(Me.FillPanel)
         Me.Controls.Add(Me.LeftDockArea)
         Me.Controls.Add(Me.RightDockArea)
         Me.Controls.Add(Me.TopDockArea)
         Me.Controls.Add(Me.BottomDockArea)
-        Me.Controls.Add(Me.sbMain)
+        Me.Controls.Add(Me.StatusBar)
         Me.KeyPreview = True
         Me.Name = "frmMain"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Garleno"
-        Me.tcMain.EndInit()
+        Me.MainTabs.EndInit()
         Me.ToolbarsManager.EndInit()
-        Me._frmMain_Fill_Panel.ResumeLayout(False)
+        Me.FillPanel.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -17,9 +17,18 @@ Partial Public Class frmMain
     ''' Dispose releases this container only when it is not Nothing.
     ''' </summary>
     Private Components As IContainer
+    ''' <summary>
+    ''' Each field is declared WithEvents, so any Handles clause that names it in another part of
+    ''' this partial class depends on this exact name. Renaming or removing a field breaks that
+    ''' handler at compile time.
+    ''' </summary>
     Friend WithEvents FillPanel As Panel
     Friend WithEvents StatusBar As UltraStatusBar
     Friend WithEvents MainTabs As UltraTabControl
+    ''' <summary>
+    ''' Controls placed on the shared controls page are shown on every tab of MainTabs. Anything that
+    ''' should appear on a single tab belongs on that tab's own page control.
+    ''' </summary>
     Friend WithEvents SharedControlsTab As UltraTabSharedControlsPage
     Friend WithEvents MainTab As UltraTabPageControl
     Friend WithEvents BottomPanel As Panel
@@ -43,6 +52,10 @@ Partial Public Class frmMain
     Friend WithEvents CurrentDtcGrid As UltraGrid
     Friend WithEvents PendingDtcGrid As UltraGrid
     Friend WithEvents FreezeFrameTab As UltraTabPageControl
+    ''' <summary>
+    ''' The gauge and chart fields use the Dundas types rather than Infragistics ones, so their
+    ''' events and properties follow the Dundas API.
+    ''' </summary>
     Friend WithEvents MainCounterGauge As Dundas.Gauges.WinControl.GaugeContainer
     Friend WithEvents FreezeFrameGrid As UltraGrid
     Friend WithEvents FreezeFrameNumberLabel As UltraLabel
@@ -66,35 +79,35 @@ Partial Public Class frmMain
     Friend WithEvents QuarterMileTab As UltraTabPageControl
     Friend WithEvents QuarterMilePicture As PictureBox
     Friend WithEvents QuarterMileSpeedGauge As Dundas.Gauges.WinControl.GaugeContainer
-    Friend WithEvents QuarterMileLabel3 As UltraLabel
-    Friend WithEvents QuarterMileLabel2 As UltraLabel
+    Friend WithEvents Quarter60TimeCaptionLabel As UltraLabel
+    Friend WithEvents CurrentSpeedCaptionLabel As UltraLabel
     Friend WithEvents CurrentSpeedLabel As UltraLabel
     Friend WithEvents Quarter4SpeedLabel As UltraLabel
     Friend WithEvents Quarter4TimeLabel As UltraLabel
     Friend WithEvents Quarter8SpeedLabel As UltraLabel
     Friend WithEvents Quarter8TimeLabel As UltraLabel
     Friend WithEvents Quarter60TimeLabel As UltraLabel
-    Friend WithEvents QuarterMileLabel7 As UltraLabel
-    Friend WithEvents QuarterMileLabel6 As UltraLabel
-    Friend WithEvents QuarterMileLabel5 As UltraLabel
-    Friend WithEvents QuarterMileLabel4 As UltraLabel
+    Friend WithEvents Quarter4SpeedCaptionLabel As UltraLabel
+    Friend WithEvents Quarter4TimeCaptionLabel As UltraLabel
+    Friend WithEvents Quarter8SpeedCaptionLabel As UltraLabel
+    Friend WithEvents Quarter8TimeCaptionLabel As UltraLabel
     Friend WithEvents QuarterMileStartButton As UltraButton
     Friend WithEvents QuarterMileTimeGauge As Dundas.Gauges.WinControl.GaugeContainer
     Friend WithEvents ChartsTab As UltraTabPageControl
     Friend WithEvents DynoTab As UltraTabPageControl
-    Friend WithEvents DynoChart2 As Dundas.Charting.WinControl.Chart
+    Friend WithEvents DynoChart As Dundas.Charting.WinControl.Chart
     Friend WithEvents DynoWeightUnitCombo As UltraComboEditor
     Friend WithEvents DynoWeightEditor As UltraNumericEditor
-    Friend WithEvents DynoLabel8 As UltraLabel
-    Friend WithEvents DynoLabel9 As UltraLabel
+    Friend WithEvents DynoWeightCaptionLabel As UltraLabel
+    Friend WithEvents WheelDiameterCaptionLabel As UltraLabel
     Friend WithEvents WheelDiameterTextBox As UltraTextEditor
-    Friend WithEvents DynoLabel10 As UltraLabel
+    Friend WithEvents AspectRatioCaptionLabel As UltraLabel
     Friend WithEvents AspectRatioTextBox As UltraTextEditor
-    Friend WithEvents DynoLabel11 As UltraLabel
+    Friend WithEvents TireWidthCaptionLabel As UltraLabel
     Friend WithEvents TireWidthTextBox As UltraTextEditor
-    Friend WithEvents DynoLabel12 As UltraLabel
+    Friend WithEvents HorsepowerCaptionLabel As UltraLabel
     Friend WithEvents HorsepowerLabel As UltraLabel
-    Friend WithEvents DynoLabel13 As UltraLabel
+    Friend WithEvents TorqueCaptionLabel As UltraLabel
     Friend WithEvents DynoStartButton As UltraButton
     Friend WithEvents TorqueLabel As UltraLabel
     Friend WithEvents QuarterMileTimesGroupBox As UltraGroupBox

@@ -58,7 +58,7 @@ Public Class DiagnosticsTests
     End Sub
 
     Private Shared Function LogRows(ByVal program As ProgramWindow) As Integer
-        Return program.Run(Function() program.Window.grdDataLog.Rows.Count)
+        Return program.Run(Function() program.Window.DataLogGrid.Rows.Count)
     End Function
 
     ''' <summary>Types the path into the open file dialog and saves.</summary>
@@ -91,8 +91,8 @@ Public Class DiagnosticsTests
             Assert.Equal("0 KPH", PidValue(program, 13))
 
             ' PID $01 gives the MIL, the code count and the Testing tab's grids.
-            Assert.Equal("2", program.Run(Function() program.Window.txtTroubleCodesDTCCount.Text))
-            Assert.Equal({"Yes", "Yes", "Misfire"}, Cells(program, program.Window.grdTestingContinuous)(0))
+            Assert.Equal("2", program.Run(Function() program.Window.DtcCountTextBox.Text))
+            Assert.Equal({"Yes", "Yes", "Misfire"}, Cells(program, program.Window.ContinuousTestGrid)(0))
 
             program.ClickTool("mnuScan", "mnuScanPause")
             Assert.Equal("Scanning Paused", program.Run(Function() program.Window.ProgramStatusText))
@@ -169,15 +169,15 @@ Public Class DiagnosticsTests
             Tick(program, 12)
 
             ' With no file chosen the rows go to the grid.
-            program.Run(Sub() program.Window.chkDataLogDirectFile.Checked = True)
+            program.Run(Sub() program.Window.DirectFileCheck.Checked = True)
             program.ClickTool("mnuDataLog", "mnuDataLogStart")
             program.Answer(DialogResult.Cancel)
             WaitFor(program, Function() LogRows(program) > 0)
             program.ClickTool("mnuDataLog", "mnuDataLogStop")
-            Assert.False(program.Run(Function() program.Window.chkDataLogDirectFile.Checked))
+            Assert.False(program.Run(Function() program.Window.DirectFileCheck.Checked))
             program.Click(program.Window.DataLogClearButton)
 
-            program.Run(Sub() program.Window.chkDataLogDirectFile.Checked = True)
+            program.Run(Sub() program.Window.DirectFileCheck.Checked = True)
             program.ClickTool("mnuDataLog", "mnuDataLogStart")
             SaveAs(program, csv)
             Thread.Sleep(1000)
@@ -190,7 +190,7 @@ Public Class DiagnosticsTests
             Assert.Equal(0, LogRows(program))
             File.Delete(csv)
 
-            program.Run(Sub() program.Window.chkDataLogDirectFile.Checked = True)
+            program.Run(Sub() program.Window.DirectFileCheck.Checked = True)
             program.ClickTool("mnuDataLog", "mnuDataLogStart")
             SaveAs(program, atExit)
             Thread.Sleep(1000)
@@ -217,7 +217,7 @@ Public Class DiagnosticsTests
             program.ClickTool("mnuDataLog", "mnuDataLogStart")
             WaitFor(program, Function() LogRows(program) > 0)
             program.ClickTool("mnuScan", "mnuScanStop")
-            Dim stamp As String = Cells(program, program.Window.grdDataLog)(0)(3)
+            Dim stamp As String = Cells(program, program.Window.DataLogGrid)(0)(3)
 
             Select Case mode
                 Case "Date and Time"
@@ -256,33 +256,33 @@ Public Class DiagnosticsTests
         Settings.ReaderSettings = New StringCollection From {"PortName=" & mDevice.ElmPort}
         Using program As New ProgramWindow
             program.ClickTool("mnuView", "mnuViewTroubleCodes")
-            Dim tab As Infragistics.Win.UltraWinTabControl.UltraTab = program.Window.tcMain.Tabs("TroubleCodes")
+            Dim tab As Infragistics.Win.UltraWinTabControl.UltraTab = program.Window.MainTabs.Tabs("TroubleCodes")
 
             ' With no adapter connected nothing is read.
-            program.Click(program.Window.btnTroubleCodesDTCRefresh)
-            Assert.Empty(Cells(program, program.Window.grdTroubleCodesCurrent))
+            program.Click(program.Window.DtcRefreshButton)
+            Assert.Empty(Cells(program, program.Window.CurrentDtcGrid))
             Assert.Equal(1, program.Run(Function() Application.OpenForms.Count))
 
             program.ClickTool("mnuFile", "mnuConnect")
-            program.Click(program.Window.btnTroubleCodesPendingDTCRefresh)
-            Assert.Equal({"P0300"}, Cells(program, program.Window.grdTroubleCodesPending).Select(Function(row) row(0)))
-            Assert.Equal("1", program.Run(Function() program.Window.txtTroubleCodesPendingDTCCount.Text))
+            program.Click(program.Window.PendingDtcRefreshButton)
+            Assert.Equal({"P0300"}, Cells(program, program.Window.PendingDtcGrid).Select(Function(row) row(0)))
+            Assert.Equal("1", program.Run(Function() program.Window.PendingDtcCountTextBox.Text))
             Assert.Equal("Pending Trouble Codes Found", program.Run(Function() tab.ToolTipText))
 
-            program.Click(program.Window.btnTroubleCodesDTCRefresh)
-            Assert.Equal({"P0133", "P0171"}, Cells(program, program.Window.grdTroubleCodesCurrent).Select(Function(row) row(0)))
-            Assert.Equal("2", program.Run(Function() program.Window.txtTroubleCodesDTCCount.Text))
+            program.Click(program.Window.DtcRefreshButton)
+            Assert.Equal({"P0133", "P0171"}, Cells(program, program.Window.CurrentDtcGrid).Select(Function(row) row(0)))
+            Assert.Equal("2", program.Run(Function() program.Window.DtcCountTextBox.Text))
             ' The MIL picture (16 pixels) is shown, and the blank one (50 pixels) when it is off.
-            Assert.Equal(16, program.Run(Function() program.Window.picTroubleCodesMIL.Image.Width))
+            Assert.Equal(16, program.Run(Function() program.Window.TroubleCodesMilPicture.Image.Width))
             Assert.Equal("Trouble Codes Found", program.Run(Function() tab.ToolTipText))
 
-            program.Click(program.Window.btnTroubleCodesDTCClear)
+            program.Click(program.Window.DtcClearButton)
             program.Dialog(Of frmDTCClear)()
             program.Answer(DialogResult.OK)
-            Assert.Empty(Cells(program, program.Window.grdTroubleCodesCurrent))
-            Assert.Empty(Cells(program, program.Window.grdTroubleCodesPending))
-            Assert.Equal("0", program.Run(Function() program.Window.txtTroubleCodesDTCCount.Text))
-            Assert.Equal(50, program.Run(Function() program.Window.picTroubleCodesMIL.Image.Width))
+            Assert.Empty(Cells(program, program.Window.CurrentDtcGrid))
+            Assert.Empty(Cells(program, program.Window.PendingDtcGrid))
+            Assert.Equal("0", program.Run(Function() program.Window.DtcCountTextBox.Text))
+            Assert.Equal(50, program.Run(Function() program.Window.TroubleCodesMilPicture.Image.Width))
             Assert.Equal("Trouble Codes", program.Run(Function() tab.ToolTipText))
         End Using
     End Sub
@@ -294,7 +294,7 @@ Public Class DiagnosticsTests
             program.ClickTool("mnuView", "mnuViewFreezeFrame")
             program.Click(program.Window.FreezeFrameReadButton)
             Assert.Equal("P0133", program.Run(Function() program.Window.FreezeFrameDtcLabel.Text))
-            Dim rows As String()() = Cells(program, program.Window.grdFreezeFrame)
+            Dim rows As String()() = Cells(program, program.Window.FreezeFrameGrid)
             Assert.Equal({"12", "Engine RPM", "2150"}, rows.Single(Function(row) row(0) = "12"))
             Assert.Equal({"13", "Vehicle Speed", "72"}, rows.Single(Function(row) row(0) = "13"))
             Assert.DoesNotContain(rows, Function(row) row(0) = "70")
@@ -304,10 +304,10 @@ Public Class DiagnosticsTests
             program.Answer(DialogResult.OK)
 
             ' The car holds frame 0 only.
-            program.Run(Sub() program.Window.neFreezeFrameNo.Value = 1)
+            program.Run(Sub() program.Window.FreezeFrameNumberEditor.Value = 1)
             program.Click(program.Window.FreezeFrameReadButton)
             Assert.Equal("NO DATA", program.Run(Function() program.Window.FreezeFrameDtcLabel.Text))
-            Assert.Empty(Cells(program, program.Window.grdFreezeFrame))
+            Assert.Empty(Cells(program, program.Window.FreezeFrameGrid))
         End Using
     End Sub
 
@@ -316,19 +316,19 @@ Public Class DiagnosticsTests
         Using program As New ProgramWindow
             program.ClickTool("mnuFile", "mnuConnect")
             program.ClickTool("mnuView", "mnuViewTesting")
-            Assert.Equal("OBD II (California ARB)", program.Run(Function() program.Window.lblTestingOBDType.Text))
+            Assert.Equal("OBD II (California ARB)", program.Run(Function() program.Window.ObdTypeLabel.Text))
 
-            program.Click(program.Window.btnTestingRefresh)
+            program.Click(program.Window.TestingRefreshButton)
             Assert.Equal({"Yes|Yes|Misfire", "Yes|Yes|Fuel System", "Yes|Yes|Components"},
-                         Cells(program, program.Window.grdTestingContinuous).Select(Function(row) String.Join("|", row)))
+                         Cells(program, program.Window.ContinuousTestGrid).Select(Function(row) String.Join("|", row)))
             Assert.Equal({"Yes|Yes|Catalyst", "No|N/A|Heated Catalyst", "Yes|No|EVAP", "No|N/A|Secondary Air", "No|N/A|A/C Refrigerant",
                           "Yes|Yes|O2 Sensor", "Yes|Yes|O2 Heater", "Yes|Yes|EGR"},
-                         Cells(program, program.Window.grdTestingNonContinuous).Select(Function(row) String.Join("|", row)))
+                         Cells(program, program.Window.NonContinuousTestGrid).Select(Function(row) String.Join("|", row)))
 
             ' Choosing this drive cycle shows it at once.
-            program.Run(Sub() program.Window.cboMonitorStatus.SelectedIndex = 1)
+            program.Run(Sub() program.Window.MonitorStatusCombo.SelectedIndex = 1)
             Assert.Equal({"Yes|No|Catalyst", "Yes|No|EVAP", "Yes|Yes|O2 Sensor", "Yes|Yes|O2 Heater", "Yes|No|EGR"},
-                         Cells(program, program.Window.grdTestingNonContinuous).Where(Function(row) row(0) = "Yes").Select(Function(row) String.Join("|", row)))
+                         Cells(program, program.Window.NonContinuousTestGrid).Where(Function(row) row(0) = "Yes").Select(Function(row) String.Join("|", row)))
         End Using
     End Sub
 
@@ -337,18 +337,18 @@ Public Class DiagnosticsTests
         Using program As New ProgramWindow
             program.ClickTool("mnuFile", "mnuConnect")
             program.ClickTool("mnuView", "mnuViewO2Sensors")
-            Dim button As Infragistics.Win.Misc.UltraButton = program.Window.btnO2SensorTestRead
+            Dim button As Infragistics.Win.Misc.UltraButton = program.Window.O2SensorTestReadButton
 
             ' With no sensor chosen the program says so and reads nothing.
             program.Click(button)
             Assert.Equal("Garleno | You must select test results for an oxygen sensor. | OK", program.Answer(DialogResult.OK))
-            Assert.All(Cells(program, program.Window.grdO2Sensors), Sub(row) Assert.Equal("False", row(1)))
+            Assert.All(Cells(program, program.Window.O2SensorsGrid), Sub(row) Assert.Equal("False", row(1)))
 
-            program.Run(Sub() program.Window.cboO2Sensor.Text = "B1S1")
+            program.Run(Sub() program.Window.O2SensorCombo.Text = "B1S1")
             Dim asked As Integer = Requests("05 05 01")
             program.Click(button)
             WaitFor(program, Function() button.Text = "Read")
-            Dim rows As String()() = Cells(program, program.Window.grdO2Sensors)
+            Dim rows As String()() = Cells(program, program.Window.O2SensorsGrid)
             Assert.All(rows, Sub(row) Assert.Equal("True", row(1)))
             Assert.Equal({"0.450", "V"}, rows(0).Skip(2))
             Assert.Equal({"0.072", "0.000 / 0.300 sec"}, rows(4).Skip(2))
@@ -357,17 +357,17 @@ Public Class DiagnosticsTests
 
             ' Cancelled while it waits for the reader, the run ends after its first test: sensor
             ' 2's switch times are not read.
-            program.Run(Sub() program.Window.cboO2Sensor.Text = "B1S2")
+            program.Run(Sub() program.Window.O2SensorCombo.Text = "B1S2")
             program.Run(Sub() Monitor.Enter(AppUtilities.ActiveReader))
             program.Click(button)
             Assert.Equal("Cancel", program.Run(Function() button.Text))
             program.Click(button)
             program.Run(Sub() Monitor.Exit(AppUtilities.ActiveReader))
             WaitFor(program, Function() button.Text = "Read")
-            Assert.Equal({"0.072", "0.000 / 0.300 sec"}, Cells(program, program.Window.grdO2Sensors)(4).Skip(2))
+            Assert.Equal({"0.072", "0.000 / 0.300 sec"}, Cells(program, program.Window.O2SensorsGrid)(4).Skip(2))
 
             ' Each run reads each test once.
-            program.Run(Sub() program.Window.cboO2Sensor.Text = "B1S1")
+            program.Run(Sub() program.Window.O2SensorCombo.Text = "B1S1")
             program.Click(button)
             WaitFor(program, Function() button.Text = "Read")
             Assert.Equal(asked + 2, Requests("05 05 01"))

@@ -222,8 +222,8 @@ Public Class GaugesChartsTabTests
 
         Global.Garleno.My.MySettings.Default.Reload()
         Using program As New ProgramWindow
-            Dim gauge As ChartGaugeEnabledBase = Items(program, program.Window.tpMainGauges).Single
-            chart = Items(program, program.Window.tpMainCharts).Single
+            Dim gauge As ChartGaugeEnabledBase = Items(program, program.Window.GaugesTab).Single
+            chart = Items(program, program.Window.ChartsTab).Single
             Assert.IsType(Of ucGauge)(gauge)
             Assert.Equal(New Point(20, 20), program.Run(Function() gauge.Location))
             Assert.IsType(Of ucChart)(chart)
@@ -265,7 +265,7 @@ Public Class GaugesChartsTabTests
     ''' <summary>The tab of a kind ("Gauge" or "Chart"), shown as View > Gauges or View > Charts shows it.</summary>
     Private Shared Function ShowTab(ByVal program As ProgramWindow, ByVal kind As String) As Control
         program.ClickTool("mnuView", "mnuView" & kind & "s")
-        Return If(kind = "Gauge", DirectCast(program.Window.tpMainGauges, Control), program.Window.tpMainCharts)
+        Return If(kind = "Gauge", DirectCast(program.Window.GaugesTab, Control), program.Window.ChartsTab)
     End Function
 
     Private Shared Function Items(ByVal program As ProgramWindow, ByVal tab As Control) As ChartGaugeEnabledBase()
@@ -280,7 +280,7 @@ Public Class GaugesChartsTabTests
 
     ''' <summary>Gauges (or Charts) > Add, the template picked by its name, OK: the one added.</summary>
     Private Shared Function Add(ByVal program As ProgramWindow, ByVal kind As String, ByVal template As String) As ChartGaugeEnabledBase
-        Dim tab As Control = If(kind = "Gauge", DirectCast(program.Window.tpMainGauges, Control), program.Window.tpMainCharts)
+        Dim tab As Control = If(kind = "Gauge", DirectCast(program.Window.GaugesTab, Control), program.Window.ChartsTab)
         Dim before As ChartGaugeEnabledBase() = Items(program, tab)
         program.ClickTool("mnu" & kind & "s", "mnuAdd" & kind)
         Dim dialog As frmChartGaugeAdd = program.Dialog(Of frmChartGaugeAdd)()

@@ -40,7 +40,7 @@ Public Class MainWindowTests
     End Function
 
     Private Shared Function VisibleTabs(ByVal program As ProgramWindow) As String()
-        Return program.Run(Function() Enumerable.Range(0, program.Window.tcMain.Tabs.Count).Select(Function(i) program.Window.tcMain.Tabs(i)).
+        Return program.Run(Function() Enumerable.Range(0, program.Window.MainTabs.Tabs.Count).Select(Function(i) program.Window.MainTabs.Tabs(i)).
                                Where(Function(tab) tab.Visible).Select(Function(tab) tab.Key).ToArray())
     End Function
 
@@ -116,8 +116,8 @@ Public Class MainWindowTests
             Assert.Equal(24, pids.Count)
             Assert.True(pids(12))
             Assert.False(pids(13))
-            Assert.Equal(2, program.Run(Function() program.Window.grdTroubleCodesCurrent.Rows.Count))
-            Assert.Equal("1", program.Run(Function() program.Window.txtTroubleCodesPendingDTCCount.Text))
+            Assert.Equal(2, program.Run(Function() program.Window.CurrentDtcGrid.Rows.Count))
+            Assert.Equal("1", program.Run(Function() program.Window.PendingDtcCountTextBox.Text))
             Assert.False(program.Window.ToolbarsManager.Tools("mnuConnect").SharedProps.Enabled)
 
             program.ClickTool("mnuFile", "mnuDisconnect")
@@ -160,7 +160,7 @@ Public Class MainWindowTests
             program.Run(Sub() program.Window.TerminalSendTextBox.Text = "01 0D")
             program.Click(program.Window.TerminalSendButton)
 
-            Dim shown As String = program.Run(Function() program.Window.txtTerminal.Text)
+            Dim shown As String = program.Run(Function() program.Window.TerminalTextBox.Text)
             Assert.Contains("Initializing", shown)
             Assert.Matches("> \$01 \$0D\s*" & vbCrLf & "< .*\$41 \$0D \$[0-9A-F]{2}", shown)
         End Using
@@ -185,9 +185,9 @@ Public Class MainWindowTests
             Assert.True(Settings.AutoConnect)
             Assert.True(Settings.AutoCheckDTCs)
             Assert.Equal(1S, Settings.DataLogTimeStamp)
-            Assert.Equal(1S, program.Run(Function() program.Window.cboDataLogTimeStamp.Value))
+            Assert.Equal(1S, program.Run(Function() program.Window.DataLogTimeStampCombo.Value))
             Assert.Equal({"Main", "DataLog"}, VisibleTabs(program))
-            Assert.Equal("DataLog", program.Run(Function() program.Window.tcMain.SelectedTab.Key))
+            Assert.Equal("DataLog", program.Run(Function() program.Window.MainTabs.SelectedTab.Key))
 
             program.ClickTool("mnuView", "mnuViewDataLog")
             Assert.Equal({"Main"}, VisibleTabs(program))
@@ -205,7 +205,7 @@ Public Class MainWindowTests
                             Dim gauge As New ucGauge
                             gauge.LoadTemplate(AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, "EngineSpeed.dmt"))
                             gauge.Location = New Point(40, 60)
-                            program.Window.tpMainGauges.Controls.Add(gauge)
+                            program.Window.GaugesTab.Controls.Add(gauge)
                         End Sub)
             program.ClickTool("mnuFile", "mnuExit")
         End Using
@@ -215,7 +215,7 @@ Public Class MainWindowTests
         Settings.Reload()
         Using program As New ProgramWindow
             Assert.Equal(New Rectangle(50, 60, 800, 600), program.Run(Function() program.Window.Bounds))
-            Dim gauge As ucGauge = program.Run(Function() program.Window.tpMainGauges.Controls.OfType(Of ucGauge).Single)
+            Dim gauge As ucGauge = program.Run(Function() program.Window.GaugesTab.Controls.OfType(Of ucGauge).Single)
             Assert.Equal(New Point(40, 60), program.Run(Function() gauge.Location))
             Assert.Equal({12S}, gauge.PIDsList)
             program.ClickTool("mnuFile", "mnuConnect")

@@ -47,7 +47,7 @@ Public Class QuarterMileDynoTests
     ''' <summary>Chooses the tab the button is on, then clicks the button.</summary>
     Private Shared Sub ClickOnItsTab(ByVal program As ProgramWindow, ByVal button As Button)
         program.Run(Sub()
-                        Dim tabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = program.Window.tcMain
+                        Dim tabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = program.Window.MainTabs
                         tabs.SelectedTab = Enumerable.Range(0, tabs.Tabs.Count).Select(Function(i) tabs.Tabs(i)).Single(Function(t) t.TabPage.Contains(button))
                     End Sub)
         program.Click(button)
@@ -74,17 +74,17 @@ Public Class QuarterMileDynoTests
     Private Shared Sub EnterVehicleData(ByVal program As ProgramWindow, ByVal weight As Object, ByVal tireWidth As String)
         Dim w As frmMain = program.Window
         program.Run(Sub()
-                        w.neDynoWeight.Focus()
-                        w.neDynoWeight.Value = weight
-                        w.cboDynoWeightMeasurement.Focus()
-                        w.cboDynoWeightMeasurement.Value = "lbs"
-                        w.txtDynoTireWidth.Focus()
-                        w.txtDynoTireWidth.Text = tireWidth
-                        w.txtDynoAspectRatio.Focus()
-                        w.txtDynoAspectRatio.Text = "45"
-                        w.txtDynoWheelDiameter.Focus()
-                        w.txtDynoWheelDiameter.Text = "17"
-                        w.btnDynoStart.Focus()
+                        w.DynoWeightEditor.Focus()
+                        w.DynoWeightEditor.Value = weight
+                        w.DynoWeightUnitCombo.Focus()
+                        w.DynoWeightUnitCombo.Value = "lbs"
+                        w.TireWidthTextBox.Focus()
+                        w.TireWidthTextBox.Text = tireWidth
+                        w.AspectRatioTextBox.Focus()
+                        w.AspectRatioTextBox.Text = "45"
+                        w.WheelDiameterTextBox.Focus()
+                        w.WheelDiameterTextBox.Text = "17"
+                        w.DynoStartButton.Focus()
                     End Sub)
     End Sub
 
@@ -108,28 +108,28 @@ Public Class QuarterMileDynoTests
             Dim idle As Integer = CInt(EngineSpeed(program))
 
             program.ClickTool("mnuView", "mnuViewQuarterMile")
-            StartRun(program, w.btnQuarterMileStart)
+            StartRun(program, w.QuarterMileStartButton)
             Assert.Equal("Quarter Mile", program.Run(Function() w.ProgramStatusText))
             ' The scan reads no engine speed while the run has the reader; it goes on after the run.
             Dim shownAtStart As String = EngineSpeed(program)
-            WaitFor(program, Function() w.gcQuarterMileSpeed.Values(0).Value > 100)
+            WaitFor(program, Function() w.QuarterMileSpeedGauge.Values(0).Value > 100)
             Assert.Equal(shownAtStart, EngineSpeed(program))
-            WaitForRunEnd(program, w.btnQuarterMileStart)
+            WaitForRunEnd(program, w.QuarterMileStartButton)
             Assert.Equal("Scanning", program.Run(Function() w.ProgramStatusText))
             WaitFor(program, Function() CInt(EngineSpeed(program)) > idle + 3000)
             program.ClickTool("mnuScan", "mnuScanStop")
 
             ' The speed PID is in km/h: 60 km/h at 1.6 s, 1/8 mile (660 ft) at 7.1 s and 167 km/h,
             ' 1/4 mile at 11.0 s and 196 km/h.
-            Assert.InRange(Seconds(program.Run(Function() w.lblQuarterMile60Time.Text)), 1.3, 1.9)
-            Assert.InRange(Seconds(program.Run(Function() w.lblQuarterMile8Time.Text)), 6.7, 7.4)
-            Assert.Matches("^16[4-9]\.00 KPH$", program.Run(Function() w.lblQuarterMile8Speed.Text))
-            Dim quarterTime As Double = Seconds(program.Run(Function() w.lblQuarterMile4Time.Text))
+            Assert.InRange(Seconds(program.Run(Function() w.Quarter60TimeLabel.Text)), 1.3, 1.9)
+            Assert.InRange(Seconds(program.Run(Function() w.Quarter8TimeLabel.Text)), 6.7, 7.4)
+            Assert.Matches("^16[4-9]\.00 KPH$", program.Run(Function() w.Quarter8SpeedLabel.Text))
+            Dim quarterTime As Double = Seconds(program.Run(Function() w.Quarter4TimeLabel.Text))
             Assert.InRange(quarterTime, 10.6, 11.4)
-            Assert.Matches("^19[3-9]\.00 KPH$", program.Run(Function() w.lblQuarterMile4Speed.Text))
-            Assert.Equal(quarterTime, program.Run(Function() w.gcQuarterMileTime.Values(0).Value), 3)
-            Assert.Equal(Double.Parse(program.Run(Function() w.lblQuarterMile4Speed.Text).Split(" "c)(0), Globalization.CultureInfo.InvariantCulture),
-                         program.Run(Function() w.gcQuarterMileSpeed.Values(0).Value), 2)
+            Assert.Matches("^19[3-9]\.00 KPH$", program.Run(Function() w.Quarter4SpeedLabel.Text))
+            Assert.Equal(quarterTime, program.Run(Function() w.QuarterMileTimeGauge.Values(0).Value), 3)
+            Assert.Equal(Double.Parse(program.Run(Function() w.Quarter4SpeedLabel.Text).Split(" "c)(0), Globalization.CultureInfo.InvariantCulture),
+                         program.Run(Function() w.QuarterMileSpeedGauge.Values(0).Value), 2)
         End Using
     End Sub
 
@@ -139,9 +139,9 @@ Public Class QuarterMileDynoTests
             Dim w As frmMain = program.Window
             program.ClickTool("mnuView", "mnuViewDyno")
             EnterVehicleData(program, 3000, "225")
-            StartRun(program, w.btnDynoStart)
+            StartRun(program, w.DynoStartButton)
             Assert.Equal("Dyno", program.Run(Function() w.ProgramStatusText))
-            WaitForRunEnd(program, w.btnDynoStart)
+            WaitForRunEnd(program, w.DynoStartButton)
             Assert.Equal("Ready", program.Run(Function() w.ProgramStatusText))
 
             ' A point a sample while the car gains speed, the rpm never going back; power is torque
@@ -159,8 +159,8 @@ Public Class QuarterMileDynoTests
             Dim peakPower As DataPoint = power.OrderByDescending(Function(p) p.YValues(0)).First
             Dim peakTorque As DataPoint = torque.OrderByDescending(Function(p) p.YValues(0)).First
             Assert.InRange(peakPower.YValues(0), 600, 800)
-            Assert.Equal(String.Format("{0} @ {1} RPM", CInt(peakPower.YValues(0)), CInt(peakPower.XValue)), program.Run(Function() w.lblDynoHorsepower.Text))
-            Assert.Equal(String.Format("{0} @ {1} RPM", CInt(peakTorque.YValues(0)), CInt(peakTorque.XValue)), program.Run(Function() w.lblDynoTorque.Text))
+            Assert.Equal(String.Format("{0} @ {1} RPM", CInt(peakPower.YValues(0)), CInt(peakPower.XValue)), program.Run(Function() w.HorsepowerLabel.Text))
+            Assert.Equal(String.Format("{0} @ {1} RPM", CInt(peakTorque.YValues(0)), CInt(peakTorque.XValue)), program.Run(Function() w.TorqueLabel.Text))
 
             Dim pages As Integer = 0
             Dim size As Size = program.Run(Function() w.DynoChart.Size)
@@ -180,9 +180,9 @@ Public Class QuarterMileDynoTests
         Settings.Reload()
         Using program As New ProgramWindow
             Dim w As frmMain = program.Window
-            Assert.Equal(3000, CInt(program.Run(Function() w.neDynoWeight.Value)))
-            Assert.Equal("lbs", program.Run(Function() w.cboDynoWeightMeasurement.Text))
-            Assert.Equal({"225", "45", "17"}, program.Run(Function() {w.txtDynoTireWidth.Text, w.txtDynoAspectRatio.Text, w.txtDynoWheelDiameter.Text}))
+            Assert.Equal(3000, CInt(program.Run(Function() w.DynoWeightEditor.Value)))
+            Assert.Equal("lbs", program.Run(Function() w.DynoWeightUnitCombo.Text))
+            Assert.Equal({"225", "45", "17"}, program.Run(Function() {w.TireWidthTextBox.Text, w.AspectRatioTextBox.Text, w.WheelDiameterTextBox.Text}))
         End Using
     End Sub
 
@@ -192,15 +192,15 @@ Public Class QuarterMileDynoTests
             Dim w As frmMain = program.Window
             program.ClickTool("mnuView", "mnuViewDyno")
             EnterVehicleData(program, Nothing, "225")
-            program.Click(w.btnDynoStart)
+            program.Click(w.DynoStartButton)
             Assert.Contains("Vehicle weight required.", program.Answer(DialogResult.OK))
 
             EnterVehicleData(program, 3000, "")
-            program.Click(w.btnDynoStart)
+            program.Click(w.DynoStartButton)
             Assert.Contains("Vehicle tire width required.", program.Answer(DialogResult.OK))
 
-            Assert.Equal("Start", program.Run(Function() w.btnDynoStart.Text))
-            Assert.True(program.Run(Function() w.btnDynoStart.Enabled))
+            Assert.Equal("Start", program.Run(Function() w.DynoStartButton.Text))
+            Assert.True(program.Run(Function() w.DynoStartButton.Enabled))
             Assert.NotEqual("Dyno", program.Run(Function() w.ProgramStatusText))
             Assert.False(AppUtilities.ActiveReader.IsOpen)
         End Using
@@ -214,28 +214,28 @@ Public Class QuarterMileDynoTests
             program.ClickTool("mnuView", "mnuViewQuarterMile")
             EnterVehicleData(program, 3000, "225")
 
-            StartRun(program, w.btnDynoStart)
+            StartRun(program, w.DynoStartButton)
             WaitFor(program, Function() w.DynoChart.Series(0).Points.Count >= 5)
-            ClickOnItsTab(program, w.btnDynoStart)
-            WaitForRunEnd(program, w.btnDynoStart)
+            ClickOnItsTab(program, w.DynoStartButton)
+            WaitForRunEnd(program, w.DynoStartButton)
             Dim dynoPoints As Integer = program.Run(Function() w.DynoChart.Series(0).Points.Count)
-            Assert.Equal({"Cancelled", "Cancelled"}, program.Run(Function() {w.lblDynoTorque.Text, w.lblDynoHorsepower.Text}))
+            Assert.Equal({"Cancelled", "Cancelled"}, program.Run(Function() {w.TorqueLabel.Text, w.HorsepowerLabel.Text}))
 
-            StartRun(program, w.btnQuarterMileStart)
-            WaitFor(program, Function() w.lblQuarterMileCurrentSpeed.Text.Length > 0)
-            ClickOnItsTab(program, w.btnQuarterMileStart)
-            WaitForRunEnd(program, w.btnQuarterMileStart)
-            Assert.Equal("Cancelled", program.Run(Function() w.lblQuarterMile4Time.Text))
+            StartRun(program, w.QuarterMileStartButton)
+            WaitFor(program, Function() w.CurrentSpeedLabel.Text.Length > 0)
+            ClickOnItsTab(program, w.QuarterMileStartButton)
+            WaitForRunEnd(program, w.QuarterMileStartButton)
+            Assert.Equal("Cancelled", program.Run(Function() w.Quarter4TimeLabel.Text))
             Assert.Equal("Ready", program.Run(Function() w.ProgramStatusText))
-            Assert.Equal({"Cancelled", "Cancelled"}, program.Run(Function() {w.lblDynoTorque.Text, w.lblDynoHorsepower.Text}))
+            Assert.Equal({"Cancelled", "Cancelled"}, program.Run(Function() {w.TorqueLabel.Text, w.HorsepowerLabel.Text}))
             Assert.Equal(dynoPoints, program.Run(Function() w.DynoChart.Series(0).Points.Count))
 
-            StartRun(program, w.btnDynoStart)
+            StartRun(program, w.DynoStartButton)
             WaitFor(program, Function() w.DynoChart.Series(0).Points.Count >= 5)
-            ClickOnItsTab(program, w.btnDynoStart)
-            WaitForRunEnd(program, w.btnDynoStart)
-            Assert.Equal("Cancelled", program.Run(Function() w.lblQuarterMile4Time.Text))
-            Assert.NotEqual(String.Empty, program.Run(Function() w.lblQuarterMileCurrentSpeed.Text))
+            ClickOnItsTab(program, w.DynoStartButton)
+            WaitForRunEnd(program, w.DynoStartButton)
+            Assert.Equal("Cancelled", program.Run(Function() w.Quarter4TimeLabel.Text))
+            Assert.NotEqual(String.Empty, program.Run(Function() w.CurrentSpeedLabel.Text))
         End Using
     End Sub
 
