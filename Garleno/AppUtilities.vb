@@ -2,9 +2,9 @@ Module AppUtilities
 
 #Region "Variables"
     ''' <summary>
-    ''' Location codes passed to LogException in this module start with this revision, as "23.1".
+    ''' Location codes passed to LogException in this module start with this code, as "23.1".
     ''' </summary>
-    Private Const mModuleRevision As String = "23"
+    Private Const ModuleCode As String = "23"
 
     Friend ReaderInstance As LicenseChecker
 

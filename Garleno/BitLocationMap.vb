@@ -6,12 +6,12 @@ Friend Class BitLocationMap
 
 
 #Region "Constants and Member Variables"
-    Private Const c_SupportedPIDCollectionPID As String = "29"
+    Private Const ModuleCode As String = "29"
     Private Const c_SupportedIDPrefix As String = "O2S"
-    Private m_PIDEnabled As LocationPidMode = BitLocationMap.LocationPidMode.Unknown
+    Private m_LayoutPid As LocationPidMode = BitLocationMap.LocationPidMode.Unknown
     Private m_Locations As String = ""
-    Private m_LocationByteCount As Byte = 2
-    Private m_LocationIDsPerBit As Byte = 4
+    Private m_BankCount As Byte = 2
+    Private m_SensorsPerBank As Byte = 4
 #End Region
 
     ''' <summary>
@@ -25,22 +25,22 @@ Friend Class BitLocationMap
     ''' <summary>
     ''' Constructor.
     ''' </summary>
-    ''' <param name="_O2SLocationPID"></param>
+    ''' <param name="_LayoutPid"></param>
     ''' <param name="_Locations"></param>
-    Friend Sub New(ByVal _O2SLocationPID As LocationPidMode, ByVal _Locations As String)
+    Friend Sub New(ByVal _LayoutPid As LocationPidMode, ByVal _Locations As String)
         MyBase.New()
-        ' PIDEnabled must be set before Locations, because it fixes the bank and position
+        ' LayoutPid must be set before Locations, because it fixes the bank and position
         ' counts that the Locations setter uses to build the entries.
-        Me.PIDEnabled = _O2SLocationPID
+        Me.LayoutPid = _LayoutPid
         Me.Locations = _Locations
     End Sub
 
     ''' <summary>
     ''' Gets or Sets which PID is enabled to return.
     ''' </summary>
-    Friend Property PIDEnabled() As LocationPidMode
+    Friend Property LayoutPid() As LocationPidMode
         Get
-            Return m_PIDEnabled
+            Return m_LayoutPid
         End Get
         Set(ByVal value As LocationPidMode)
             ' Verify we have a valid value
@@ -48,16 +48,16 @@ Friend Class BitLocationMap
                 ' Changing the layout does not rebuild the entries, so Locations must be
                 ' assigned again afterwards.
                 Case LocationPidMode.Layout2By4
-                    m_LocationByteCount = 2 ' Default
-                    m_LocationIDsPerBit = 4
+                    m_BankCount = 2 ' Default
+                    m_SensorsPerBank = 4
                 Case LocationPidMode.Layout4By2
-                    m_LocationByteCount = 4
-                    m_LocationIDsPerBit = 2
+                    m_BankCount = 4
+                    m_SensorsPerBank = 2
                 Case Else
                     ' Unknown is rejected here, so it can only be the initial value.
-                    Throw New System.Exception(c_SupportedPIDCollectionPID & ".1" & " must be set to either $13 or $1D")
+                    Throw New System.Exception(ModuleCode & ".1" & " must be set to either $13 or $1D")
             End Select
-            m_PIDEnabled = value
+            m_LayoutPid = value
         End Set
     End Property
 
@@ -90,11 +90,11 @@ Friend Class BitLocationMap
                 ' Clear first, so entries from an earlier layout do not remain and Add does
                 ' not throw on a duplicate key.
                 Me.Clear()
-                For byteCounter As Integer = 1 To Me.LocationByteCount
-                    For index As Integer = 1 To Me.ColumnCount
+                For byteCounter As Integer = 1 To Me.BankCount
+                    For index As Integer = 1 To Me.SensorsPerBank
                         ' Both layouts cover charRef 1 to 8, so every bit maps to exactly one
                         ' sensor.
-                        Dim charRef As Integer = ((byteCounter - 1) * Me.ColumnCount) + index
+                        Dim charRef As Integer = ((byteCounter - 1) * Me.SensorsPerBank) + index
                         ' The rightmost character is bit 0. For example, in Layout2By4, bank 2
                         ' position 1 gives charRef 5, which reads Chars(3). Any character
                         ' other than "1" counts as absent.
@@ -117,18 +117,18 @@ Friend Class BitLocationMap
     ''' <summary>
     ''' The number of PID Bytes to extract O2S locations from.  Default =  2.
     ''' </summary>
-    Friend ReadOnly Property LocationByteCount() As Byte
+    Friend ReadOnly Property BankCount() As Byte
         Get
-            Return m_LocationByteCount
+            Return m_BankCount
         End Get
     End Property
 
     ''' <summary>
     ''' The number of O2S locations per PID bit.  Default = 4.
     ''' </summary>
-    Friend ReadOnly Property ColumnCount() As Byte
+    Friend ReadOnly Property SensorsPerBank() As Byte
         Get
-            Return m_LocationIDsPerBit
+            Return m_SensorsPerBank
         End Get
     End Property
 
@@ -136,12 +136,12 @@ Friend Class BitLocationMap
     ''' <summary>
     ''' Check if the current sensor is supported.  IE:  O2S11
     ''' </summary>
-    ''' <param name="_SensorNumber"></param>
+    ''' <param name="_Bank"></param>
     ''' <returns>A boolean value indicating if it's supported</returns>
-    Friend Function IsRowActive(ByVal _SensorNumber As Byte) As Boolean
+    Friend Function IsBankActive(ByVal _Bank As Byte) As Boolean
         ' A bank counts as active only if its position 1 sensor is present. A bank number
-        ' above LocationByteCount has no key and returns False.
-        If Not Me.ContainsKey(c_SupportedIDPrefix & _SensorNumber & "1") OrElse Me(c_SupportedIDPrefix & _SensorNumber & "1").IsPresent = False Then
+        ' above BankCount has no key and returns False.
+        If Not Me.ContainsKey(c_SupportedIDPrefix & _Bank & "1") OrElse Me(c_SupportedIDPrefix & _Bank & "1").IsPresent = False Then
             Return False
         Else
             Return True

@@ -17,7 +17,7 @@ Partial Friend Class ChartGaugePreferencesForm
     ''' <summary>
     ''' Prefix for the error codes logged by this form, as "18.1" and "18.2".
     ''' </summary>
-    Private Const msErrorVersion As String = "18"
+    Private Const ModuleCode As String = "18"
     Private mControl As ChartGaugeEnabledBase
 
     Private mCurrIndex As Integer = -1
@@ -122,7 +122,7 @@ Partial Friend Class ChartGaugePreferencesForm
     Private Sub LoadPIDs()
 
         'Instantiate PIDs datatable and load it into the PID combo
-        Using PIDTable As DataTable = ObdDevice.GetSupportedPIDs()
+        Using PIDTable As DataTable = ObdDevice.CreatePidTable()
             ' Passes Not IsOpen as the same flag the Show Not Supported box sets. With no open
             ' reader, unsupported PIDs are listed too.
             AppUtilities.ActiveReader.LoadSupportedPIDsIntoDataTable(PIDTable, Not AppUtilities.ActiveReader.IsOpen, Nothing)
@@ -160,7 +160,7 @@ Partial Friend Class ChartGaugePreferencesForm
     End Sub
 
     Private Sub cbShowNotSupported_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMainShowNotSupported.CheckedChanged
-        Using PIDTable As DataTable = ObdDevice.GetSupportedPIDs()
+        Using PIDTable As DataTable = ObdDevice.CreatePidTable()
             AppUtilities.ActiveReader.LoadSupportedPIDsIntoDataTable(PIDTable, Me.chkMainShowNotSupported.Checked, Nothing)
             ' Same copy rule as in LoadPIDs, since PIDTable is disposed on exit.
             Me.cboPIDs.DataSource = PIDTable.Copy
@@ -263,7 +263,7 @@ Partial Friend Class ChartGaugePreferencesForm
         Catch ex As Exception
             ' Logged as "18.1". A failure part-way leaves the remaining controls at their designer
             ' values.
-            AppUtilities.LogException(ex, msErrorVersion & ".1", True)
+            AppUtilities.LogException(ex, ModuleCode & ".1", True)
         End Try
 
     End Sub
@@ -522,7 +522,7 @@ Partial Friend Class ChartGaugePreferencesForm
 
         Catch ex As Exception
             ' Logged as "18.2".
-            AppUtilities.LogException(ex, msErrorVersion & ".2", True)
+            AppUtilities.LogException(ex, ModuleCode & ".2", True)
         End Try
 
     End Sub

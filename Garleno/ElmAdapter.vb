@@ -35,20 +35,20 @@ Friend Class ElmAdapter
     HeadersOff
   End Enum
 
-  Private mELMHeaderIDOffset As Byte = 2
+  Private mEchoedGroupCount As Byte = 2
 
   Private mELMProtocolNumber As Integer = 0
   Private mIsELM As Boolean = False
-  Private mERLInitialising As Boolean = False
-  Private mCanNotInitITextFound As String = String.Empty
+  Private mInitialising As Boolean = False
+  Private mFoundNotReadyText As String = String.Empty
 
   ''' <summary>
   ''' Matches a two- or three-digit group followed by two two-digit groups, each with a trailing
   ''' space. The three-digit form lets an 11-bit CAN header start the match. A line of only three
   ''' groups with no trailing space does not match.
   ''' </summary>
-  Private mErrorDTCRegEx As Regex = New Regex("([\dA-Fa-f]{2,3} )([\dA-Fa-f]{2} ){2}")
-  Private mTwoPIDRegEx As MatchCollection
+  Private mDataGroupRegEx As Regex = New Regex("([\dA-Fa-f]{2,3} )([\dA-Fa-f]{2} ){2}")
+  Private mDataGroupMatches As MatchCollection
 
   Friend Const MaxRetryCount As Byte = 3
 
@@ -57,11 +57,11 @@ Friend Class ElmAdapter
   ''' </summary>
   ''' <remarks></remarks>
   Private mName As String = DisplayNameBase
-  Private elmLineEnding As String = ">"
+  Private elmPrompt As String = ">"
   Private mVersionID As String = String.Empty
-  Private mProtocolReponse As String = String.Empty
+  Private mProtocolResponse As String = String.Empty
 
-  Friend Overrides ReadOnly Property ODBReaderType() As ReaderType
+  Friend Overrides ReadOnly Property ObdReaderType() As ReaderType
     Get
       Return ReaderType.ODBII
     End Get
@@ -130,12 +130,12 @@ Friend Class ElmAdapter
       Dim status As String
       status = "Closed"
       If IsOpen Then
-        Dim prevTimeout As TimeSpan = m_SerialReader.Timeout
+        Dim prevTimeout As TimeSpan = m_SerialReader.ReadTimeout
         Try
           ' The status test needs at least 20 s. A longer timeout already set is kept, and the
           ' original is restored in the Finally.
           If prevTimeout < New TimeSpan(0, 0, 20) Then
-            m_SerialReader.Timeout = New TimeSpan(0, 0, 20)
+            m_SerialReader.ReadTimeout = New TimeSpan(0, 0, 20)
           End If
 
           m_SerialReader.ClearBuffer(False)
@@ -152,7 +152,7 @@ Friend Class ElmAdapter
           AppUtilities.LogException(ex, "114.2", True)
         Finally
           ' Restored even when the status test throws.
-          m_SerialReader.Timeout = prevTimeout
+          m_SerialReader.ReadTimeout = prevTimeout
         End Try
       End If
       Return status
@@ -185,10 +185,10 @@ Friend Class ElmAdapter
 
   Friend Overrides Property CommunicationTimeout() As TimeSpan
     Get
-      Return m_SerialReader.Timeout
+      Return m_SerialReader.ReadTimeout
     End Get
     Set(ByVal value As TimeSpan)
-      m_SerialReader.Timeout = value
+      m_SerialReader.ReadTimeout = value
     End Set
   End Property
 
@@ -208,12 +208,12 @@ Friend Class ElmAdapter
     Dim ConnectionAttemptSuccessful As Boolean
     ' Guards against a second Open while one is running. That call logs and returns False
     ' without touching the port.
-    If mERLInitialising = False Then
+    If mInitialising = False Then
       ConnectionAttemptSuccessful = False
-      mERLInitialising = True
+      mInitialising = True
       ' Cleared first so a failure message from an earlier attempt is never reported for this
       ' one.
-      mCanNotInitITextFound = String.Empty
+      mFoundNotReadyText = String.Empty
       Try
         If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", "114.4.1", False)
         RaiseDataReceived("Initializing " & DisplayName & "...")
@@ -254,26 +254,26 @@ Friend Class ElmAdapter
             Else
               ' Older chips are accepted only after a 0100 request returns data. With an offset
               ' of 0, the 4 bytes start at the echoed "41 00".
-              If ExecuteCommand(New Byte() {1, 0}, 4) IsNot Nothing Then             ' 0100
+              If ExecuteCommand(New Byte() {ScanCommand.RequestCurrentDiagnosticData, 0}, 4) IsNot Nothing Then             ' 0100
                 If VersionID.Contains("ELM320") Then
                   mName = "ELM320"
                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 320", "114.4.7", False)
                   ' These chips support a single protocol, so the description is passed in as if
-                  ' it were the reply. That goes to the String overload, not the Boolean one.
-                  LoadELMCommand(ElmCommand.DescribeProtocol, "- PWM")
+                  ' it were the reply.
+                  ApplyElmReply(ElmCommand.DescribeProtocol, "- PWM")
                   ' "A" & 1 gives "A1". Only its digit is kept, so the protocol number becomes
                   ' 1.
-                  LoadELMCommand(ElmCommand.DescribeProtocolByNumber, "A" & 1)
+                  ApplyElmReply(ElmCommand.DescribeProtocolByNumber, "A" & 1)
                 ElseIf VersionID.Contains("ELM322") Then
                   mName = "ELM322"
                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 322", "114.4.8", False)
-                  LoadELMCommand(ElmCommand.DescribeProtocol, "- VPW")
-                  LoadELMCommand(ElmCommand.DescribeProtocolByNumber, "A" & 2)
+                  ApplyElmReply(ElmCommand.DescribeProtocol, "- VPW")
+                  ApplyElmReply(ElmCommand.DescribeProtocolByNumber, "A" & 2)
                 ElseIf VersionID.Contains("ELM323") Then
                   mName = "ELM323"
                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found ELM 323", "114.4.9", False)
-                  LoadELMCommand(ElmCommand.DescribeProtocol, "- ISO")
-                  LoadELMCommand(ElmCommand.DescribeProtocolByNumber, "A" & 3)
+                  ApplyElmReply(ElmCommand.DescribeProtocol, "- ISO")
+                  ApplyElmReply(ElmCommand.DescribeProtocolByNumber, "A" & 3)
                 ElseIf VersionID.Contains("CAR-PAL") Then
                   mName = "Car-Pal"
                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found Car-Pal", "114.4.4", False)
@@ -282,13 +282,13 @@ Friend Class ElmAdapter
                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting DescribeProtocolByNumber", "114.4.6", False)
                   LoadELMCommand(ElmCommand.DescribeProtocolByNumber, True)
                   ' Car-Pal may not report a protocol number, so work it out from the protocol description.
-                  If OBD2Protocol = ObdProtocol.None AndAlso mProtocolReponse IsNot Nothing AndAlso mProtocolReponse.Length > 0 Then
+                  If OBD2Protocol = ObdProtocol.None AndAlso mProtocolResponse IsNot Nothing AndAlso mProtocolResponse.Length > 0 Then
                     If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Calculating Protocol", "114.4.6", False)
                     ' Spaces are removed and the text is upper-cased before matching. For
                     ' example, "ISO 15765-4 (CAN 11/500)" becomes "ISO15765-4(CAN11/500)", which
                     ' contains "CAN11" and "500" and gives 6. Any CAN description without "500"
                     ' is taken as 250 Kbaud.
-                    Dim p As String = mProtocolReponse.Replace(" ", "").ToUpper
+                    Dim p As String = mProtocolResponse.Replace(" ", "").ToUpper
                     ' ELM-327 protocol numbers:
                     ' 1  | J1850 PWM
                     ' 2  | J1850 VPW
@@ -300,45 +300,45 @@ Friend Class ElmAdapter
                     ' 8  | ISO 15765-4 CAN 11 bit ID, 250 Kbaud
                     ' 9  | ISO 15765-4 CAN 29 bit ID, 250 Kbaud
                     If p.Contains("J1850PWM") Then
-                      mELMProtocolNumber = 1
+                      mELMProtocolNumber = ObdProtocol.J1850_PWM
                     ElseIf p.Contains("J1850VPW") Then
-                      mELMProtocolNumber = 2
+                      mELMProtocolNumber = ObdProtocol.J1850_VPW
                     ElseIf p.Contains("ISO9141") Then
-                      mELMProtocolNumber = 3
+                      mELMProtocolNumber = ObdProtocol.ISO_9141_2
                     ElseIf p.Contains("KWP2000") Then
                       If p.Contains("FAST") Then
-                        mELMProtocolNumber = 5
+                        mELMProtocolNumber = ObdProtocol.KWP2000_FastInit
                       Else
-                        mELMProtocolNumber = 4
+                        mELMProtocolNumber = ObdProtocol.KWP2000_SlowInit
                       End If
                     ElseIf p.Contains("CAN11") Then
                       If p.Contains("500") Then
-                        mELMProtocolNumber = 6
+                        mELMProtocolNumber = ObdProtocol.CAN11_500
                       Else
-                        mELMProtocolNumber = 8
+                        mELMProtocolNumber = ObdProtocol.CAN11_250
                       End If
                     ElseIf p.Contains("CAN29") Then
                       If p.Contains("500") Then
-                        mELMProtocolNumber = 7
+                        mELMProtocolNumber = ObdProtocol.CAN29_500
                       Else
-                        mELMProtocolNumber = 9
+                        mELMProtocolNumber = ObdProtocol.CAN29_250
                       End If
                     End If
                     ' Nothing for an Integer is 0, so this is true only when one of the
                     ' descriptions above set a protocol number.
                     If mELMProtocolNumber <> Nothing Then
-                      ODBReaderELMProtocol = OBD2Protocol
-                      RaiseDataSent(DisplayName & " OBDII Protocol: " & ODBReaderELMProtocol.ToString)
-                      m_SerialReader.ErrorCode = SerialStatus.Successful     ' Needed to show as successful in status.
+                      DetectedProtocol = OBD2Protocol
+                      RaiseDataSent(DisplayName & " OBDII Protocol: " & DetectedProtocol.ToString)
+                      m_SerialReader.Status = SerialStatus.Successful     ' Needed to show as successful in status.
                     End If
                   End If
                 Else
-                  ODBReaderELMProtocol = ObdProtocol.None
-                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.10", False)
+                  DetectedProtocol = ObdProtocol.None
+                  If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolResponse, mVersionID), "114.4.10", False)
                 End If
               Else
-                ODBReaderELMProtocol = ObdProtocol.None
-                If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.11", False)
+                DetectedProtocol = ObdProtocol.None
+                If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolResponse, mVersionID), "114.4.11", False)
               End If
 
             End If
@@ -350,11 +350,11 @@ Friend Class ElmAdapter
               RaiseReady()
               ConnectionAttemptSuccessful = True
             Else
-              If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolReponse, mVersionID), "114.4.12", False)
+              If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("ELM Protocol not found - Returned: {0} for Version: {1}", mProtocolResponse, mVersionID), "114.4.12", False)
               If mIsELM Then
                 ' This text is built before Close, because Close resets DisplayName to the base
                 ' name and clears VersionID.
-                mCanNotInitITextFound = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT Protocol *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
+                mFoundNotReadyText = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT Protocol *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
               End If
               Me.Close()      ' Clears mIsELM
 
@@ -362,7 +362,7 @@ Friend Class ElmAdapter
           Else
             If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Unknown response to IdentifyVerisionID - Returned: " & mVersionID, "114.4.13", False)
             If mIsELM Then
-              mCanNotInitITextFound = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT ECU Response *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
+              mFoundNotReadyText = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT ECU Response *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
             End If
             Me.Close()      ' Clears mIsELM
 
@@ -370,7 +370,7 @@ Friend Class ElmAdapter
         Else
           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Unknown response to IdentifyVerisionID - Returned: " & mVersionID, "114.4.13", False)
           If mIsELM Then
-            mCanNotInitITextFound = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT ECU Response *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
+            mFoundNotReadyText = String.Format("Found Name: {1}{0}Version: {2}{0} COM Port: {3}{0}    ***** WITHOUT ECU Response *****{0}", vbNewLine, Me.DisplayName, VersionID, m_SerialReader.PortName)
           End If
           Me.Close()      ' Clears mIsELM
 
@@ -383,9 +383,9 @@ Friend Class ElmAdapter
       Finally
         ' Runs on every exit from the Try, including the early Return when the reader cannot be
         ' created.
-        mERLInitialising = False
+        mInitialising = False
       End Try
-      mERLInitialising = False
+      mInitialising = False
     Else
       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", "114.4.15", False)
     End If
@@ -400,7 +400,7 @@ Friend Class ElmAdapter
       ' ClosePort fails.
       ResetProtocolInitialisation()
       If m_SerialReader.IsOpen Then
-        closedSuccessfully = m_SerialReader.ClosePort()
+        closedSuccessfully = m_SerialReader.Close()
       End If
       RaiseTimeoutData()
       Return closedSuccessfully
@@ -425,8 +425,8 @@ Friend Class ElmAdapter
     Try
       mName = DisplayNameBase
       mVersionID = String.Empty
-      mProtocolReponse = String.Empty
-      mELMHeaderIDOffset = 2
+      mProtocolResponse = String.Empty
+      mEchoedGroupCount = 2
       mELMProtocolNumber = 0
       mIsELM = False
     Catch ex As Exception
@@ -442,7 +442,7 @@ Friend Class ElmAdapter
       If InitialiseSerialReader() Then
         If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Reader Initilized", "114.6.2", False)
         If Not m_SerialReader.IsOpen Then
-          If Not m_SerialReader.OpenPort() Then
+          If Not m_SerialReader.Open() Then
             Throw New Exception("Can NOT Open serial reader " & portName)
           End If
         End If
@@ -462,7 +462,7 @@ Friend Class ElmAdapter
       End If
     Catch ex As Exception
       ' Marks the handshake error before Close, and Close then resets the detected chip.
-      m_SerialReader.ErrorCode = SerialStatus.ErrorHandshake
+      m_SerialReader.Status = SerialStatus.ErrorHandshake
       ConnectionState = ConnectionState.HandshakeError
       RaiseDataReceived(ex.Message)
       RaiseError(ex.Message)
@@ -475,7 +475,7 @@ Friend Class ElmAdapter
 
   Friend Overrides Function WaitForBytes(ByVal _ExpectedBytes As Byte) As Byte()
     ' Reads up to the ">" prompt, then takes expectedBytes values after the header groups.
-    Return ConvertLineStringToByte(m_SerialReader.ReadToToken(elmLineEnding), _ExpectedBytes)
+    Return ReadDataBytes(m_SerialReader.ReadToToken(elmPrompt), _ExpectedBytes)
   End Function
 
 
@@ -514,7 +514,7 @@ Friend Class ElmAdapter
     Dim buffer As String = String.Empty
 
     Try
-      buffer = m_SerialReader.ExecuteCommand(_Command, elmLineEnding, True)
+      buffer = m_SerialReader.ExecuteCommand(_Command, elmPrompt, True)
       If buffer Is Nothing OrElse buffer = String.Empty OrElse buffer.Contains("?") Then
         ' No response or command not understood, so try again.
         Dim count As Byte = 0
@@ -523,7 +523,7 @@ Friend Class ElmAdapter
         Do
           count += 1
           Thread.Sleep(50)
-          buffer = m_SerialReader.ExecuteCommand(_Command, elmLineEnding, True)
+          buffer = m_SerialReader.ExecuteCommand(_Command, elmPrompt, True)
         Loop While (buffer Is Nothing OrElse buffer = String.Empty OrElse buffer.Contains("?")) AndAlso count <= 3
         If buffer Is Nothing OrElse buffer = String.Empty OrElse buffer.Contains("?") Then
           AppUtilities.LogMessage(String.Format("Invalid Response '{0}'.  Command: {1}  ExpectedBytes: {2}  PIDOffset: {3}", buffer, _Command, _ExpectedDataBytes, _PIDOffsetZB), "114.7.1", False)
@@ -537,7 +537,7 @@ Friend Class ElmAdapter
       ' two two-digit groups so the header keeps two bytes. For example, "7E8 06 41 00" becomes
       ' "07 E8 06 41 00". On CAN protocols, an empty or short parsed line throws at this check,
       ' and the method returns Nothing without changing ConnectionState.
-      Select Case ODBReaderELMProtocol
+      Select Case DetectedProtocol
         Case ObdProtocol.CAN11_500, ObdProtocol.CAN29_500, ObdProtocol.CAN11_250, ObdProtocol.CAN29_250
           ' Some ELMs return a single digit frame number on CAN, so pad it to two digits.
           If buffer(3) = " "c AndAlso buffer(6) = " "c AndAlso buffer(9) = " "c Then
@@ -558,9 +558,9 @@ Friend Class ElmAdapter
             ' is group 9.
             For byteValue As Integer = 1 To _ExpectedDataBytes
               ' Skip the header bytes and the echoed mode/PID bytes.
-              requiredBytes(byteValue - 1) = ConvertLineStringToByte(buffer, byteValue + ResponseHeaderLength + _PIDOffsetZB)
+              requiredBytes(byteValue - 1) = HexGroupToByte(buffer, byteValue + ResponseHeaderLength + _PIDOffsetZB)
             Next
-            m_SerialReader.ErrorCode = SerialStatus.Successful
+            m_SerialReader.Status = SerialStatus.Successful
           End If
         Else
           ' With no count given, the count comes from the line length, e.g. "41 00 BE 1F" is 11
@@ -569,7 +569,7 @@ Friend Class ElmAdapter
           _ExpectedDataBytes = CByte((buffer.Length + 1) / 3)
           requiredBytes = New Byte(_ExpectedDataBytes - 1) {}
           For byteValue As Integer = 1 To _ExpectedDataBytes
-            requiredBytes(byteValue - 1) = ConvertLineStringToByte(buffer, byteValue)
+            requiredBytes(byteValue - 1) = HexGroupToByte(buffer, byteValue)
           Next
         End If
       End If
@@ -577,7 +577,7 @@ Friend Class ElmAdapter
       ' A missing or too-short reply is reported as a data timeout. The input buffer is cleared
       ' so a late reply is not read as the answer to the next command.
       If requiredBytes Is Nothing OrElse requiredBytes.Length = 0 Then
-        m_SerialReader.ErrorCode = SerialStatus.ErrorDataTimeout
+        m_SerialReader.Status = SerialStatus.ErrorDataTimeout
         ConnectionState = ConnectionState.TimeoutData
         m_SerialReader.ClearBuffer(False)
       Else
@@ -641,11 +641,11 @@ Friend Class ElmAdapter
     End If
     With m_SerialReader
       ' DefaultBaudRate(0) is 9600.
-      .PortBaudRate = DefaultBaudRate(0)
-      .PortDataBits = DefaultDataBits
-      .PortHandshake = DefaultHandshake
-      .PortParity = DefaultParity
-      .PortStopBits = DefaultStopBits
+      .BaudRate = DefaultBaudRate(0)
+      .DataBits = DefaultDataBits
+      .Handshake = DefaultHandshake
+      .Parity = DefaultParity
+      .StopBits = DefaultStopBits
     End With
   End Sub
 
@@ -671,7 +671,7 @@ Friend Class ElmAdapter
       If InitialiseSerialReader() AndAlso m_SerialReader.IsOpen Then
 
         If MessageBox.Show(_OwnerForm, String.Format("{0} communications are currently open.{1}{1}Do you want to close them to perform this test?", DisplayName, vbNewLine), "Close connection", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-          m_SerialReader.ClosePort()
+          m_SerialReader.Close()
         Else
           Return String.Empty
         End If
@@ -683,10 +683,10 @@ Friend Class ElmAdapter
       If Open() Then
         result = ToString()
         ' Closes only the port, so the detected name and protocol remain until Close.
-        m_SerialReader.ClosePort()
+        m_SerialReader.Close()
       Else
-        If mCanNotInitITextFound <> String.Empty Then
-          result = mCanNotInitITextFound
+        If mFoundNotReadyText <> String.Empty Then
+          result = mFoundNotReadyText
         End If
       End If
     Catch ex As Exception
@@ -699,7 +699,7 @@ Friend Class ElmAdapter
 
   Friend ReadOnly Property Prompt() As String
     Get
-      Return elmLineEnding
+      Return elmPrompt
     End Get
   End Property
 
@@ -711,14 +711,14 @@ Friend Class ElmAdapter
 
   Friend ReadOnly Property Protocol() As String
     Get
-      Return mProtocolReponse
+      Return mProtocolResponse
     End Get
   End Property
 
 #Region "Private Comms"
   Private WithEvents m_SerialReader As SerialPortReader
   ' Fixed command strings for each ELM command.
-  Private ReadOnly mCommandToResponse As New Dictionary(Of ElmCommand, String)
+  Private ReadOnly mCommandText As New Dictionary(Of ElmCommand, String)
 
   Private Function InitialiseSerialReader() As Boolean
     Try
@@ -728,7 +728,7 @@ Friend Class ElmAdapter
         m_SerialReader = New SerialPortReader
         ' Commands end with a carriage return, while replies are read up to the ">" prompt.
         m_SerialReader.LineEnding = vbCr
-        With mCommandToResponse
+        With mCommandText
           .Add(ElmCommand.ODBIIGeneric, "")
           .Add(ElmCommand.IdentifyVerisionID, "atI")
           .Add(ElmCommand.SetAllDefault, "atD")
@@ -765,7 +765,7 @@ Friend Class ElmAdapter
 
   Private Function LoadELMCommand(ByVal _Command As ElmCommand, Optional ByVal _ClearBuffer As Boolean = True) As Boolean
     Try
-      Return LoadELMCommand(_Command, m_SerialReader.Timeout, _ClearBuffer)
+      Return LoadELMCommand(_Command, m_SerialReader.ReadTimeout, _ClearBuffer)
     Catch ex As Exception
       AppUtilities.LogMessage(String.Format("{0}.  Command: {1}  Retry: {2}", ex.ToString, _Command, _ClearBuffer), "114.10", m_SerialReader IsNot Nothing AndAlso m_SerialReader.IsOpen)
       Return False
@@ -776,7 +776,7 @@ Friend Class ElmAdapter
     Dim buffer As String
     buffer = String.Empty
     Try
-      buffer = AppUtilities.ToStringOrDefault(m_SerialReader.ExecuteCommand(mCommandToResponse(_Command), elmLineEnding, _Timeout, _ClearBuffer), String.Empty, True)
+      buffer = AppUtilities.ToStringOrDefault(m_SerialReader.ExecuteCommand(mCommandText(_Command), elmPrompt, _Timeout, _ClearBuffer), String.Empty, True)
       If buffer.Contains("?") Then
         ' Command not understood, so try again.
         Dim count As Byte = 0
@@ -785,15 +785,15 @@ Friend Class ElmAdapter
         Do
           count += 1
           Thread.Sleep(50)
-          buffer = AppUtilities.ToStringOrDefault(m_SerialReader.ExecuteCommand(mCommandToResponse(_Command), elmLineEnding, _Timeout, _ClearBuffer), String.Empty, True)
+          buffer = AppUtilities.ToStringOrDefault(m_SerialReader.ExecuteCommand(mCommandText(_Command), elmPrompt, _Timeout, _ClearBuffer), String.Empty, True)
         Loop While buffer.Contains("?") AndAlso count <= 3
         If buffer.Contains("?") Then
           AppUtilities.LogMessage(String.Format("Invalid Response '{0}'.  Command: {1}", buffer, _Command), "114.11.1", m_SerialReader IsNot Nothing AndAlso m_SerialReader.IsOpen)
           Return False    'Failed
         End If
       End If
-      buffer = ParseResultLine(mCommandToResponse(_Command), buffer)
-      Return LoadELMCommand(_Command, buffer)
+      buffer = ParseResultLine(mCommandText(_Command), buffer)
+      Return ApplyElmReply(_Command, buffer)
     Catch ex As Exception
       If _Command <> ElmCommand.IdentifyVerisionID Then
         ' Identifying fails when the bus is not connected, so that is not logged.
@@ -857,7 +857,7 @@ Friend Class ElmAdapter
 
   Private Function ParseDataLine(ByVal _Command As ElmCommand, ByVal _ReadLine As String) As String
     ' The command only appears in log messages.
-    Return ParseDataLine(mCommandToResponse(_Command), _ReadLine)
+    Return ParseDataLine(mCommandText(_Command), _ReadLine)
   End Function
 
   Private Function ParseDataLine(ByVal _Command As String, ByVal _ReadLine As String) As String
@@ -871,9 +871,9 @@ Friend Class ElmAdapter
     Try
       ' Everything before the first match, such as "SEARCHING..." or an echo, is dropped. A line
       ' that does not match becomes empty.
-      If mErrorDTCRegEx.IsMatch(dataLine) Then
-        mTwoPIDRegEx = mErrorDTCRegEx.Matches(dataLine)
-        Dim startIndex As Integer = dataLine.IndexOf(mTwoPIDRegEx(0).Value)
+      If mDataGroupRegEx.IsMatch(dataLine) Then
+        mDataGroupMatches = mDataGroupRegEx.Matches(dataLine)
+        Dim startIndex As Integer = dataLine.IndexOf(mDataGroupMatches(0).Value)
         If startIndex > -1 Then
           dataLine = dataLine.Substring(startIndex)
           If dataLine.EndsWith("OK") Then
@@ -903,7 +903,7 @@ Friend Class ElmAdapter
   End Function
 
 
-  Private Function LoadELMCommand(ByVal _Command As ElmCommand, ByRef Buffer As String) As Boolean
+  Private Function ApplyElmReply(ByVal _Command As ElmCommand, ByRef Buffer As String) As Boolean
     ' Return true to indicate success
     Try
       If Buffer IsNot Nothing AndAlso Buffer.Length > 0 Then
@@ -922,9 +922,9 @@ Friend Class ElmAdapter
             ' Only digit characters are kept, e.g. "A6" gives 6. A reply with no digits makes
             ' Integer.Parse throw, which is logged, and the method returns False.
             mELMProtocolNumber = Integer.Parse(s)
-            ODBReaderELMProtocol = OBD2Protocol
-            RaiseDataSent(DisplayName & " OBDII Protocol: " & ODBReaderELMProtocol.ToString)
-            m_SerialReader.ErrorCode = SerialStatus.Successful     ' Needed to show as successful in status.
+            DetectedProtocol = OBD2Protocol
+            RaiseDataSent(DisplayName & " OBDII Protocol: " & DetectedProtocol.ToString)
+            m_SerialReader.Status = SerialStatus.Successful     ' Needed to show as successful in status.
             Return True
           Case ElmCommand.CANFlowControlOff, ElmCommand.CANFlowControlOn
             ' Assume commands worked
@@ -933,14 +933,14 @@ Friend Class ElmAdapter
           Case ElmCommand.AllowLongMessages
             ' Assume commands worked
           Case ElmCommand.DescribeProtocol
-            mProtocolReponse = Buffer
-            RaiseDataSent(DisplayName & " Protocol: " & mProtocolReponse)
-            m_SerialReader.ErrorCode = SerialStatus.Successful
+            mProtocolResponse = Buffer
+            RaiseDataSent(DisplayName & " Protocol: " & mProtocolResponse)
+            m_SerialReader.Status = SerialStatus.Successful
             Return True
           Case ElmCommand.IdentifyVerisionID
             mVersionID = Buffer
             RaiseDataSent(DisplayName & " Version: " & mVersionID)
-            m_SerialReader.ErrorCode = SerialStatus.Successful
+            m_SerialReader.Status = SerialStatus.Successful
             Return True
           Case ElmCommand.SetEchoOff
             ' Any non-empty reply to echo-off counts as success.
@@ -954,11 +954,7 @@ Friend Class ElmAdapter
     Return False    ' Unknown command
   End Function
 
-  ''' <summary>
-  ''' This overload is chosen when the byte number is an Integer. A Byte argument goes to the
-  ''' array overload below.
-  ''' </summary>
-  Private Function ConvertLineStringToByte(ByVal StringSource As String, ByVal _ByteNum As Integer) As Byte
+  Private Function HexGroupToByte(ByVal StringSource As String, ByVal _ByteNum As Integer) As Byte
     ' _ByteNum is 1-indexed
     ' Return 0 on error.
     Try
@@ -977,16 +973,16 @@ Friend Class ElmAdapter
       AppUtilities.LogMessage(String.Format("   **** Unexpected ELM data: {0}.  Value: ('{1}')  ByteNo: {2}", ex.ToString, StringSource, _ByteNum), "114.13.2", False)
     End Try
   End Function
-  Private Function ConvertLineStringToByte(ByVal StringSource As String, ByVal expectedBytes As Byte) As Byte()
+  Private Function ReadDataBytes(ByVal StringSource As String, ByVal expectedBytes As Byte) As Byte()
     ' Return 0 on error.
     Dim lineBytes As Byte() = New Byte(expectedBytes - 1) {}
     ' On any parse failure the array is logged and returned as filled so far. Unfilled entries
     ' stay 0.
     Try
-      ' The data bytes follow the header groups and the mELMHeaderIDOffset (2) echoed mode and PID
+      ' The data bytes follow the header groups and the mEchoedGroupCount (2) echoed mode and PID
       ' groups.
       For lineNo As Integer = 1 To expectedBytes
-        lineBytes(lineNo - 1) = Convert.ToByte(StringSource.ToUpper.Substring((ResponseHeaderLength + mELMHeaderIDOffset + lineNo) * 3 - 3, 2), 16)
+        lineBytes(lineNo - 1) = Convert.ToByte(StringSource.ToUpper.Substring((ResponseHeaderLength + mEchoedGroupCount + lineNo) * 3 - 3, 2), 16)
       Next
     Catch ex As Exception
       AppUtilities.LogMessage(String.Format("   **** Unexpected ELM data: {0}.  Value: ('{1}')  Bytes: {2}", ex.ToString, StringSource, expectedBytes), "114.15", False)
@@ -1006,7 +1002,7 @@ Friend Class ElmAdapter
 #End Region
 
 #Region "Protocol Error Handlers"
-  Private Sub CycleInternalState() Handles m_SerialReader.ConnectionTimeout
+  Private Sub HandleConnectionTimeout() Handles m_SerialReader.ConnectionTimeout
     Try
       ConnectionState = ConnectionState.TimeoutCommunication
       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("   *** Connection TIMEOUT ", "114.21.1", False)
@@ -1015,7 +1011,7 @@ Friend Class ElmAdapter
       AppUtilities.LogException(ex, "114.21.1", False)
     End Try
   End Sub
-  Private Sub AsynchronousData(ByVal Buffer As String) Handles m_SerialReader.UnexpectedData
+  Private Sub HandleUnexpectedData(ByVal Buffer As String) Handles m_SerialReader.UnexpectedData
     Try
       Dim ErrorString As String = "   *** Unexpected bytes received: " & AppUtilities.ToStringOrDefault(Buffer, "", True)
       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(ErrorString, "114.20.1", False)
@@ -1043,23 +1039,23 @@ Friend Class ElmAdapter
           Thread.Sleep(4000)
           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting 0100", "114.14.3", False)
           ' 0100 is sent only after a 4 s pause.
-          Dim response As Byte() = ExecuteCommand(New Byte() {1, 0}, 4)        ' 0100
+          Dim response As Byte() = ExecuteCommand(New Byte() {ScanCommand.RequestCurrentDiagnosticData, 0}, 4)        ' 0100
 
           ' Retry with a longer timeout while the bus is being searched.
           Dim counter As Integer = 0
-          Dim prevTimeout As TimeSpan = m_SerialReader.Timeout
+          Dim prevTimeout As TimeSpan = m_SerialReader.ReadTimeout
           ' Up to 4 retries, each after a 4 s pause, with timeouts of 15, 30, 45 and 60 s. The
           ' previous timeout is restored afterwards.
           While response Is Nothing AndAlso counter <= 3
             counter += 1
             ' The timeout grows by 15 s with each retry.
-            m_SerialReader.Timeout = New TimeSpan(0, 0, 15 * counter)
+            m_SerialReader.ReadTimeout = New TimeSpan(0, 0, 15 * counter)
             Thread.Sleep(4000)
             If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Returned: '{0}'", UnitConverter.FormatHexBytes(response, True)), "114.14.5", False)
-            response = ExecuteCommand(New Byte() {1, 0}, 4)        ' 0100
+            response = ExecuteCommand(New Byte() {ScanCommand.RequestCurrentDiagnosticData, 0}, 4)        ' 0100
           End While
           ' The timeout is restored even when all retries return Nothing.
-          m_SerialReader.Timeout = prevTimeout
+          m_SerialReader.ReadTimeout = prevTimeout
           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage(String.Format("Returned: '{0}'", UnitConverter.FormatHexBytes(response, True)), "114.14.6", False)
         End If
       Catch ex As Exception

@@ -7,7 +7,7 @@ Friend Class FreezeFrameDtcPid
     ''' <summary>
     ''' Logged as error code "104.1".
     ''' </summary>
-    Private Const PLinkMode1 = "104"
+    Private Const ModuleCode = "104"
 
     Friend Sub New()
         MyBase.New(2, "DTCFRZF", "DTC that caused required freeze frame data storage", "", _
@@ -26,7 +26,7 @@ Friend Class FreezeFrameDtcPid
                 Throw New Exception("Could not process return value " & UnitConverter.FormatHexBytes(_Value, True))
             End If
         Catch myEx As Exception
-            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), PLinkMode1 & myError, True)
+            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), ModuleCode & myError, True)
             Return "NO DATA"
         End Try
     End Function

@@ -2,7 +2,7 @@ Partial Friend Class FuelSystemStatusPid
     Inherits ObdPid
 
 #Region "Variables"
-    Const PLinkMode1 As String = "105"
+    Const ModuleCode As String = "105"
 
     ''' <summary>
     ''' Must hold the status texts before GetFuelStatus runs. Entry 0 is the fallback for statuses
@@ -70,7 +70,7 @@ Partial Friend Class FuelSystemStatusPid
 
             Return MyBase.Value.ToString
         Catch myEx As Exception
-            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), PLinkMode1 & myError, True)
+            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), ModuleCode & myError, True)
 
             Return "NO DATA"
         End Try

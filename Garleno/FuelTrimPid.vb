@@ -8,7 +8,7 @@ Friend Class FuelTrimPid
     ''' <summary>
     ''' Logged as error code "106.1".
     ''' </summary>
-    Private Const PLinkMode1 As String = "106"
+    Private Const ModuleCode As String = "106"
 
     ' Short / Long Term Fuel%
     Private _FuelTrimBank As String
@@ -87,10 +87,8 @@ Friend Class FuelTrimPid
     ''' <summary>
     ''' Fuel Trim Source (R/L), for multiple fuel banks
     ''' </summary>
-    Friend Shadows Property IsEnabled() As String
+    Friend Property Bank() As String
         Get
-            ' IsEnabled is shadowed again, now as a String holding the bank. It hides ScaledPid's
-            ' unit-label flag only for references typed as FuelTrimPid.
             Return _FuelTrimBank
         End Get
         Set(ByVal Value As String)
@@ -139,7 +137,7 @@ Friend Class FuelTrimPid
             ' Returns the plain Single text, not ToString's "0.0" format.
             Return MyBase.Value.ToString
         Catch myEx As Exception
-            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), PLinkMode1 & myError, True)
+            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), ModuleCode & myError, True)
 
             Return "NO DATA"
         End Try

@@ -6,7 +6,7 @@ Friend Class MonitorStatusPid
 
 #Region "Variables"
 
-    Private Const PLinkMode1 As String = "107"
+    Private Const ModuleCode As String = "107"
 
 #End Region
 
@@ -26,7 +26,7 @@ Friend Class MonitorStatusPid
     '$01: Bit A7 and A6 of status byte A
     '----------------------------------
     '
-    '<IsEnabled> Byte/bit checked: A7
+    '<MilOn> Byte/bit checked: A7
     '
     '<NumberOfFaults> Byte/bit checked: A6-A0:
     '   A7     : 1 = $01:A7 checked and set to 1
@@ -38,14 +38,12 @@ Friend Class MonitorStatusPid
     '           a DTC can report a combination of faults. Only one DTC is
     '           reported by MODE 3 for any acknowledged fault combination.
     '
-    Friend Shadows Property IsEnabled() As Boolean
+    Friend Property MilOn() As Boolean
         Get
-            ' Shadowed to hold the MIL bit, A7. ObdPid's monitoring flag, which this constructor
-            ' sets False, is a separate field.
-            Return _OnOff
+            Return _MilOn
         End Get
         Set(ByVal Value As Boolean)
-            _OnOff = Value
+            _MilOn = Value
         End Set
     End Property
 
@@ -58,7 +56,7 @@ Friend Class MonitorStatusPid
         End Set
     End Property
 
-    Private _OnOff As Boolean
+    Private _MilOn As Boolean
     Private _NumberOfFaults As Byte
     '
     '   $01: Bit B0 (A0) through $04 Bit D7 (D7) Indicates the presence of various
@@ -77,16 +75,16 @@ Friend Class MonitorStatusPid
 
     Private _Fuel_System_Monitoring As Boolean
 
-    Friend Property AC_Refigerant_Monitoring() As Boolean
+    Friend Property AC_Refrigerant_Monitoring() As Boolean
         Get
-            Return _AC_Refigerant_Monitoring
+            Return _AC_Refrigerant_Monitoring
         End Get
         Set(ByVal Value As Boolean)
-            _AC_Refigerant_Monitoring = Value
+            _AC_Refrigerant_Monitoring = Value
         End Set
     End Property
 
-    Private _AC_Refigerant_Monitoring As Boolean
+    Private _AC_Refrigerant_Monitoring As Boolean
 
     Friend Property Oxygen_Sensor_Monitoring_Heater() As Boolean
         Get
@@ -265,12 +263,12 @@ Friend Class MonitorStatusPid
             _Secondary_Air_Monitoring_Not_Complete = Value
         End Set
     End Property
-    Friend Property AC_Refigerant_Monitoring_Not_Complete() As Boolean
+    Friend Property AC_Refrigerant_Monitoring_Not_Complete() As Boolean
         Get
-            Return _AC_Refigerant_Monitoring_Not_Complete
+            Return _AC_Refrigerant_Monitoring_Not_Complete
         End Get
         Set(ByVal Value As Boolean)
-            _AC_Refigerant_Monitoring_Not_Complete = Value
+            _AC_Refrigerant_Monitoring_Not_Complete = Value
         End Set
     End Property
     Friend Property Oxygen_Sensor_Monitoring_Not_Complete() As Boolean
@@ -302,7 +300,7 @@ Friend Class MonitorStatusPid
     Private _Egr_Monitoring_Not_Complete As Boolean
     Private _EVAP_System_Monitoring_Not_Complete As Boolean
     Private _Secondary_Air_Monitoring_Not_Complete As Boolean
-    Private _AC_Refigerant_Monitoring_Not_Complete As Boolean
+    Private _AC_Refrigerant_Monitoring_Not_Complete As Boolean
     Private _Oxygen_Sensor_Monitoring_Not_Complete As Boolean
     Private _Oxygen_Sensor_Monitoring_Heater_Not_Complete As Boolean
 
@@ -321,10 +319,10 @@ Friend Class MonitorStatusPid
         Try
             ' First byte (A7 / DTC_CNT)
             ' Off/On bit is the MSB of The first byte
-            Me.IsEnabled = If(_Value(0) > 127, True, False)
+            Me.MilOn = If(_Value(0) > 127, True, False)
 
             ' Number of DTCs stored is the 7 LSBs of the first byte
-            Me.NumberOfFaults = CByte(_Value(0) + CInt(Me.IsEnabled) * 128)
+            Me.NumberOfFaults = CByte(_Value(0) + CInt(Me.MilOn) * 128)
 
             ' 2nd and third bytes
             'Use method outlined by SAE to extract appropriate bits
@@ -336,7 +334,7 @@ Friend Class MonitorStatusPid
             ' C0-C7 for the others, each as in SAE J1979.
             Me.Fuel_System_Monitoring = (Mid(myBits, 7, 1) = "1")
             ' Positions 12, 10 and 11 are C4, C6 and C5.
-            Me.AC_Refigerant_Monitoring = (Mid(myBits, 12, 1) = "1")
+            Me.AC_Refrigerant_Monitoring = (Mid(myBits, 12, 1) = "1")
             Me.Oxygen_Sensor_Monitoring_Heater = (Mid(myBits, 10, 1) = "1")
             ' Positions 9 and 8 are C7 and B0. Positions 5 (B3) and 1 (B7) are not read.
             Me.Oxygen_Sensor_Monitoring = (Mid(myBits, 11, 1) = "1")
@@ -348,7 +346,7 @@ Friend Class MonitorStatusPid
             Me.Heated_Catalyst_Monitoring_Not_Complete = (Mid(myBits, 23, 1) = "1")
             Me.EVAP_System_Monitoring_Not_Complete = (Mid(myBits, 22, 1) = "1")
             Me.Secondary_Air_Monitoring_Not_Complete = (Mid(myBits, 21, 1) = "1")
-            Me.AC_Refigerant_Monitoring_Not_Complete = (Mid(myBits, 20, 1) = "1")
+            Me.AC_Refrigerant_Monitoring_Not_Complete = (Mid(myBits, 20, 1) = "1")
             Me.Oxygen_Sensor_Monitoring_Not_Complete = (Mid(myBits, 19, 1) = "1")
             Me.Oxygen_Sensor_Monitoring_Heater_Not_Complete = (Mid(myBits, 18, 1) = "1")
             Me.Egr_Monitoring_Not_Complete = (Mid(myBits, 17, 1) = "1")
@@ -371,7 +369,7 @@ Friend Class MonitorStatusPid
             Return MyBase.Value.ToString
         Catch myEx As Exception
             ' Logged as error code "107.1".
-            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), PLinkMode1 & myError, True)
+            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), ModuleCode & myError, True)
 
             Return "NO DATA"
         End Try
@@ -380,7 +378,7 @@ Friend Class MonitorStatusPid
     Public Overrides Function ToString() As String
         ' Lists every flag in a fixed order from the last fully processed reply, or False and 0
         ' before any reply.
-        Return "MIL On=" & Me.IsEnabled.ToString & _
+        Return "MIL On=" & Me.MilOn.ToString & _
         ", Trouble Code Count=" & Me.NumberOfFaults.ToString & _
         ", Continous Misfire Monitoring=" & Me.Misfire_Monitoring.ToString & _
         ", Continous Misfire Not Complete=" & Me.Misfire_Monitoring_Not_Complete.ToString & _
@@ -396,8 +394,8 @@ Friend Class MonitorStatusPid
         ", Evaporative System Not Complete=" & Me.EVAP_System_Monitoring_Not_Complete.ToString & _
         ", Secondary Air Monitoring=" & Me.Secondary_Air_Monitoring.ToString & _
         ", Secondary Air Not Complete=" & Me.Secondary_Air_Monitoring_Not_Complete.ToString & _
-        ", AC Refigerant Monitoring=" & Me.AC_Refigerant_Monitoring.ToString & _
-        ", AC Refigerant Not Complete=" & Me.AC_Refigerant_Monitoring_Not_Complete.ToString & _
+        ", AC Refigerant Monitoring=" & Me.AC_Refrigerant_Monitoring.ToString & _
+        ", AC Refigerant Not Complete=" & Me.AC_Refrigerant_Monitoring_Not_Complete.ToString & _
         ", Oxygen Sensor Monitoring=" & Me.Oxygen_Sensor_Monitoring.ToString & _
         ", Oxygen Sensor Not Complete=" & Me.Oxygen_Sensor_Monitoring_Not_Complete.ToString & _
         ", Oxygen Sensor Heater Monitoring=" & Me.Oxygen_Sensor_Monitoring_Heater.ToString & _

@@ -10,7 +10,7 @@ Class ObdAdapter
        Implements IGaugePort
 
        'Constants:
-       Private Const colModule As String = "115"
+       Private Const ModuleCode As String = "115"
 
 
        'Members to store chip Information:
@@ -19,12 +19,12 @@ Class ObdAdapter
        Private mintOBD2Protocol As Integer = -1
        Private mintChipIdent As Integer = -1
 
-       Private mboolInSubOpen As Boolean = False
-       Private mstrFoundAt As String = String.Empty
+       Private mboolOpening As Boolean = False
+       Private mstrFoundNotReadyText As String = String.Empty
 
        Private WithEvents m_SerialReader As SerialPortReader         'Handles our comms.
 
-       Private mDicExpectedBytes As New Dictionary(Of Integer, Integer)
+       Private mReplyLengths As New Dictionary(Of Integer, Integer)
 
        Private Enum CommandCode As Byte
 
@@ -54,7 +54,7 @@ Class ObdAdapter
 #Region "Embedded IOBDReader Properties"
 
        'Implement Overridable properties to adapt your class.  
-       Friend Overrides ReadOnly Property ODBReaderType() As ReaderType
+       Friend Overrides ReadOnly Property ObdReaderType() As ReaderType
            Get
                Return ReaderType.ODBII
            End Get
@@ -163,7 +163,7 @@ Class ObdAdapter
                        ' Finally block restores the caller's value.
                        If timeoutSaved < New TimeSpan(0, 0, 20) Then m_SerialReader.ReadTimeout = New TimeSpan(0, 0, 20)
 
-                       m_SerialReader.CommunicationTimeout(False)
+                       m_SerialReader.ClearBuffer(False)
                        ' "Closed" is kept when the port is open but the chip ident fails.
                        ' "Working" needs a non-empty answer to service mode PID 00, which expects
                        ' 4 data bytes. An exception leaves whichever status was reached last.
@@ -173,7 +173,7 @@ Class ObdAdapter
                            If bytesReceived IsNot Nothing AndAlso bytesReceived.Length > 0 Then strReturn = String.Format("{0} found and working.", DisplayName)
                        End If
                    Catch ex As Exception
-                       AppUtilities.LogException(ex, colModule & ".1", False)
+                       AppUtilities.LogException(ex, ModuleCode & ".1", False)
                    Finally
                        m_SerialReader.ReadTimeout = timeoutSaved
                    End Try
@@ -189,7 +189,7 @@ Class ObdAdapter
                Return m_SerialReader.PersistSettings
            End Get
            Set(ByVal Value As System.Collections.Specialized.StringCollection)
-               If m_SerialReader Is Nothing Then CheckSerialReader()
+               If m_SerialReader Is Nothing Then EnsureSerialReader()
 
                If m_SerialReader IsNot Nothing Then
                    m_SerialReader.PersistSettings = Value
@@ -205,7 +205,7 @@ Class ObdAdapter
        End Property
        Friend Overrides Property CommunicationTimeout() As TimeSpan
            Get
-               ' Requires the reader to exist. CheckSerialReader must have run first.
+               ' Requires the reader to exist. EnsureSerialReader must have run first.
                Return m_SerialReader.ReadTimeout
            End Get
            Set(ByVal Value As TimeSpan)
@@ -214,7 +214,7 @@ Class ObdAdapter
        End Property
        Friend Overrides ReadOnly Property BytesToRead() As Integer
            Get
-               ' Requires the reader to exist. CheckSerialReader must have run first.
+               ' Requires the reader to exist. EnsureSerialReader must have run first.
                Return m_SerialReader.BytesToRead
            End Get
        End Property
@@ -308,7 +308,7 @@ Class ObdAdapter
        ''' <summary>
        ''' Creates the reader and fills the reply-length table once. It always returns True.
        ''' </summary>
-       Private Function CheckSerialReader() As Boolean
+       Private Function EnsureSerialReader() As Boolean
            If m_SerialReader Is Nothing Then
 
                m_SerialReader = New SerialPortReader
@@ -317,25 +317,25 @@ Class ObdAdapter
                ' Code 2 expects the single &H6 acknowledge, codes 3 to 8 expect a status byte
                ' plus two data bytes, and the rest expect 0. Every code given to WriteCommand
                ' needs an entry here, or the lookup throws and the command reports False.
-               mDicExpectedBytes.Add(2, 1)
-               mDicExpectedBytes.Add(3, 3)
-               mDicExpectedBytes.Add(4, 3)
-               mDicExpectedBytes.Add(5, 3)
-               mDicExpectedBytes.Add(6, 3)
-               mDicExpectedBytes.Add(7, 3)
-               mDicExpectedBytes.Add(8, 3)
-               mDicExpectedBytes.Add(9, 0)
-               mDicExpectedBytes.Add(10, 0)
-               mDicExpectedBytes.Add(12, 0)
-               mDicExpectedBytes.Add(13, 0)
-               mDicExpectedBytes.Add(18, 0)
-               mDicExpectedBytes.Add(19, 0)
-               mDicExpectedBytes.Add(24, 0)
-               mDicExpectedBytes.Add(25, 0)
-               mDicExpectedBytes.Add(33, 0)
-               mDicExpectedBytes.Add(34, 0)
-               mDicExpectedBytes.Add(35, 0)
-               mDicExpectedBytes.Add(36, 0)
+               mReplyLengths.Add(CommandCode.OBDII_EOBD_generic_Commands, 1)
+               mReplyLengths.Add(CommandCode.Read_serial_number_of_mOByDic, 3)
+               mReplyLengths.Add(CommandCode.Read_version_of_mOByDic, 3)
+               mReplyLengths.Add(CommandCode.Read_found_protocol, 3)
+               mReplyLengths.Add(CommandCode.Read_chip_ident_of_mOByDic, 3)
+               mReplyLengths.Add(CommandCode.Connect_to_ECU, 3)
+               mReplyLengths.Add(CommandCode.Disconnect, 3)
+               mReplyLengths.Add(CommandCode.Get_found_keywords, 0)
+               mReplyLengths.Add(CommandCode.KLine_monitoring, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_ISO9141_2, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_KWP2000, 0)
+               mReplyLengths.Add(CommandCode.KWP2000_fast_user_init, 0)
+               mReplyLengths.Add(CommandCode.Stop_auto_keep_alive, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_J1850_PWM, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_J1850_VPWM, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_CAN_11_250, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_CAN_11_500, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_CAN_29_250, 0)
+               mReplyLengths.Add(CommandCode.Send_direct_data_to_ECU_CAN_29_500, 0)
 
 
                Return True
@@ -355,20 +355,20 @@ Class ObdAdapter
 
 #Region " Open/Close methods"
        Friend Overrides Function Open() As Boolean
-           If mboolInSubOpen = False Then
+           If mboolOpening = False Then
                Dim blnReturn As Boolean = False
                ' Guards against re-entry. A nested call only logs "Already Started" and returns
                ' False, the default value of the function.
-               mboolInSubOpen = True
+               mboolOpening = True
                ' Cleared first so ExistsOnPort never reports a partial result left over from an
                ' earlier probe.
-               mstrFoundAt = String.Empty
+               mstrFoundNotReadyText = String.Empty
 
                Try
-                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", colModule & ".3.1", False)
+                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Initializing", ModuleCode & ".3.1", False)
                    RaiseDataReceived(String.Concat("Initializing ", DisplayName, "..."))
 
-                   If Me.CheckSerialReader = False Then
+                   If Me.EnsureSerialReader = False Then
 
                        'Serial reader did not work out...
                        RaiseDataSent("Could not initilize reader")
@@ -377,7 +377,7 @@ Class ObdAdapter
 
                    End If
 
-                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_chip_ident_of_mOByDic", colModule & ".3.2", False)
+                   If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_chip_ident_of_mOByDic", ModuleCode & ".3.2", False)
 
 
                    ' The order is fixed: the chip ident confirms the adapter, then the protocol
@@ -387,7 +387,7 @@ Class ObdAdapter
                    If Me.WriteCommand(CommandCode.Read_chip_ident_of_mOByDic) Then
 
 
-                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_found_protocol", colModule & ".3.3", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_found_protocol", ModuleCode & ".3.3", False)
                        Me.WriteCommand(CommandCode.Read_found_protocol)
 
 
@@ -395,30 +395,30 @@ Class ObdAdapter
                        ' found, and the port is closed.
                        If OBD2Protocol <> ObdProtocol.None Then
 
-                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_version_of_mOByDic", colModule & ".3.4", False)
+                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Requesting Read_version_of_mOByDic", ModuleCode & ".3.4", False)
                            Me.WriteCommand(CommandCode.Read_version_of_mOByDic)
 
                            m_ReaderState = ConnectionState.Ready
 
                            RaiseReady()
 
-                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found mOByDic", colModule & ".3.5", False)
+                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found mOByDic", ModuleCode & ".3.5", False)
 						blnReturn = True
 
 
                        Else
                            'We found something but NO Protocol found...
-                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found no mOByDic Protocol", colModule & ".3.6", False)
+                           If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Found no mOByDic Protocol", ModuleCode & ".3.6", False)
                            ' Built before Close, because Close resets the chip fields this text
                            ' reports.
-                           mstrFoundAt = String.Format("Found Name: {1}{0}Chip: {2}{0}Version: {3}{0}    ***** WITHOUT Protocol *****{0}", _
+                           mstrFoundNotReadyText = String.Format("Found Name: {1}{0}Chip: {2}{0}Version: {3}{0}    ***** WITHOUT Protocol *****{0}", _
 									vbNewLine, DisplayName, ChipName, ChipVersion)
                            Me.Close()
                        End If
 
                    Else
                        'Not found
-                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("No response to Read_chip_ident_of_mOByDic", colModule & ".3.7", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("No response to Read_chip_ident_of_mOByDic", ModuleCode & ".3.7", False)
                        Me.Close()
                    End If
 
@@ -429,21 +429,21 @@ Class ObdAdapter
                    RaiseDataReceived(ex.ToString)
                    Me.RaiseError(ex.ToString)
 
-                   AppUtilities.LogException(ex, colModule & ".3.8", True)
+                   AppUtilities.LogException(ex, ModuleCode & ".3.8", True)
 
 
                Finally
 
 
-                   mboolInSubOpen = False
+                   mboolOpening = False
                End Try
 
 
-               mboolInSubOpen = False
+               mboolOpening = False
 
                Return blnReturn
            Else
-               If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", colModule & ".3.9", False)
+               If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Already Started ", ModuleCode & ".3.9", False)
            End If
        End Function
 
@@ -471,7 +471,7 @@ Class ObdAdapter
                If m_SerialReader.IsOpen Then
                    RaiseDataReceived(ex.ToString)
                    Me.RaiseError(ex.ToString)
-                   AppUtilities.LogException(ex, colModule & ".4", True)
+                   AppUtilities.LogException(ex, ModuleCode & ".4", True)
 
                Else
                    RaiseTimeoutData()
@@ -488,7 +488,7 @@ Class ObdAdapter
                mintOBD2Protocol = -1
                mintChipIdent = -1
            Catch ex As Exception
-               AppUtilities.LogException(ex, colModule & ".11", False)
+               AppUtilities.LogException(ex, ModuleCode & ".11", False)
            End Try
        End Sub
 
@@ -498,11 +498,11 @@ Class ObdAdapter
        Friend Overrides Function HardwareHandshake() As Boolean
 
            Try
-               ' Built before CheckSerialReader. If the reader does not exist yet, the settings
+               ' Built before EnsureSerialReader. If the reader does not exist yet, the settings
                ' part of this text is empty.
                Dim connectionDetails As String = String.Format("{0} on {1}.", DisplayName, CommunicationSettings)
 
-               If Me.CheckSerialReader Then
+               If Me.EnsureSerialReader Then
                    If Not m_SerialReader.IsOpen AndAlso Not m_SerialReader.Open Then
                        Throw New Exception(String.Concat("Can NOT Open serial reader ", connectionDetails))
                    End If
@@ -529,12 +529,12 @@ Class ObdAdapter
 
                ' Every failure path ends here: handshake-error status and state, then a full
                ' Close that also resets the chip fields.
-               m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.ErrorHandshake
+               m_SerialReader.Status = SerialPortReader.SerialStatus.ErrorHandshake
 
                m_ReaderState = ConnectionState.HandshakeError
                RaiseDataReceived(ex.Message)
                Me.RaiseError(ex.Message)
-               AppUtilities.LogException(ex, colModule & ".5", False)
+               AppUtilities.LogException(ex, ModuleCode & ".5", False)
                Me.Close()
                Return False
 
@@ -602,13 +602,13 @@ Class ObdAdapter
                            '' Create the array to be returned without the PID.
                            ReDim bytesDataOnly(ExpectedDataBytes - 1)
                            Array.Copy(b, ResponseHeaderLength + PIDOffset, bytesDataOnly, 0, ExpectedDataBytes)
-                           m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
+                           m_SerialReader.Status = SerialPortReader.SerialStatus.Successful
                        End If
                    Else
                        ' An expected count of 0 returns the whole reply unchanged, header
                        ' included.
                        bytesDataOnly = b
-                       m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
+                       m_SerialReader.Status = SerialPortReader.SerialStatus.Successful
                    End If
                End If
 
@@ -617,9 +617,9 @@ Class ObdAdapter
                If bytesDataOnly Is Nothing OrElse bytesDataOnly.Length = 0 Then
 
                    RaiseDataSent("NO DATA")
-                   m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.ErrorDataTimeout
+                   m_SerialReader.Status = SerialPortReader.SerialStatus.ErrorDataTimeout
                    m_ReaderState = ConnectionState.TimeoutData
-                   m_SerialReader.CommunicationTimeout(True)
+                   m_SerialReader.ClearBuffer(True)
 
 
                Else
@@ -632,7 +632,7 @@ Class ObdAdapter
                                       UnitConverter.FormatHexBytes(b, True), _
                                       ExpectedDataBytes.ToString, _
                                       PIDOffset.ToString), _
-                        colModule & ".6", _
+                        ModuleCode & ".6", _
                         CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
                                   m_SerialReader.IsOpen, 1, 0)))
            End Try
@@ -690,7 +690,7 @@ Class ObdAdapter
        End Property
        Friend ReadOnly Property SerialReader() As SerialPortReader
            Get
-               If m_SerialReader Is Nothing Then CheckSerialReader()
+               If m_SerialReader Is Nothing Then EnsureSerialReader()
                Return m_SerialReader
            End Get
        End Property
@@ -698,7 +698,7 @@ Class ObdAdapter
 #Region " Embedded Implementations"
        Friend Sub ResetToDefaults() Implements IGaugePort.ResetToDefaults
            ' Creates the reader on first use so the settings have somewhere to go.
-           If Me.m_SerialReader Is Nothing Then Me.CheckSerialReader()
+           If Me.m_SerialReader Is Nothing Then Me.EnsureSerialReader()
 
            With Me.m_SerialReader
                .BaudRate = Me.DefaultBaudRate(0)
@@ -720,7 +720,7 @@ Class ObdAdapter
                ' When the port is already open, the user must confirm closing it. The default
                ' button is No, and both No and Cancel return an empty string without testing the
                ' port.
-               If CheckSerialReader() AndAlso m_SerialReader.IsOpen Then
+               If EnsureSerialReader() AndAlso m_SerialReader.IsOpen Then
                    'We think it is open....  Attempt to test the port after we try to close it...
                    If System.Windows.Forms.MessageBox.Show(_OwnerForm, _
                                                            String.Format("{0} communications are currently open.{1}" & vbNewLine & _
@@ -730,9 +730,9 @@ Class ObdAdapter
                                                            Windows.Forms.MessageBoxIcon.Question, _
                                                            Windows.Forms.MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                        m_SerialReader.Close()
-                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were closed", colModule & ".10.3", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were closed", ModuleCode & ".10.3", False)
                    Else
-                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were cancelled, function terminated.", colModule & ".10.4", False)
+                       If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then AppUtilities.LogMessage("Open Communictions were cancelled, function terminated.", ModuleCode & ".10.4", False)
                        Return String.Empty 'Leave function ending...
                    End If
                End If
@@ -741,7 +741,7 @@ Class ObdAdapter
                m_SerialReader.PortName = _PortName
 
                If AppUtilities.LogLevelState = AppUtilities.ErrorReportMode.Detailed Then _
-                       AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), colModule & ".10.1", False)
+                       AppUtilities.LogMessage(String.Format("Checking For: {0}  Settings: {1}  Timeout: {2}", DisplayName, CommunicationSettings, CommunicationTimeout), ModuleCode & ".10.1", False)
 
                If Open() Then
 
@@ -754,11 +754,11 @@ Class ObdAdapter
 
                Else
                    ' Empty unless Open found the chip without a protocol.
-                   strReturn = mstrFoundAt
+                   strReturn = mstrFoundNotReadyText
                End If
 
            Catch ex As Exception
-               AppUtilities.LogException(ex, colModule & ".10.2", True)
+               AppUtilities.LogException(ex, ModuleCode & ".10.2", True)
            Finally
                AppUtilities.LogLevelState = SavedLoggingDetail
            End Try
@@ -806,7 +806,7 @@ Class ObdAdapter
                ' Every request is two-stage. First the generic command code (&H2) is sent with a
                ' 1-byte reply expected, and the adapter must answer &H6 before the request itself
                ' goes out.
-               b1 = m_SerialReader.SendData(New Byte() {CByte(CommandCode.OBDII_EOBD_generic_Commands)}, mDicExpectedBytes(CommandCode.OBDII_EOBD_generic_Commands))
+               b1 = m_SerialReader.SendData(New Byte() {CByte(CommandCode.OBDII_EOBD_generic_Commands)}, mReplyLengths(CommandCode.OBDII_EOBD_generic_Commands))
                If b1 IsNot Nothing Then
                    If b1(0) = &H6 Then
 
@@ -824,14 +824,14 @@ Class ObdAdapter
                                b1 = m_SerialReader.WaitForBytes(b1(1))
                            Else
                                RaiseDataSent("Handshake error")
-                               m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.ErrorHandshake
+                               m_SerialReader.Status = SerialPortReader.SerialStatus.ErrorHandshake
                            End If
 
 
                        End If
                    Else
                        RaiseDataSent("Handshake error (Request Generic)")
-                       m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.ErrorHandshake
+                       m_SerialReader.Status = SerialPortReader.SerialStatus.ErrorHandshake
                    End If
                End If
                Return b1
@@ -841,7 +841,7 @@ Class ObdAdapter
                                       ex.ToString, _
                                       UnitConverter.FormatHexBytes(b, True), _
                                       UnitConverter.FormatHexBytes(b1, True)), _
-                        colModule & ".7", _
+                        ModuleCode & ".7", _
                         CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
                                   m_SerialReader.IsOpen, 1, 0)))
            End Try
@@ -858,7 +858,7 @@ Class ObdAdapter
                Dim bytesToSend() As Byte = New Byte() {CByte(b)}
 
                'Use the helper function to send the bytes, and expect the proper output...
-               b1 = Me.m_SerialReader.SendData(bytesToSend, mDicExpectedBytes(CInt(b)))
+               b1 = Me.m_SerialReader.SendData(bytesToSend, mReplyLengths(b))
 
                Return Me.ProcessCommandReturn(b, b1)
            Catch ex As Exception
@@ -870,7 +870,7 @@ Class ObdAdapter
                    AppUtilities.LogMessage(String.Format("{0}.  Command: {1}  Received: {2}", _
                                           ex.ToString, b, _
                                           UnitConverter.FormatHexBytes(b1, True)), _
-                            colModule & ".8", _
+                            ModuleCode & ".8", _
                              CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
                                        m_SerialReader.IsOpen, 1, 0)))
                End If
@@ -885,7 +885,7 @@ Class ObdAdapter
                'If connection is open...  Lets look at b1:
                If Not b1 Is Nothing Then
                    ' Every reply is logged unless logging is off entirely.
-                   If AppUtilities.LogLevelState <> AppUtilities.ErrorReportMode.None Then AppUtilities.LogMessage(String.Format("Command: {0}  -  Returned: {1}", b, UnitConverter.FormatHexBytes(b1, True)), colModule & ".9.1", False)
+                   If AppUtilities.LogLevelState <> AppUtilities.ErrorReportMode.None Then AppUtilities.LogMessage(String.Format("Command: {0}  -  Returned: {1}", b, UnitConverter.FormatHexBytes(b1, True)), ModuleCode & ".9.1", False)
                    Select Case b
 
                        '=======================================================
@@ -899,7 +899,7 @@ Class ObdAdapter
                            Me.mintChipSerial = UnitConverter.CombineBytes(b1(1), _
                                                                   b1(2))
                            Me.RaiseDataSent(String.Concat(DisplayName, " Serial Number: ", ChipSerial))
-                           m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
+                           m_SerialReader.Status = SerialPortReader.SerialStatus.Successful
                            Return True
 
                        Case CommandCode.Read_version_of_mOByDic
@@ -907,25 +907,25 @@ Class ObdAdapter
                                                                       b1(2))
                            ' Reading the version also refreshes the detected protocol from the
                            ' current protocol word.
-                           Me.m_odb2protocolDetected = Me.OBD2Protocol
+                           Me.m_DetectedProtocol = Me.OBD2Protocol
                            Me.RaiseDataSent(String.Concat(DisplayName, " Version: ", ChipVersion))
-                           m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
+                           m_SerialReader.Status = SerialPortReader.SerialStatus.Successful
                            Return True
 
 
                        Case CommandCode.Read_found_protocol
                            Me.mintOBD2Protocol = UnitConverter.CombineBytes(b1(1), _
                                                                        b1(2))
-                           Me.m_odb2protocolDetected = Me.OBD2Protocol
+                           Me.m_DetectedProtocol = Me.OBD2Protocol
                            Me.RaiseDataSent(String.Concat(DisplayName, " Protocol: ", ChipProtocolName))
-                           m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
+                           m_SerialReader.Status = SerialPortReader.SerialStatus.Successful
                            Return True
 
                        Case CommandCode.Read_chip_ident_of_mOByDic
                            Me.mintChipIdent = UnitConverter.CombineBytes(b1(1), _
                                                                     b1(2))
                            Me.RaiseDataSent(String.Concat(DisplayName, " Chip Ident: ", ChipName))
-                           m_SerialReader.ExpectedResult = SerialPortReader.SerialStatus.Successful
+                           m_SerialReader.Status = SerialPortReader.SerialStatus.Successful
 
 
                            ' A reply with an unrecognized ident still stores mintChipIdent, so
@@ -977,7 +977,7 @@ Class ObdAdapter
                AppUtilities.LogMessage(String.Format("{0}.  Command: {1}  Received: {2}", _
                                        ex.ToString, b, _
                                        UnitConverter.FormatHexBytes(b1, True)), _
-                         colModule & ".9", _
+                         ModuleCode & ".9", _
                           CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
                                     m_SerialReader.IsOpen, 1, 0)))
            End Try
@@ -1002,23 +1002,23 @@ Class ObdAdapter
                m_ReaderState = ConnectionState.TimeoutCommunication
                ' Sets the communication-timeout state before logging, so the state is changed
                ' even if the logging call throws.
-               AppUtilities.LogMessage("   *** Connection TIMEOUT ", colModule & ".12.1", False)
+               AppUtilities.LogMessage("   *** Connection TIMEOUT ", ModuleCode & ".12.1", False)
                RaiseDataSent("   *** Connection TIMEOUT ")
 
            Catch ex As Exception
-               AppUtilities.LogException(ex, colModule & ".12.1", False)
+               AppUtilities.LogException(ex, ModuleCode & ".12.1", False)
            End Try
        End Sub
 
-       Private Sub HandleShowBytes(ByVal _Message As String) Handles m_SerialReader.UnexpectedData
+       Private Sub HandleUnexpectedData(ByVal _Message As String) Handles m_SerialReader.UnexpectedData
            Try
                ' A null message is shown as an empty string.
                Dim strMessage As String = "   *** Unexpected bytes received: " & AppUtilities.ToStringOrDefault(_Message, "", True)
-               AppUtilities.LogMessage(strMessage, colModule & ".13.1", False)
+               AppUtilities.LogMessage(strMessage, ModuleCode & ".13.1", False)
                RaiseDataSent(strMessage)
 
            Catch ex As Exception
-               AppUtilities.LogMessage(String.Format("{0}.  Buffer: {1}", ex.ToString, AppUtilities.ToStringOrDefault(_Message, "", True)), colModule & ".13.2", False)
+               AppUtilities.LogMessage(String.Format("{0}.  Buffer: {1}", ex.ToString, AppUtilities.ToStringOrDefault(_Message, "", True)), ModuleCode & ".13.2", False)
            End Try
        End Sub
 
@@ -1080,7 +1080,7 @@ Class ObdAdapter
                Return String.Format("Bank {0} - Sensor {1}", Me.mintBank, Me.mintSensor)
            End Get
        End Property
-       Friend ReadOnly Property HexCodes() As String
+       Friend ReadOnly Property ShortName() As String
            Get
                Return String.Format("B{0}S{1}", Me.mintBank, Me.mintSensor)
            End Get

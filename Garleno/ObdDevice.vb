@@ -20,7 +20,7 @@ Friend MustInherit Class ObdDevice
 
 #Region "Constants and Member Variables"
 
-    Private Const colModule As String = "113"
+    Private Const ModuleCode As String = "113"
 
     ''' <summary>
     ''' Mode 01 PIDs by PID number, each read into its own Value.
@@ -31,7 +31,7 @@ Friend MustInherit Class ObdDevice
     Private m_O2SensorMap As BitLocationMap
 
     Protected m_ReaderState As ConnectionState = ConnectionState.Closed
-    Protected m_odb2protocolDetected As ObdProtocol = ObdProtocol.None
+    Protected m_DetectedProtocol As ObdProtocol = ObdProtocol.None
 
 #End Region
 
@@ -103,13 +103,13 @@ Friend MustInherit Class ObdDevice
     Friend Event Ready()
     Friend Event TimeoutData()
     ''' <summary>
-    ''' Raised by UpdateSTID01PID01 for PID $01: MIL lamp and stored code count.
+    ''' Raised by RefreshMonitorStatus for PID $01: MIL lamp and stored code count.
     ''' </summary>
     Friend Event MilStatusChanged(ByVal _MilOn As Boolean, ByVal _DtcCount As Byte)
     ''' <summary>
-    ''' Raised by UpdateSTID01PID01 once the monitor status PID ($01 or $41) is read.
+    ''' Raised by RefreshMonitorStatus once the monitor status PID ($01 or $41) is read.
     ''' </summary>
-    Friend Event MonitorStatusUpdated(ByVal _STID As Byte)
+    Friend Event MonitorStatusUpdated(ByVal _MonitorId As Byte)
 
     Protected Sub RaiseDataReceived(ByVal _Message As String)
         RaiseEvent DataReceived(_Message)
@@ -139,7 +139,7 @@ Friend MustInherit Class ObdDevice
 
 #Region "Adapter Members"
 
-    Friend MustOverride ReadOnly Property ODBReaderType() As ReaderType
+    Friend MustOverride ReadOnly Property ObdReaderType() As ReaderType
     Friend MustOverride ReadOnly Property DisplayNameBase() As String
     Friend MustOverride ReadOnly Property DisplayName() As String
     Friend MustOverride ReadOnly Property DisplayNameSettings() As String
@@ -183,12 +183,12 @@ Friend MustInherit Class ObdDevice
     ''' <summary>
     ''' Protocol the adapter found on the vehicle.
     ''' </summary>
-    Protected Property ODBReaderELMProtocol() As ObdProtocol
+    Protected Property DetectedProtocol() As ObdProtocol
         Get
-            Return m_odb2protocolDetected
+            Return m_DetectedProtocol
         End Get
         Set(ByVal value As ObdProtocol)
-            m_odb2protocolDetected = value
+            m_DetectedProtocol = value
         End Set
     End Property
 
@@ -199,7 +199,7 @@ Friend MustInherit Class ObdDevice
     ''' </summary>
     Protected ReadOnly Property ResponseHeaderLength() As Integer
         Get
-            Select Case m_odb2protocolDetected
+            Select Case m_DetectedProtocol
                 Case ObdProtocol.CAN29_500, ObdProtocol.CAN29_250
                     Return 5
                 Case Else
@@ -210,7 +210,7 @@ Friend MustInherit Class ObdDevice
 
     Private ReadOnly Property IsCanProtocol() As Boolean
         Get
-            Return m_odb2protocolDetected >= ObdProtocol.CAN11_500
+            Return m_DetectedProtocol >= ObdProtocol.CAN11_500
         End Get
     End Property
 
@@ -300,7 +300,7 @@ Friend MustInherit Class ObdDevice
     ''' <summary>
     ''' Empty table of the columns LoadSupportedPIDsIntoDataTable fills.
     ''' </summary>
-    Friend Shared Function GetSupportedPIDs() As DataTable
+    Friend Shared Function CreatePidTable() As DataTable
         Dim table As New DataTable("PIDs")
         table.Columns.Add("PID", GetType(Short))
         table.Columns.Add("SensorName", GetType(String))
@@ -315,21 +315,21 @@ Friend MustInherit Class ObdDevice
         Try
             If IsOpen AndAlso Not m_SupportedPidsRead Then ReadSupportedPids()
             For Each request As ObdRequest In m_PIDs.Values
-                If _ShowNotSupported OrElse request.IsEnabled Then _Table.Rows.Add(CShort(request.PID), request.PIDName)
+                If _ShowNotSupported OrElse request.IsSupported Then _Table.Rows.Add(CShort(request.PID), request.PIDName)
             Next
         Catch ex As Exception
-            AppUtilities.LogException(ex, colModule & ".1", False)
+            AppUtilities.LogException(ex, ModuleCode & ".1", False)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Reads the bitmaps of PIDs $00, $20 and $40 into ObdRequest.IsEnabled of each PID. Bit 7 of
+    ''' Reads the bitmaps of PIDs $00, $20 and $40 into ObdRequest.IsSupported of each PID. Bit 7 of
     ''' the first byte is the PID after the bitmap's own, bit 0 of the last byte the next bitmap,
     ''' which is read only when it is supported.
     ''' </summary>
     Private Sub ReadSupportedPids()
         For Each request As ObdRequest In m_PIDs.Values
-            request.IsEnabled = False
+            request.IsSupported = False
         Next
         For Each bitmap As SupportedPids In New SupportedPids() {New SupportedPids(&H0), New SupportedPids(&H20), New SupportedPids(&H40)}
             Dim reply() As Byte = ExecuteCommand(ScanCommand.RequestCurrentDiagnosticData, bitmap.PID, bitmap.ReturnByteLength)
@@ -337,7 +337,7 @@ Friend MustInherit Class ObdDevice
             Dim supported() As Boolean = BitmapFlags(reply)
             For bit As Integer = 0 To supported.Length - 1
                 Dim pid As Short = CShort(bitmap.PID + bit + 1)
-                If supported(bit) AndAlso m_PIDs.ContainsKey(pid) Then m_PIDs(pid).IsEnabled = True
+                If supported(bit) AndAlso m_PIDs.ContainsKey(pid) Then m_PIDs(pid).IsSupported = True
             Next
             If Not supported(supported.Length - 1) Then Exit For
         Next
@@ -360,7 +360,7 @@ Friend MustInherit Class ObdDevice
     ''' <summary>
     ''' Reads a mode 01 PID now; its Value holds the reading.
     ''' </summary>
-    Friend Function GetCommand(ByVal _PID As Short) As ObdRequest
+    Friend Function ReadCurrentPid(ByVal _PID As Short) As ObdRequest
         Dim request As ObdRequest = m_PIDs(_PID)
         ReadPid(request, ScanCommand.RequestCurrentDiagnosticData, 0)
         Return request
@@ -382,7 +382,7 @@ Friend MustInherit Class ObdDevice
                 Return CType(_Request, ObdPid).ProcessReturnValue(reply)
             End If
         Catch ex As Exception
-            AppUtilities.LogException(ex, colModule & ".2", False)
+            AppUtilities.LogException(ex, ModuleCode & ".2", False)
         End Try
         Return "NO DATA"
     End Function
@@ -414,7 +414,7 @@ Friend MustInherit Class ObdDevice
             Loop
             m_TroubleCodes(_ServiceMode) = codes
         Catch ex As Exception
-            AppUtilities.LogException(ex, colModule & ".3", False)
+            AppUtilities.LogException(ex, ModuleCode & ".3", False)
         End Try
         Return codes
     End Function
@@ -435,7 +435,7 @@ Friend MustInherit Class ObdDevice
     ''' <summary>
     ''' The MonitorStatusPid of PID $01 or $41, as last read.
     ''' </summary>
-    Friend Function STID01PID01(ByVal _MonitorId As MonitorId) As ObdRequest
+    Friend Function GetMonitorStatus(ByVal _MonitorId As MonitorId) As ObdRequest
         Return m_PIDs(_MonitorId)
     End Function
 
@@ -443,11 +443,11 @@ Friend MustInherit Class ObdDevice
     ''' Reads PID $01 or $41 again and reports it through MilStatusChanged (PID $01) and
     ''' MonitorStatusUpdated.
     ''' </summary>
-    Friend Sub UpdateSTID01PID01(ByVal _STID As Byte)
-        Dim status As MonitorStatusPid = CType(STID01PID01(_STID), MonitorStatusPid)
+    Friend Sub RefreshMonitorStatus(ByVal _MonitorId As Byte)
+        Dim status As MonitorStatusPid = CType(GetMonitorStatus(_MonitorId), MonitorStatusPid)
         If ReadPid(status, ScanCommand.RequestCurrentDiagnosticData, 0) <> "NO DATA" Then
-            If _STID = MonitorId.MonitorStatusSinceDTCsCleared Then RaiseEvent MilStatusChanged(status.IsEnabled, status.NumberOfFaults)
-            RaiseEvent MonitorStatusUpdated(_STID)
+            If _MonitorId = MonitorId.MonitorStatusSinceDTCsCleared Then RaiseEvent MilStatusChanged(status.MilOn, status.NumberOfFaults)
+            RaiseEvent MonitorStatusUpdated(_MonitorId)
         End If
     End Sub
 
@@ -460,7 +460,7 @@ Friend MustInherit Class ObdDevice
     ''' two); Nothing when the vehicle reports neither. Each sensor's Number is its mode 05 sensor
     ''' id, and the O2 PIDs of the table are named after its bank and position.
     ''' </summary>
-    Friend ReadOnly Property STID05SIDto01PIDS() As BitLocationMap
+    Friend ReadOnly Property O2Sensors() As BitLocationMap
         Get
             Try
                 If m_O2SensorMap Is Nothing AndAlso IsOpen Then
@@ -478,7 +478,7 @@ Friend MustInherit Class ObdDevice
                     Next
                 End If
             Catch ex As Exception
-                AppUtilities.LogException(ex, colModule & ".4", False)
+                AppUtilities.LogException(ex, ModuleCode & ".4", False)
             End Try
             Return m_O2SensorMap
         End Get
@@ -488,7 +488,7 @@ Friend MustInherit Class ObdDevice
     ''' The mode 05 tests the sensor supports, from its TID $00 bitmap: entry 0 is TID $01. Nothing
     ''' when the ECU does not answer.
     ''' </summary>
-    Friend Function ReadSTID05PID1d(ByVal _SensorId As Byte) As Boolean()
+    Friend Function ReadSupportedO2Tests(ByVal _SensorId As Byte) As Boolean()
         Dim reply() As Byte = ExecuteCommand(ScanCommand.Request_Oxygen_Sensor_Test_Results, 0, _SensorId, 4)
         If reply Is Nothing Then Return Nothing
         Return BitmapFlags(reply)
@@ -510,7 +510,7 @@ Friend MustInherit Class ObdDevice
     ''' $08 are voltages of 0.005 V a count, $05 and $06 times of 0.004 s, $09 and $0A times of
     ''' 0.04 s.
     ''' </summary>
-    Friend Function ReadSensor01hData(ByVal _TestId As Byte, ByVal _SensorId As Byte) As TestResult
+    Friend Function ReadO2SensorTest(ByVal _TestId As Byte, ByVal _SensorId As Byte) As TestResult
         Dim result As New TestResult
         Dim reply() As Byte = ExecuteCommand(ScanCommand.Request_Oxygen_Sensor_Test_Results, _TestId, _SensorId, 3)
         If reply IsNot Nothing Then

@@ -6,16 +6,12 @@ Friend MustInherit Class ObdPid
 
 #Region "Variables"
 
-    ' Standard OBD II Mode 1 Command Prefix
-    Private Const PLinkMode1 As String = "28"
+    ' Start of the location codes this class logs errors under
+    Private Const ModuleCode As String = "28"
 
     Private _PIDSource As PidSource
     Private _PIDType As PidType
     Private _PIDCategory As PidCategory
-    ''' <summary>
-    ''' Backs the shadowed IsEnabled below. ObdRequest keeps its own separate IsEnabled field, and
-    ''' which one is read depends on the declared type of the reference.
-    ''' </summary>
     Private _ContinuousMonitor As Boolean
 
 #End Region
@@ -68,7 +64,7 @@ Friend MustInherit Class ObdPid
         Me.Category = _PIDCategory
 
         ' Can be continuously monitored
-        Me.IsEnabled = _ContinuousMonitor
+        Me.ContinuousMonitor = _ContinuousMonitor
     End Sub
 
     ''' <summary>
@@ -132,7 +128,7 @@ Friend MustInherit Class ObdPid
     ''' <summary>
     ''' Can be processed during continuous monitoring (Timer)
     ''' </summary>
-    Friend Shadows Property IsEnabled() As Boolean
+    Friend Property ContinuousMonitor() As Boolean
         Get
             Return _ContinuousMonitor
         End Get
@@ -171,13 +167,13 @@ Friend MustInherit Class ObdPid
                 ' Lengths other than 1 and 2 throw even after the length check passed. The 4-byte
                 ' monitor status reply therefore reads its bytes itself.
                 Case Else
-                    Throw New Exception(PLinkMode1 & myError & " cannot process value: " & b.ToString)
+                    Throw New Exception(ModuleCode & myError & " cannot process value: " & b.ToString)
             End Select
         Else
             Dim myErrorMessage As String = "{0}{1} passed invalid data paramenters (expected: {2} returned: {3}  Values {4}"
             ' A byte array prints as its type name here, which is why the catching callers also
             ' log the bytes through FormatHexBytes.
-            Throw New Exception(String.Format(myErrorMessage, PLinkMode1, myError, Me.ReturnByteLength, b.Length, b.ToString))
+            Throw New Exception(String.Format(myErrorMessage, ModuleCode, myError, Me.ReturnByteLength, b.Length, b.ToString))
         End If
     End Function
 

@@ -23,7 +23,7 @@ Friend MustInherit Class ObdRequest
     ''' <summary>
     '''  Requested value valid
     ''' </summary>
-    Private _IsEnabled As Boolean = False
+    Private _IsSupported As Boolean = False
 
 
     ''' <summary>
@@ -167,12 +167,12 @@ Friend MustInherit Class ObdRequest
     ''' <summary>
     '''  Requested value valid
     ''' </summary>
-    Friend Property IsEnabled() As Boolean
+    Friend Property IsSupported() As Boolean
         Get
-            Return _IsEnabled
+            Return _IsSupported
         End Get
         Set(ByVal Value As Boolean)
-            _IsEnabled = Value
+            _IsSupported = Value
         End Set
     End Property
 

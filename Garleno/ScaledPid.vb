@@ -4,8 +4,8 @@
 Friend Class ScaledPid
     Inherits ObdPid
 #Region "Variables"
-    ' Standard OBD II Mode 1 Command Prefix
-    Private Const PLinkMode1 As String = "102"
+    ' Start of the location codes this class logs errors under
+    Private Const ModuleCode As String = "102"
 
     Private _ConversionType As UnitConverter.MeasureKind
     ''' <summary>
@@ -50,7 +50,7 @@ Friend Class ScaledPid
         Me.MinValue = _RangeMinSuggested
 
         ' Append UOM to Display Value
-        Me.IsEnabled = _ConcatUnitOfMeasure
+        Me.ConcatUnitOfMeasure = _ConcatUnitOfMeasure
 
     End Sub
 
@@ -138,10 +138,8 @@ Friend Class ScaledPid
     ''' <summary>
     ''' Include UnitOfMeasure in string representation (ToString()) of value
     ''' </summary>
-    Friend Shadows Property IsEnabled() As Boolean
+    Friend Property ConcatUnitOfMeasure() As Boolean
         Get
-            ' IsEnabled here means "append the unit label". ObdPid's continuous-monitoring flag is
-            ' still set separately by the base constructor.
             Return _ConcatUnitOfMeasure
         End Get
         Set(ByVal Value As Boolean)
@@ -174,7 +172,7 @@ Friend Class ScaledPid
     ''' <param name="_Value"></param>
     Friend Overrides Function ProcessReturnValue(ByVal _Value() As Byte) As String
         ' Logged as error code "102.1".
-        Dim myError As String = PLinkMode1 & ".1"
+        Dim myError As String = ModuleCode & ".1"
 
         Dim myPValue As Single
         Try

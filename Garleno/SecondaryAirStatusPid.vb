@@ -1,7 +1,7 @@
 Friend Class SecondaryAirStatusPid
     Inherits ObdPid
 
-    Private Const PLinkMode1 = "103"
+    Private Const ModuleCode = "103"
 
     Friend Sub New()
         MyBase.New(&H12, "AIR_STAT", "Commanded Secondary Air Status", "", _
@@ -15,9 +15,8 @@ Friend Class SecondaryAirStatusPid
         Try
             Dim s As String = "N/A"
 
-            ' Reads ObdRequest's own flag, which none of the constructors here set. ObdPid's
-            ' monitoring flag, set True by this constructor, is a different field.
-            If DirectCast(Me, ObdRequest).IsEnabled Then
+            ' Decoded only once the vehicle's supported-PID bitmap has listed this PID.
+            If Me.IsSupported Then
                 ' Values other than 0, 1 and 2 leave the result at "N/A".
                 Select Case ReadRawValue(_Value)
                     Case 0
@@ -33,7 +32,7 @@ Friend Class SecondaryAirStatusPid
 
             Return s
         Catch myEx As Exception
-            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), PLinkMode1 & myError, True)
+            AppUtilities.LogMessage(String.Format("{0}.  Value: {1}", myEx.ToString, UnitConverter.FormatHexBytes(_Value, True)), ModuleCode & myError, True)
             Return "NO DATA"
         End Try
     End Function

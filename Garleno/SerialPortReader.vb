@@ -3,14 +3,14 @@ Imports System.IO.Ports
 
 ''' <summary>
 ''' The serial port of an OBD adapter. ObdAdapter speaks bytes to it (SendData, WaitForBytes) and
-''' ElmAdapter text lines ending at a prompt (ExecuteCommand, ReadToToken); where the two name the
-''' same setting differently, both names are served. A send opens the port when it is closed.
+''' ElmAdapter text lines ending at a prompt (ExecuteCommand, ReadToToken). A send opens the port
+''' when it is closed.
 ''' </summary>
 Friend Class SerialPortReader
 
 #Region "Constants and Member Variables"
 
-    Private Const colModule As String = "116"
+    Private Const ModuleCode As String = "116"
 
     Private ReadOnly m_Port As New SerialPort
     Private m_ReadTimeout As TimeSpan = New TimeSpan(0, 0, 2)
@@ -90,51 +90,6 @@ Friend Class SerialPortReader
         End Set
     End Property
 
-    Friend Property PortBaudRate() As Integer
-        Get
-            Return BaudRate
-        End Get
-        Set(ByVal value As Integer)
-            BaudRate = value
-        End Set
-    End Property
-
-    Friend Property PortDataBits() As Integer
-        Get
-            Return DataBits
-        End Get
-        Set(ByVal value As Integer)
-            DataBits = value
-        End Set
-    End Property
-
-    Friend Property PortHandshake() As Handshake
-        Get
-            Return Handshake
-        End Get
-        Set(ByVal value As Handshake)
-            Handshake = value
-        End Set
-    End Property
-
-    Friend Property PortParity() As Parity
-        Get
-            Return Parity
-        End Get
-        Set(ByVal value As Parity)
-            Parity = value
-        End Set
-    End Property
-
-    Friend Property PortStopBits() As StopBits
-        Get
-            Return StopBits
-        End Get
-        Set(ByVal value As StopBits)
-            StopBits = value
-        End Set
-    End Property
-
     ''' <summary>
     ''' How long a read waits for its reply.
     ''' </summary>
@@ -147,33 +102,15 @@ Friend Class SerialPortReader
         End Set
     End Property
 
-    Friend Property Timeout() As TimeSpan
-        Get
-            Return ReadTimeout
-        End Get
-        Set(ByVal value As TimeSpan)
-            ReadTimeout = value
-        End Set
-    End Property
-
     ''' <summary>
     ''' Outcome of the last exchange.
     ''' </summary>
-    Friend Property ExpectedResult() As SerialStatus
+    Friend Property Status() As SerialStatus
         Get
             Return m_Status
         End Get
         Set(ByVal value As SerialStatus)
             m_Status = value
-        End Set
-    End Property
-
-    Friend Property ErrorCode() As SerialStatus
-        Get
-            Return ExpectedResult
-        End Get
-        Set(ByVal value As SerialStatus)
-            ExpectedResult = value
         End Set
     End Property
 
@@ -256,17 +193,9 @@ Friend Class SerialPortReader
         Return m_Port.IsOpen
     End Function
 
-    Friend Function OpenPort() As Boolean
-        Return Open()
-    End Function
-
     Friend Function Close() As Boolean
         If m_Port.IsOpen Then m_Port.Close()
         Return Not m_Port.IsOpen
-    End Function
-
-    Friend Function ClosePort() As Boolean
-        Return Close()
     End Function
 
 #End Region
@@ -281,10 +210,6 @@ Friend Class SerialPortReader
             Dim waiting As String = m_Port.ReadExisting
             If _Report Then RaiseEvent UnexpectedData(waiting)
         End If
-    End Sub
-
-    Friend Sub CommunicationTimeout(ByVal _Report As Boolean)
-        ClearBuffer(_Report)
     End Sub
 
     ''' <summary>

@@ -1,9 +1,9 @@
 Module UnitConverter
 
     ''' <summary>
-    ''' Location codes passed to LogException in this module start with this revision, as "22.1".
+    ''' Location codes passed to LogException in this module start with this code, as "22.1".
     ''' </summary>
-    Private Const mModuleRevision As String = "22"
+    Private Const ModuleCode As String = "22"
 
 #Region "Unit Conversions"
 

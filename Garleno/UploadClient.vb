@@ -6,7 +6,7 @@ Imports MidaTo
 ''' StatusChanged are raised synchronously on the calling thread.
 ''' </summary>
 Friend Class UploadClient
-    Private Const VERSION As String = "30"
+    Private Const ModuleCode As String = "30"
 
     Friend Delegate Sub ProgressHandler(ByVal _Value As Decimal, ByVal _Maximum As Decimal)
     Friend Delegate Sub StatusHandler(ByVal _ConnectionStatus As String)
@@ -22,7 +22,7 @@ Friend Class UploadClient
             ' later call fails inside its own error handling.
             Me.mobj_DWS = New MidaTo.clsGarlenoWS
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".2", True)
+            AppUtilities.LogException(ex, ModuleCode & ".2", True)
         End Try
     End Sub
 
@@ -40,7 +40,7 @@ Friend Class UploadClient
                 ppnt_SessionInfo.FileSize, _
                 ppnt_SessionInfo.FileDate)
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".2", True)
+            AppUtilities.LogException(ex, ModuleCode & ".2", True)
         End Try
     End Function
 
@@ -48,7 +48,7 @@ Friend Class UploadClient
         Try
             Me.mobj_DWS.EndSessionUpload(ppt_UploadID)
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".3", True)
+            AppUtilities.LogException(ex, ModuleCode & ".3", True)
         End Try
     End Sub
 
@@ -57,7 +57,7 @@ Friend Class UploadClient
             Me.mobj_DWS.Ping()
             Return True
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".1", True)
+            AppUtilities.LogException(ex, ModuleCode & ".1", True)
             Return False
         End Try
     End Function
@@ -134,7 +134,7 @@ Friend Class UploadClient
 
         Catch ex As Exception
             RaiseEvent StatusChanged("Upload Error")
-            AppUtilities.LogException(ex, VERSION & ".7", True)
+            AppUtilities.LogException(ex, ModuleCode & ".7", True)
         End Try
 
         Return pblnbRetVal
@@ -152,7 +152,7 @@ Friend Class UploadClient
             RaiseEvent StatusChanged("Package Listing Complete")
 
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".8", True)
+            AppUtilities.LogException(ex, ModuleCode & ".8", True)
             RaiseEvent StatusChanged("Package Listing Error")
         End Try
 
@@ -186,7 +186,7 @@ Friend Class UploadClient
                 Return ppbyA_Data_Buffer
             End If
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".4", False)
+            AppUtilities.LogException(ex, ModuleCode & ".4", False)
             Return Nothing
         End Try
     End Function
@@ -201,7 +201,7 @@ Friend Class UploadClient
                 Try
                     File.Create(pstr_FileName).Close()
                 Catch ex As Exception
-                    AppUtilities.LogException(ex, VERSION & ".5.1", False)
+                    AppUtilities.LogException(ex, ModuleCode & ".5.1", False)
                 End Try
             End If
 
@@ -211,7 +211,7 @@ Friend Class UploadClient
             ' written, only offset 16384 is accepted, and any other offset is logged and
             ' dropped.
             If pobj_FileInfo.Length <> pint_Offset Then
-                AppUtilities.LogMessage(String.Format("Length {0} != Offset {1}", New FileInfo(pstr_FileName).Length, pint_Offset), VERSION & ".5.2", False)
+                AppUtilities.LogMessage(String.Format("Length {0} != Offset {1}", New FileInfo(pstr_FileName).Length, pint_Offset), ModuleCode & ".5.2", False)
                 Exit Sub
             End If
 
@@ -221,11 +221,11 @@ Friend Class UploadClient
                 Try
                     ppobj_FileStream.Write(ppbtA_FileChunk, 0, pint_Length)
                 Catch ex As Exception
-                    AppUtilities.LogException(ex, VERSION & ".5.3", False)
+                    AppUtilities.LogException(ex, ModuleCode & ".5.3", False)
                 End Try
             End Using
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".5.4", False)
+            AppUtilities.LogException(ex, ModuleCode & ".5.4", False)
         End Try
     End Sub
 
@@ -243,13 +243,13 @@ Friend Class UploadClient
                 Try
                     ppbyahash = ppshaAlgorithm.ComputeHash(pptstr_FileStream)
                 Catch ex As Exception
-                    AppUtilities.LogException(ex, VERSION & ".6.1", False)
+                    AppUtilities.LogException(ex, ModuleCode & ".6.1", False)
                 End Try
             End Using
 
             Return BitConverter.ToString(ppbyahash)
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".6.2", False)
+            AppUtilities.LogException(ex, ModuleCode & ".6.2", False)
             Return String.Empty
         End Try
     End Function

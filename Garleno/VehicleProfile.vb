@@ -6,7 +6,7 @@ Imports System.Xml
 ''' the product and has five children that carry every value as attributes.
 ''' </summary>
 Friend Class VehicleProfile
-    Private Const VERSION As String = "15"
+    Private Const ModuleCode As String = "15"
     ''' <summary>
     ''' SaveToXml writes to FilePath of this name, in the VehicleInfo folder with the extension.
     ''' </summary>
@@ -157,7 +157,7 @@ Friend Class VehicleProfile
 
             Return True
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".1", True)
+            AppUtilities.LogException(ex, ModuleCode & ".1", True)
             Return False
         End Try
     End Function
@@ -208,7 +208,7 @@ Friend Class VehicleProfile
 
             Return True
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".2", True)
+            AppUtilities.LogException(ex, ModuleCode & ".2", True)
 
             Return False
         Finally

@@ -5,7 +5,7 @@ Imports System.IO
 ''' AppUtilities.GetDataPath with an empty folder.
 ''' </summary>
 Friend Class FileLogger
-    Private Const VERSION As String = "14"
+    Private Const ModuleCode As String = "14"
     Private mstrLogFileName As String
 
     Friend Sub New(ByVal _LogFileName As String)
@@ -71,7 +71,7 @@ Friend Class FileLogger
                 My.Computer.FileSystem.WriteAllText(Me.mstrLogFileName, pstr_Message, True)
             End If
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".1", True)
+            AppUtilities.LogException(ex, ModuleCode & ".1", True)
         End Try
     End Sub
 
@@ -98,7 +98,7 @@ Friend Class FileLogger
 
             Return String.Empty
         Catch ex As Exception
-            AppUtilities.LogException(ex, VERSION & ".2", True)
+            AppUtilities.LogException(ex, ModuleCode & ".2", True)
             Return String.Empty
         End Try
     End Function

@@ -8,17 +8,13 @@ Friend MustInherit Class VehicleInfoBase
 #Region "Class Level Variables"
 
     ''' <summary>
-    ''' Processing variable stores the number of 
-    ''' return values that will be coming in for this Info PID
+    ''' The request ID that asks how many frames this Info PID
+    ''' will return; 0 when it returns one
     ''' </summary>
     ''' <remarks></remarks>
-    Private MessageCount As Integer = 0
+    Private mMessageCountRequestID As Integer = 0
 
-    ''' <summary>
-    ''' Some info PIDs will have more than one return code
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _NumberOfReturnValues As Byte
+    Private _IgnoreLeadingNulls As Byte
 
     ''' <summary>
     ''' Most info PIDs will have textual data.  30%+ will have textual data preceeded
@@ -60,7 +56,7 @@ Friend MustInherit Class VehicleInfoBase
                      _ReturnByteLength)
         ' This holds the request ID used to ask for the frame count, and 0 means a single-frame
         ' reply. ProcessVehicleInfo keeps the reported count apart, so each call asks the same ID.
-        Me.NumberOfReturnValues = _MessageCountRequestID
+        Me.MessageCountRequestID = _MessageCountRequestID
 
     End Sub
 
@@ -89,7 +85,7 @@ Friend MustInherit Class VehicleInfoBase
                      _RequestName, _
                      _RequestDescr, _
                      _ReturnByteLength)
-        Me.NumberOfReturnValues = _MessageCountRequestID
+        Me.MessageCountRequestID = _MessageCountRequestID
 
     End Sub
 
@@ -98,12 +94,12 @@ Friend MustInherit Class VehicleInfoBase
     ''' </summary>
     ''' <value></value>
     ''' <remarks></remarks>
-    Friend Property NumberOfReturnValues() As Integer
+    Friend Property MessageCountRequestID() As Integer
         Get
-            Return MessageCount
+            Return mMessageCountRequestID
         End Get
         Set(ByVal value As Integer)
-            MessageCount = value
+            mMessageCountRequestID = value
         End Set
     End Property
 
@@ -111,10 +107,10 @@ Friend MustInherit Class VehicleInfoBase
         Get
             ' Separate from SuppressLeadingNulls; only SuppressLeadingNulls controls zero
             ' filtering in ProcessVehicleInfo.
-            Return _NumberOfReturnValues
+            Return _IgnoreLeadingNulls
         End Get
         Set(ByVal value As Byte)
-            _NumberOfReturnValues = value
+            _IgnoreLeadingNulls = value
         End Set
     End Property
 
@@ -148,7 +144,7 @@ Friend MustInherit Class VehicleInfoBase
     ''' </summary>
     ''' <value></value>
     ''' <remarks></remarks>
-    Friend ReadOnly Property StorageChecker() As Boolean
+    Friend ReadOnly Property HasFrames() As Boolean
         Get
             ' True once at least one frame has been stored.
             Return SortedBytes.Count <> 0
@@ -188,10 +184,10 @@ Friend MustInherit Class VehicleInfoBase
 
         ''Want number of total messages
         ''Only applies to multi-line responses
-        If NumberOfReturnValues > 0 Then
+        If MessageCountRequestID > 0 Then
             ' Asks for the frame count with a one-byte reply. Anything other than exactly one byte
             ' throws.
-            i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ScanCommand.Request_Vehicle_Information, CByte(NumberOfReturnValues), 1)
+            i = AppUtilities.ActiveReader.ExecuteCommand(ObdDevice.ScanCommand.Request_Vehicle_Information, CByte(MessageCountRequestID), 1)
             If i IsNot Nothing AndAlso i.Length = 1 Then
                 lMessageCount = i(0)
             Else
@@ -219,7 +215,7 @@ Friend MustInherit Class VehicleInfoBase
         dt = DateAdd(DateInterval.Second, 5, Now) ''5 seconds max
         ' With a count of 0 or 1, the first frame already satisfies this condition and no further
         ' frames are awaited.
-        Do Until StorageChecker AndAlso SortedBytes.Count >= lMessageCount
+        Do Until HasFrames AndAlso SortedBytes.Count >= lMessageCount
             If Now > dt Then Throw New Exception("Receive Message timeout in Process Vehicle Info.")
             StoreMessage(AppUtilities.ActiveReader.WaitForBytes(ReturnByteLength))
         Loop

@@ -1,6 +1,6 @@
 Friend Class frmChartGaugeAdd
 
-    Private Const sErrorLevel As String = "17"
+    Private Const ModuleCode As String = "17"
     Private mGauge As ChartGaugeEnabledBase = Nothing
     Private sImage As String = ""
     Private msGaugeType As String = ""
@@ -69,7 +69,7 @@ Friend Class frmChartGaugeAdd
         Catch ex As Exception
             ' A failure is logged and stops the scan, so the list keeps only the items added
             ' before it.
-            AppUtilities.LogException(ex, sErrorLevel & ".1", True)
+            AppUtilities.LogException(ex, ModuleCode & ".1", True)
         End Try
     End Sub
 

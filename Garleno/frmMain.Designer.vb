@@ -369,7 +369,7 @@ Partial Public Class frmMain
         '
         'MainPidGrid
         '
-        Dim MainPidTable As DataTable = ObdDevice.GetSupportedPIDs()
+        Dim MainPidTable As DataTable = ObdDevice.CreatePidTable()
         MainPidTable.Columns.Add("Selected", GetType(Boolean)).DefaultValue = False
         MainPidTable.Columns.Add("Value", GetType(String))
         With Me.MainPidGrid.DisplayLayout.Bands(0)
@@ -566,7 +566,7 @@ Partial Public Class frmMain
         Me.FreezeFrameDtcDescriptionLabel.Location = New System.Drawing.Point(170, 38)
         Me.FreezeFrameDtcDescriptionLabel.Name = "FreezeFrameDtcDescriptionLabel"
         Me.FreezeFrameDtcDescriptionLabel.Size = New System.Drawing.Size(500, 20)
-        Dim FreezeFrameTable As DataTable = ObdDevice.GetSupportedPIDs()
+        Dim FreezeFrameTable As DataTable = ObdDevice.CreatePidTable()
         FreezeFrameTable.Columns.Add("Value", GetType(String))
         Me.FreezeFrameGrid.DisplayLayout.Bands(0).Columns("SensorName").Header.Caption = "Sensor"
         Me.FreezeFrameGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False

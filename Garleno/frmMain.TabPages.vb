@@ -312,7 +312,7 @@ Partial Public Class frmMain
                 SyncLock AppUtilities.ActiveReader
                     With AppUtilities.ActiveReader
                         .ClearCache()
-                        .UpdateSTID01PID01(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared)
+                        .RefreshMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared)
                         ret = .ReadMalfunctionReports(ObdDevice.ScanCommand.Show_Trouble_Codes)
                     End With
                 End SyncLock
@@ -453,20 +453,20 @@ Partial Public Class frmMain
 
 #Region " Testing Tab Methods "
 
-    Private Sub RefreshTestGrids(ByVal STID As Byte)
+    Private Sub RefreshTestGrids(ByVal monitorId As Byte)
         ' Same marshalling as SetMilStatus, so the grids are only touched on the UI thread.
         If Me.InvokeRequired Then
             Dim d As New PidByteHandler(AddressOf UpdateTestGrids)
-            Me.Invoke(d, New Object() {STID})
+            Me.Invoke(d, New Object() {monitorId})
         Else
-            UpdateTestGrids(STID)
+            UpdateTestGrids(monitorId)
         End If
     End Sub
 
-    Private Sub UpdateTestGrids(ByVal STID As Byte)
+    Private Sub UpdateTestGrids(ByVal monitorId As Byte)
         ' Row order is fixed. Continuous rows 0 to 2 and non-continuous rows 0 to 7 must exist
         ' in the order filled here.
-        With CType(AppUtilities.ActiveReader.STID01PID01(STID), MonitorStatusPid)
+        With CType(AppUtilities.ActiveReader.GetMonitorStatus(monitorId), MonitorStatusPid)
             Me.SetTestRowValues(ContinuousTestGrid.Rows(0), .Misfire_Monitoring, .Misfire_Monitoring_Not_Complete)
             Me.SetTestRowValues(ContinuousTestGrid.Rows(1), .Fuel_System_Monitoring, .Fuel_System_Monitoring_Not_Complete)
             Me.SetTestRowValues(ContinuousTestGrid.Rows(2), .Components_Monitoring, .Components_Monitoring_Not_Complete)
@@ -476,7 +476,7 @@ Partial Public Class frmMain
             Me.SetTestRowValues(NonContinuousTestGrid.Rows(1), .Heated_Catalyst_Monitoring, .Heated_Catalyst_Monitoring_Not_Complete)
             Me.SetTestRowValues(NonContinuousTestGrid.Rows(2), .EVAP_System_Monitoring, .EVAP_System_Monitoring_Not_Complete)
             Me.SetTestRowValues(NonContinuousTestGrid.Rows(3), .Secondary_Air_Monitoring, .Secondary_Air_Monitoring_Not_Complete)
-            Me.SetTestRowValues(NonContinuousTestGrid.Rows(4), .AC_Refigerant_Monitoring, .AC_Refigerant_Monitoring_Not_Complete)
+            Me.SetTestRowValues(NonContinuousTestGrid.Rows(4), .AC_Refrigerant_Monitoring, .AC_Refrigerant_Monitoring_Not_Complete)
             Me.SetTestRowValues(NonContinuousTestGrid.Rows(5), .Oxygen_Sensor_Monitoring, .Oxygen_Sensor_Monitoring_Not_Complete)
             Me.SetTestRowValues(NonContinuousTestGrid.Rows(6), .Oxygen_Sensor_Monitoring_Heater, .Oxygen_Sensor_Monitoring_Heater_Not_Complete)
             Me.SetTestRowValues(NonContinuousTestGrid.Rows(7), .Egr_Monitoring, .Egr_Monitoring_Not_Complete)
@@ -497,7 +497,7 @@ Partial Public Class frmMain
                 Dim monitorStatus As Byte
                 Try
                     monitorStatus = Byte.Parse(MonitorStatusCombo.Value)
-                    If AppUtilities.ActiveReader.STID01PID01(monitorStatus).IsEnabled Then
+                    If AppUtilities.ActiveReader.GetMonitorStatus(monitorStatus).IsSupported Then
                         ' Selector 1 re-reads the current trouble codes. Selector 65 asks the
                         ' reader to refresh that monitor status.
                         Select Case monitorStatus
@@ -514,7 +514,7 @@ Partial Public Class frmMain
                         MsgBox(String.Format("Monitor Status of '{0}' is not supported by this vehicle.", MonitorStatusCombo.Text))
                         ' Falls back to selector 1 only if the vehicle supports it. Otherwise
                         ' the unsupported choice stays selected.
-                        If AppUtilities.ActiveReader.STID01PID01(1).IsEnabled Then
+                        If AppUtilities.ActiveReader.GetMonitorStatus(1).IsSupported Then
                             MonitorStatusCombo.Value = 1
                             MonitorStatusCombo.CloseUp()
                         End If
@@ -530,7 +530,7 @@ Partial Public Class frmMain
     Private Sub RequestMonitorStatus(ByVal selector As Byte)
         If Not AppUtilities.ActiveReader Is Nothing AndAlso AppUtilities.ActiveReader.IsOpen Then
             SyncLock AppUtilities.ActiveReader
-                AppUtilities.ActiveReader.UpdateSTID01PID01(selector)
+                AppUtilities.ActiveReader.RefreshMonitorStatus(selector)
             End SyncLock
         End If
     End Sub
@@ -585,11 +585,11 @@ Partial Public Class frmMain
                     SyncLock AppUtilities.ActiveReader
                         ' Monitor status since DTCs were cleared is read fresh here, so the
                         ' check below does not use a cached status.
-                        AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.STID01PID01(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
+                        AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.GetMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
                     End SyncLock
 
                     bool = False
-                    With CType(AppUtilities.ActiveReader.STID01PID01(1), MonitorStatusPid)
+                    With CType(AppUtilities.ActiveReader.GetMonitorStatus(1), MonitorStatusPid)
 
                         If Not (.Oxygen_Sensor_Monitoring) Then
                             bool = (MsgBox("ECU reports that O2 Sensor testing is not supported.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
@@ -605,7 +605,7 @@ Partial Public Class frmMain
                         Dim arry As Boolean()
 
                         SyncLock AppUtilities.ActiveReader
-                            arry = AppUtilities.ActiveReader.ReadSTID05PID1d(O2SensorCombo.Value)
+                            arry = AppUtilities.ActiveReader.ReadSupportedO2Tests(O2SensorCombo.Value)
                         End SyncLock
 
                         bool = False
@@ -709,7 +709,7 @@ Partial Public Class frmMain
                         Dim sensor As Object = Me.Invoke(New Func(Of Object)(Function() O2SensorCombo.Value))
 
                         SyncLock AppUtilities.ActiveReader
-                            o2Sensor = AppUtilities.ActiveReader.ReadSensor01hData(index, sensor)
+                            o2Sensor = AppUtilities.ActiveReader.ReadO2SensorTest(index, sensor)
                         End SyncLock
 
                         ' An empty or missing unit is taken as no result, so the value is
@@ -758,12 +758,12 @@ Partial Public Class frmMain
             O2SensorCombo.Items.Clear()
             O2SensorCombo.Clear()
 
-            If AppUtilities.ActiveReader.STID05SIDto01PIDS IsNot Nothing Then
+            If AppUtilities.ActiveReader.O2Sensors IsNot Nothing Then
                 ' Only recognised sensors are listed. PID1d is the item value passed to the
                 ' sensor reads, and Code is the text shown.
-                For Each sensor As OxygenSensor In AppUtilities.ActiveReader.STID05SIDto01PIDS.Values
+                For Each sensor As OxygenSensor In AppUtilities.ActiveReader.O2Sensors.Values
                     If sensor.IsPresent Then
-                        Me.O2SensorCombo.Items.Add(sensor.Number, sensor.HexCodes)
+                        Me.O2SensorCombo.Items.Add(sensor.Number, sensor.ShortName)
                     End If
                 Next
             End If
@@ -813,7 +813,7 @@ Partial Public Class frmMain
                         FreezeFrameDtcLabel.Text = .ReadPid(.PIDs(2), ObdDevice.ScanCommand.Request_Freeze_Frame_Data, frame)
                         For Each request As ObdRequest In .PIDs.Values
                             ' PID $01 is no part of a freeze frame and $02 was read above.
-                            If request.IsEnabled AndAlso request.PID > 2 AndAlso _
+                            If request.IsSupported AndAlso request.PID > 2 AndAlso _
                                .ReadPid(request, ObdDevice.ScanCommand.Request_Freeze_Frame_Data, frame) <> "NO DATA" Then
                                 table.Rows.Add(request.PID, request.PIDName, PidValueText(request))
                             End If

@@ -89,7 +89,7 @@ Partial Public Class frmMain
 
                 'Service the request
                 SyncLock AppUtilities.ActiveReader
-                    lPidData = CType(AppUtilities.ActiveReader.GetCommand(13S), ScaledPid)
+                    lPidData = CType(AppUtilities.ActiveReader.ReadCurrentPid(13S), ScaledPid)
                     lVehicleSpeed = UnitConverter.ConvertValue(lPidData.UnitOfMeasureDefault, CSng(CType(lPidData, ObdRequest).Value), lPidData.ConversionType)
                 End SyncLock
 
@@ -409,7 +409,7 @@ Partial Public Class frmMain
                 SyncLock AppUtilities.ActiveReader
 
                     ' Only compared with zero, so the raw value is used without unit conversion.
-                    lVehicleSpeed = CSng(CType(AppUtilities.ActiveReader.GetCommand(13S), ObdRequest).Value)
+                    lVehicleSpeed = CSng(CType(AppUtilities.ActiveReader.ReadCurrentPid(13S), ObdRequest).Value)
                 End SyncLock
 
                 If lVehicleSpeed = 0 Then
@@ -438,7 +438,7 @@ Partial Public Class frmMain
                     'Service the request
                     SyncLock AppUtilities.ActiveReader
 
-                        lEngineRpm = CDbl(CType(AppUtilities.ActiveReader.GetCommand(12S), ObdRequest).Value)
+                        lEngineRpm = CDbl(CType(AppUtilities.ActiveReader.ReadCurrentPid(12S), ObdRequest).Value)
                     End SyncLock
 
                     ' lRecordedEngineRpm only ever rises. A zero or lower reading keeps the
@@ -453,7 +453,7 @@ Partial Public Class frmMain
                     'Service the request
                     SyncLock AppUtilities.ActiveReader
 
-                        lVehicleSpeed = UnitConverter.ConvertValue(UnitConverter.UnitSystem.Standard, CSng(CType(AppUtilities.ActiveReader.GetCommand(13S), ObdRequest).Value), UnitConverter.MeasureKind.Speed)
+                        lVehicleSpeed = UnitConverter.ConvertValue(UnitConverter.UnitSystem.Standard, CSng(CType(AppUtilities.ActiveReader.ReadCurrentPid(13S), ObdRequest).Value), UnitConverter.MeasureKind.Speed)
                     End SyncLock
 
                     ' A sample is used only if speed has not dropped below the last accepted one.
@@ -1131,7 +1131,7 @@ Partial Public Class frmMain
                                 PidSampleCounts(lPid) = If(PidSampleCounts.ContainsKey(lPid), PidSampleCounts(lPid), 0) + 1
                                 Me.Invoke(New ShortPidHandler(AddressOf ShowPidValue), lPid)
                                 If lPid = ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared Then
-                                    SetMilStatus(CType(lRequest, MonitorStatusPid).IsEnabled, CType(lRequest, MonitorStatusPid).NumberOfFaults)
+                                    SetMilStatus(CType(lRequest, MonitorStatusPid).MilOn, CType(lRequest, MonitorStatusPid).NumberOfFaults)
                                     RefreshTestGrids(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared)
                                 End If
                             End If

@@ -376,7 +376,7 @@ Public Class DiagnosticsTests
 
     <Fact>
     Public Sub MonitorStatusBitsAreReadAsJ1979LaysThemOut()
-        Dim status As MonitorStatusPid = CType(New ObdAdapter().STID01PID01(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), MonitorStatusPid)
+        Dim status As MonitorStatusPid = CType(New ObdAdapter().GetMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), MonitorStatusPid)
         ' B: misfire and components supported, misfire incomplete; C: catalyst, O2 sensor and EGR
         ' supported; D: O2 sensor incomplete.
         status.ProcessReturnValue(New Byte() {&H0, &H15, &HA1, &H20})

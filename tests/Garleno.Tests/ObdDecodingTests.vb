@@ -36,12 +36,12 @@ Public Class ObdDecodingTests
 
     <Fact>
     Public Sub MonitorStatusGivesMilAndCodeCount()
-        Dim status As MonitorStatusPid = CType(New ElmAdapter().STID01PID01(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), MonitorStatusPid)
+        Dim status As MonitorStatusPid = CType(New ElmAdapter().GetMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), MonitorStatusPid)
         status.ProcessReturnValue(New Byte() {&H83, &H7, &H65, &H0})
-        Assert.True(status.IsEnabled)
+        Assert.True(status.MilOn)
         Assert.Equal(CByte(3), status.NumberOfFaults)
         status.ProcessReturnValue(New Byte() {&H0, &H7, &H65, &H0})
-        Assert.False(status.IsEnabled)
+        Assert.False(status.MilOn)
         Assert.Equal(CByte(0), status.NumberOfFaults)
     End Sub
 

@@ -23,7 +23,7 @@ Public Class ReaderTests
     Public Sub ReaderListsPidsReadsValuesAndClearsCodes(ByVal key As String)
         Dim reader As ObdDevice = mDevice.OpenReader(key)
         Try
-            Dim table As DataTable = ObdDevice.GetSupportedPIDs()
+            Dim table As DataTable = ObdDevice.CreatePidTable()
             reader.LoadSupportedPIDsIntoDataTable(table, False, Nothing)
             Dim listed As List(Of Short) = table.Rows.Cast(Of DataRow).Select(Function(row) CShort(row("PID"))).ToList
             Assert.Equal(24, listed.Count)
@@ -31,7 +31,7 @@ Public Class ReaderTests
             Assert.Contains(CShort(&H46), listed)
             Assert.DoesNotContain(CShort(&H22), listed)
 
-            Assert.InRange(CDbl(reader.GetCommand(12).Value), 700, 900)
+            Assert.InRange(CDbl(reader.ReadCurrentPid(12).Value), 700, 900)
 
             Assert.Equal("P0133 P0171", Codes(reader, ObdDevice.ScanCommand.Show_Trouble_Codes))
             Assert.Equal("P0300", Codes(reader, ObdDevice.ScanCommand.Show_Pending_Trouble_Codes))
@@ -82,14 +82,14 @@ Public Class ReaderReplyTests
             Assert.Equal(2150.0, CDbl(reader.PIDs(12).Value))
 
             ' Mode 05 of sensor 1: tests $01-$0A supported; the rich to lean switch time and limits.
-            Assert.Equal(Enumerable.Repeat(True, 10), reader.ReadSTID05PID1d(1).Take(10))
-            Dim test As ObdDevice.TestResult = reader.ReadSensor01hData(5, 1)
+            Assert.Equal(Enumerable.Repeat(True, 10), reader.ReadSupportedO2Tests(1).Take(10))
+            Dim test As ObdDevice.TestResult = reader.ReadO2SensorTest(5, 1)
             Assert.Equal("0.072", test.Value_Frame)
             Assert.Equal("sec", test.Value_Unit)
             Assert.Equal(0.3D, test.Test_Max_Val)
 
             ' The O2 sensors present, from PID $13.
-            Assert.Equal({"B1S1", "B1S2"}, reader.STID05SIDto01PIDS.Values.Where(Function(s) s.IsPresent).Select(Function(s) s.HexCodes))
+            Assert.Equal({"B1S1", "B1S2"}, reader.O2Sensors.Values.Where(Function(s) s.IsPresent).Select(Function(s) s.ShortName))
 
             ' Monitor status: MIL on with two codes.
             Dim milOn As Boolean
@@ -98,7 +98,7 @@ Public Class ReaderReplyTests
                                                     milOn = _MilOn
                                                     count = _Count
                                                 End Sub
-            reader.UpdateSTID01PID01(1)
+            reader.RefreshMonitorStatus(1)
             Assert.True(milOn)
             Assert.Equal(CByte(2), count)
         Finally
