@@ -39,11 +39,11 @@ Partial Public Class frmMain
 
     Private Property PrimaryMeasurementType() As UnitConverter.UnitSystem
         Get
-            Return OperatingState
+            Return CurrentUnitSystem
         End Get
         Set(ByVal value As UnitConverter.UnitSystem)
-            If OperatingState <> value Then
-                OperatingState = value
+            If CurrentUnitSystem <> value Then
+                CurrentUnitSystem = value
 
                 ' Stored as a byte; CByte throws OverflowException for enum values above 255.
                 My.Settings.MeasurementType = CByte(value)
@@ -128,12 +128,12 @@ Partial Public Class frmMain
 
     Private Property DataLogTimeStamp As UnitConverter.TimeStampMode
         Get
-            Return ActiveScanMode
+            Return CurrentTimeStampMode
         End Get
         Set(ByVal value As UnitConverter.TimeStampMode)
             Try
-                If (ActiveScanMode <> value) Then
-                    ActiveScanMode = value
+                If (CurrentTimeStampMode <> value) Then
+                    CurrentTimeStampMode = value
 
                     My.Settings.DataLogTimeStamp = CShort(value)
 
@@ -250,17 +250,17 @@ Partial Public Class frmMain
     ''' Handles KeyUp, so Delete acts on release. Only a tracker on the selected Gauges or Charts
     ''' page is closed.
     ''' </summary>
-    Private Sub HandleKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyUp
+    Private Sub HandleKeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Delete Then
             Select Case MainTabs.SelectedTab.Key
                 Case "Gauges", "Charts"
-                    If MainTabs.SelectedTab.TabPage.Controls.Contains(DeviceAdapter) Then closeClick(DeviceAdapter.TrackedControl)
+                    If MainTabs.SelectedTab.TabPage.Controls.Contains(SelectionTracker) Then RemoveChartGauge(SelectionTracker.TrackedControl)
             End Select
         End If
     End Sub
 
     Private Sub HandleLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Dim luDigiPot As ObdDevice
+        Dim luAdapter As ObdDevice
         Dim lintTab As Integer
 
         Try
@@ -270,11 +270,11 @@ Partial Public Class frmMain
 
             InitializeIconImageList()
 
-            luDigiPot = New ObdAdapter
-            AppUtilities._readersByKey.Add(luDigiPot.Key, luDigiPot)
+            luAdapter = New ObdAdapter
+            AppUtilities._readersByKey.Add(luAdapter.Key, luAdapter)
 
-            luDigiPot = New ElmAdapter
-            AppUtilities._readersByKey.Add(luDigiPot.Key, luDigiPot)
+            luAdapter = New ElmAdapter
+            AppUtilities._readersByKey.Add(luAdapter.Key, luAdapter)
 
             ' The readers' notifications are shown on the Terminal tab.
             For Each luReader As ObdDevice In AppUtilities._readersByKey.Values
@@ -318,8 +318,8 @@ Partial Public Class frmMain
             ' With progress reporting off, ReportProgress on this worker throws
             ' InvalidOperationException. Cancellation has to be polled by the DoWork handler.
             ScanWorker.WorkerReportsProgress = False
-            AddHandler ScanWorker.DoWork, AddressOf m_backgroundWorkerDisplayPort_DoWork
-            AddHandler ScanWorker.RunWorkerCompleted, AddressOf m_backgroundWorkerDisplayPort_RunWorkerCompleted
+            AddHandler ScanWorker.DoWork, AddressOf RunPidScan
+            AddHandler ScanWorker.RunWorkerCompleted, AddressOf OnPidScanCompleted
             PidSampleCounts = New Dictionary(Of Short, Integer)
             PidReadings = New Dictionary(Of Short, List(Of ChartGaugeEnabledBase))
 
@@ -509,10 +509,10 @@ Partial Public Class frmMain
     Private Sub RestoreLayout()
         ' Each step has its own Try so one failure does not skip the rest.
         Try
-            SessionInfo = New VehicleProfile()
+            Vehicle = New VehicleProfile()
 
             If File.Exists(My.Settings.VehicleInfo) Then
-                SessionInfo.LoadFromXml(SessionInfo(My.Settings.VehicleInfo))
+                Vehicle.LoadFromXml(Vehicle(My.Settings.VehicleInfo))
                 LoadVehicleData()
             End If
         Catch Ex As Exception
@@ -552,13 +552,13 @@ Partial Public Class frmMain
         Try
             ' If no tab has this key, the exception is logged, the connection stays Nothing and
             ' SaveSession's StoreLayout later fails.
-            PrimaryConnection = New TabView(MainTabs.Tabs("Gauges"))
+            GaugesLayout = New TabView(MainTabs.Tabs("Gauges"))
         Catch ex As Exception
             LogException(ex, "19.6.5", False)
         End Try
 
         Try
-            SecondaryConnection = New TabView(MainTabs.Tabs("Charts"))
+            ChartsLayout = New TabView(MainTabs.Tabs("Charts"))
         Catch ex As Exception
             LogException(ex, "19.6.6", False)
         End Try
@@ -587,12 +587,12 @@ Partial Public Class frmMain
             Try
                 My.Settings.frmMainSize = Me.Size
                 My.Settings.frmMainLocation = Me.Location
-                My.Settings.VehicleInfo = SessionInfo(SessionInfo.FileName)
+                My.Settings.VehicleInfo = Vehicle(Vehicle.FileName)
 
                 ' These are Nothing if RestoreLayout could not build them; the exception is logged
                 ' and the PID list is not saved.
-                PrimaryConnection.StoreLayout()
-                SecondaryConnection.StoreLayout()
+                GaugesLayout.StoreLayout()
+                ChartsLayout.StoreLayout()
 
                 ' Commits any pending grid edit so a checkbox changed just before closing is
                 ' counted.

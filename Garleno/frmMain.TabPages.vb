@@ -39,8 +39,7 @@ Partial Public Class frmMain
                     ' (40,40), i is 2 and the result is (60,60). On an empty tab the result is
                     ' (20,20).
                     i = i + 1
-                    Dim p As New Point(i * 20, i * 20)
-                    Return p
+                    Return New Point(i * 20, i * 20)
                 End If
             End If
         Catch ex As Exception
@@ -52,16 +51,16 @@ Partial Public Class frmMain
     ''' A mouse-up on the bare tab page drops the selection. The selection control is removed,
     ''' and the gauge and chart menu items are disabled.
     ''' </summary>
-    Private Sub OnPanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GaugesTab.MouseUp, ChartsTab.MouseUp
+    Private Sub OnTabPageMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GaugesTab.MouseUp, ChartsTab.MouseUp
         Me.RemoveSelectedGauge(sender)
     End Sub
 
     Private Sub RemoveSelectedGauge(ByVal Sender As Object)
         Try
-            ' Does nothing unless the sender is a control that currently hosts DeviceAdapter.
-            If Sender IsNot Nothing AndAlso TypeOf Sender Is Control AndAlso DirectCast(Sender, Control).Controls.Contains(DeviceAdapter) Then
-                DirectCast(Sender, Control).Controls.Remove(DeviceAdapter)
-                DeviceAdapter.ClearTargetControl()
+            ' Does nothing unless the sender is a control that currently hosts SelectionTracker.
+            If Sender IsNot Nothing AndAlso TypeOf Sender Is Control AndAlso DirectCast(Sender, Control).Controls.Contains(SelectionTracker) Then
+                DirectCast(Sender, Control).Controls.Remove(SelectionTracker)
+                SelectionTracker.ClearTargetControl()
 
                 With Me.ToolbarsManager.Tools
                     .Item("mnuRemoveGauge").SharedProps.Enabled = False
@@ -86,7 +85,7 @@ Partial Public Class frmMain
     ''' others there; Nothing (the dialog cancelled) adds nothing. The tab registers its PIDs for the
     ''' scan.
     ''' </summary>
-    Private Sub g_AddDesignerControlToTab(ByVal _Tab As UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
+    Private Sub AddChartGaugeToTab(ByVal _Tab As UltraTabPageControl, ByVal _Control As ChartGaugeEnabledBase)
         Try
             If _Control IsNot Nothing Then
                 _Control.Location = NextFreeGaugePosition(_Tab, _Control)
@@ -103,7 +102,7 @@ Partial Public Class frmMain
     ''' Removes a gauge or chart from its tab for good; the tab lets go of its PIDs and of the
     ''' selection.
     ''' </summary>
-    Private Sub closeClick(ByVal _Target As Control)
+    Private Sub RemoveChartGauge(ByVal _Target As Control)
         Try
             _Target.Parent.Controls.Remove(_Target)
             _Target.Dispose()
@@ -133,14 +132,14 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' A click on a gauge or chart frames it with DeviceAdapter, whose frame drags it, and enables the
+    ''' A click on a gauge or chart frames it with SelectionTracker, whose frame drags it, and enables the
     ''' tools of its kind; a right click then opens its context menu.
     ''' </summary>
     Private Sub OnChartGaugeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Try
             Dim item As Control = DirectCast(sender, Control)
-            item.Parent.Controls.Add(DeviceAdapter)
-            DeviceAdapter.TrackedControl = item
+            item.Parent.Controls.Add(SelectionTracker)
+            SelectionTracker.TrackedControl = item
             For Each key As String In SelectionToolKeys(item)
                 Me.ToolbarsManager.Tools.Item(key).SharedProps.Enabled = True
             Next
@@ -154,10 +153,10 @@ Partial Public Class frmMain
     ''' The tools of the Gauges and Charts menus, and of the context menu, that act on the selection.
     ''' </summary>
     Private Sub OnSelectionToolClick(ByVal _Key As String)
-        Dim item As ChartGaugeEnabledBase = DirectCast(DeviceAdapter.TrackedControl, ChartGaugeEnabledBase)
+        Dim item As ChartGaugeEnabledBase = DirectCast(SelectionTracker.TrackedControl, ChartGaugeEnabledBase)
         Select Case _Key
             Case "mnuRemoveGauge", "mnuRemoveChart"
-                Me.closeClick(item)
+                Me.RemoveChartGauge(item)
             Case "mnuGaugeProperties"
                 Me.ReplaceGaugeWithEdited(DirectCast(item, ucGauge))
             Case "mnuChartProperties"
@@ -192,24 +191,24 @@ Partial Public Class frmMain
                 PidReadings(pid).Remove(DirectCast(e.Control, ChartGaugeEnabledBase))
                 If PidReadings(pid).Count = 0 Then PidReadings.Remove(pid)
             Next
-            If DeviceAdapter.TrackedControl Is e.Control Then Me.RemoveSelectedGauge(sender)
+            If SelectionTracker.TrackedControl Is e.Control Then Me.RemoveSelectedGauge(sender)
         End If
     End Sub
 
     ''' <summary>
     ''' Keeps the gauges and charts on the tabs as they are now, before one of them is edited.
     ''' </summary>
-    Private Sub SaveFavoritesState()
+    Private Sub StoreTabLayouts()
         Try
-            PrimaryConnection.StoreLayout()
-            SecondaryConnection.StoreLayout()
+            GaugesLayout.StoreLayout()
+            ChartsLayout.StoreLayout()
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.29", True)
         End Try
     End Sub
 
     Private Sub AddGauge()
-        Me.g_AddDesignerControlToTab(GaugesTab, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
+        Me.AddChartGaugeToTab(GaugesTab, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
     End Sub
 
     Private Sub ReplaceGaugeWithEdited(ByVal gauge As ucGauge)
@@ -217,7 +216,7 @@ Partial Public Class frmMain
         Try
             ' Favourites state is saved before the editor opens. The template is saved only
             ' after an OK.
-            Me.SaveFavoritesState()
+            Me.StoreTabLayouts()
             Using frm As New ChartGaugePreferencesForm(gauge)
                 ' A form that already holds Abort right after construction is never shown, and
                 ' the gauge stays as it is.
@@ -247,13 +246,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub AddChart()
-        Me.g_AddDesignerControlToTab(ChartsTab, frmChartGaugeAdd.ShowForTemplate("ucChart"))
+        Me.AddChartGaugeToTab(ChartsTab, frmChartGaugeAdd.ShowForTemplate("ucChart"))
     End Sub
 
     Private Sub ReplaceChartWithEdited(ByVal chart As ucChart)
 
         Try
-            Me.SaveFavoritesState()
+            Me.StoreTabLayouts()
             Using frm As New ChartGaugePreferencesForm(chart)
                 With frm
 
@@ -292,7 +291,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Handles the current-codes refresh button.
     ''' </summary>
-    Private Sub OnAddGaugeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtcRefreshButton.Click
+    Private Sub OnDtcRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtcRefreshButton.Click
         ReadTroubleCodes()
     End Sub
 
@@ -346,7 +345,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnPendingTabClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PendingDtcRefreshButton.Click
+    Private Sub OnPendingDtcRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PendingDtcRefreshButton.Click
         ReadPendingTroubleCodes()
     End Sub
 
@@ -392,7 +391,6 @@ Partial Public Class frmMain
             Next
         End If
         Grid.DataSource = dt
-        dt = Nothing
         ' The tab icon reflects both grids whichever one was just filled. Current codes take
         ' priority over pending codes, and the icon is cleared only when both grids are empty.
         If CurrentDtcGrid.Rows.Count > 0 Then
@@ -411,8 +409,7 @@ Partial Public Class frmMain
         ' Called from a worker thread. Invoke runs ApplyMilStatus on the UI thread and waits
         ' for it to finish.
         If Me.InvokeRequired Then
-            Dim d As New TroubleCodeHandler(AddressOf ApplyMilStatus)
-            Me.Invoke(d, New Object() {mil_on, dtc_count})
+            Me.Invoke(New TroubleCodeHandler(AddressOf ApplyMilStatus), New Object() {mil_on, dtc_count})
         Else
             ApplyMilStatus(mil_on, dtc_count)
         End If
@@ -456,8 +453,7 @@ Partial Public Class frmMain
     Private Sub RefreshTestGrids(ByVal monitorId As Byte)
         ' Same marshalling as SetMilStatus, so the grids are only touched on the UI thread.
         If Me.InvokeRequired Then
-            Dim d As New PidByteHandler(AddressOf UpdateTestGrids)
-            Me.Invoke(d, New Object() {monitorId})
+            Me.Invoke(New PidByteHandler(AddressOf UpdateTestGrids), New Object() {monitorId})
         Else
             UpdateTestGrids(monitorId)
         End If
@@ -484,7 +480,7 @@ Partial Public Class frmMain
         End With
     End Sub
 
-    Private Sub OnMonitorStatusSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestingRefreshButton.Click
+    Private Sub OnTestingRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestingRefreshButton.Click
         ApplyMonitorStatus()
     End Sub
 
@@ -501,10 +497,10 @@ Partial Public Class frmMain
                         ' Selector 1 re-reads the current trouble codes. Selector 65 asks the
                         ' reader to refresh that monitor status.
                         Select Case monitorStatus
-                            Case 1
+                            Case ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared
                                 ReadTroubleCodes()
                                 Return True
-                            Case 65
+                            Case ObdDevice.MonitorId.MonitorStatusThisDriveCycle
                                 RequestMonitorStatus(monitorStatus)
                                 Return True
                             Case Else
@@ -514,7 +510,7 @@ Partial Public Class frmMain
                         MsgBox(String.Format("Monitor Status of '{0}' is not supported by this vehicle.", MonitorStatusCombo.Text))
                         ' Falls back to selector 1 only if the vehicle supports it. Otherwise
                         ' the unsupported choice stays selected.
-                        If AppUtilities.ActiveReader.GetMonitorStatus(1).IsSupported Then
+                        If AppUtilities.ActiveReader.GetMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared).IsSupported Then
                             MonitorStatusCombo.Value = 1
                             MonitorStatusCombo.CloseUp()
                         End If
@@ -580,7 +576,7 @@ Partial Public Class frmMain
 
                 If O2SensorCombo.SelectedIndex >= 0 Then
 
-                    Dim bool As Boolean
+                    Dim proceed As Boolean
 
                     SyncLock AppUtilities.ActiveReader
                         ' Monitor status since DTCs were cleared is read fresh here, so the
@@ -588,57 +584,57 @@ Partial Public Class frmMain
                         AppUtilities.ActiveReader.ReadPid(AppUtilities.ActiveReader.GetMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), ObdDevice.ScanCommand.RequestCurrentDiagnosticData, 0)
                     End SyncLock
 
-                    bool = False
-                    With CType(AppUtilities.ActiveReader.GetMonitorStatus(1), MonitorStatusPid)
+                    proceed = False
+                    With CType(AppUtilities.ActiveReader.GetMonitorStatus(ObdDevice.MonitorId.MonitorStatusSinceDTCsCleared), MonitorStatusPid)
 
                         If Not (.Oxygen_Sensor_Monitoring) Then
-                            bool = (MsgBox("ECU reports that O2 Sensor testing is not supported.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
+                            proceed = (MsgBox("ECU reports that O2 Sensor testing is not supported.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
                         ElseIf .Oxygen_Sensor_Monitoring_Not_Complete Then
-                            bool = (MsgBox("ECU reports that O2 Sensor testing is not complete.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
+                            proceed = (MsgBox("ECU reports that O2 Sensor testing is not complete.  Do you wish to continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
                         Else
-                            bool = True
+                            proceed = True
                         End If
                     End With
 
-                    If bool Then
+                    If proceed Then
 
-                        Dim arry As Boolean()
+                        Dim supportedTests As Boolean()
 
                         SyncLock AppUtilities.ActiveReader
-                            arry = AppUtilities.ActiveReader.ReadSupportedO2Tests(O2SensorCombo.Value)
+                            supportedTests = AppUtilities.ActiveReader.ReadSupportedO2Tests(O2SensorCombo.Value)
                         End SyncLock
 
-                        bool = False
+                        proceed = False
                         ' At least 10 flags are needed to fill the 10 test rows. A shorter or
-                        ' missing array leaves bool False, which leads to the prompt below.
-                        If (arry IsNot Nothing) AndAlso (arry.Length > 9) Then
+                        ' missing array leaves proceed False, which leads to the prompt below.
+                        If (supportedTests IsNot Nothing) AndAlso (supportedTests.Length > 9) Then
                             For i As Integer = 0 To 9
-                                O2SensorsGrid.Rows(i).Cells("Supported").Value = arry(i)
-                                ' bool ends True if the ECU reports any test as supported.
-                                bool = bool Or arry(i)
+                                O2SensorsGrid.Rows(i).Cells("Supported").Value = supportedTests(i)
+                                ' proceed ends True if the ECU reports any test as supported.
+                                proceed = proceed Or supportedTests(i)
                             Next
                         End If
 
-                        If Not (bool) Then
-                            bool = (MsgBox("ECU does not respond to request for supported Tests.  Do you wish to select all Tests and continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
+                        If Not (proceed) Then
+                            proceed = (MsgBox("ECU does not respond to request for supported Tests.  Do you wish to select all Tests and continue?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Yes)
 
                             ' If the user accepts, every test is marked supported so that all
                             ' ten are tried.
-                            If bool Then
+                            If proceed Then
                                 For i As Integer = 0 To 9
                                     O2SensorsGrid.Rows(i).Cells("Supported").Value = True
                                 Next
                             End If
                         End If
 
-                        If (bool) AndAlso g_ReadAllO2Sensors() Then
+                        If (proceed) AndAlso CanReadO2Sensors() Then
                             AddHandler LoggingWorker.DoWork, AddressOf OnO2WorkDoWork
                             AddHandler LoggingWorker.RunWorkerCompleted, AddressOf OnO2WorkCompleted
 
                             ' Set before RunWorkerAsync because RunO2SensorTests checks this
                             ' state on every loop pass and stops reading once it changes.
                             ProgramStatus = AppUtilities.AppState.O2SensorTesting
-                            SET_STATUS(True)
+                            ShowBusyStatus(True)
                             LoggingWorker.RunWorkerAsync()
                             Me.O2SensorTestReadButton.Text = "Cancel"
                         End If
@@ -663,8 +659,7 @@ Partial Public Class frmMain
 
     Private Sub OnO2WorkDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Try
-            Dim bw As BackgroundWorker = sender
-            RunO2SensorTests(bw, e)
+            RunO2SensorTests(CType(sender, BackgroundWorker), e)
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.40", True)
         End Try
@@ -701,7 +696,7 @@ Partial Public Class frmMain
                 If (ProgramStatus = AppUtilities.AppState.O2SensorTesting) AndAlso Not bw.CancellationPending Then
 
                     ' The grid and the sensor list are read on the window's thread, outside the
-                    ' reader's lock, and written there through g_o2SensorUpdateValue.
+                    ' reader's lock, and written there through SetGridCellText.
                     Dim row As UltraGridRow = CType(Me.Invoke(New Func(Of Integer, UltraGridRow)(Function(i) O2SensorsGrid.Rows(i)), index - 1), UltraGridRow)
 
                     If CBool(Me.Invoke(New Func(Of Object)(Function() row.Cells("Supported").Value))) Then
@@ -715,19 +710,19 @@ Partial Public Class frmMain
                         ' An empty or missing unit is taken as no result, so the value is
                         ' blanked and the limits show "NA".
                         If (o2Sensor.Value_Unit IsNot Nothing) AndAlso (o2Sensor.Value_Unit.Length > 0) Then
-                            Me.g_o2SensorUpdateValue(row.Cells("Value"), CStr(o2Sensor.Value_Frame))
+                            Me.SetGridCellText(row.Cells("Value"), CStr(o2Sensor.Value_Frame))
                             ' When both limits are zero only the unit is shown. Otherwise the
                             ' cell reads min, max and unit, e.g. 0.1, 0.9 and "V" give "0.1 /
                             ' 0.9 V".
                             If (o2Sensor.Test_Min_Val = 0D) And (o2Sensor.Test_Max_Val = 0D) Then
-                                Me.g_o2SensorUpdateValue(row.Cells("MinMaxLimits"), o2Sensor.Value_Unit)
+                                Me.SetGridCellText(row.Cells("MinMaxLimits"), o2Sensor.Value_Unit)
                             Else
-                                Me.g_o2SensorUpdateValue(row.Cells("MinMaxLimits"), String.Format("{0} / {1} {2}", o2Sensor.Test_Min_Val, o2Sensor.Test_Max_Val, o2Sensor.Value_Unit))
+                                Me.SetGridCellText(row.Cells("MinMaxLimits"), String.Format("{0} / {1} {2}", o2Sensor.Test_Min_Val, o2Sensor.Test_Max_Val, o2Sensor.Value_Unit))
                             End If
 
                         Else
-                            Me.g_o2SensorUpdateValue(row.Cells("Value"), "")
-                            Me.g_o2SensorUpdateValue(row.Cells("MinMaxLimits"), "NA")
+                            Me.SetGridCellText(row.Cells("Value"), "")
+                            Me.SetGridCellText(row.Cells("MinMaxLimits"), "NA")
                         End If
 
                     End If
@@ -778,7 +773,7 @@ Partial Public Class frmMain
     ''' True when the tests can be read now: the worker they run on is not busy with a quarter-mile
     ''' or dyno run.
     ''' </summary>
-    Private Function g_ReadAllO2Sensors() As Boolean
+    Private Function CanReadO2Sensors() As Boolean
         Return Not LoggingWorker.IsBusy
     End Function
 
@@ -786,14 +781,14 @@ Partial Public Class frmMain
     ''' Shows the status bar busy while a run goes on; the next program status shown puts its plain
     ''' text back.
     ''' </summary>
-    Private Sub SET_STATUS(ByVal _Busy As Boolean)
+    Private Sub ShowBusyStatus(ByVal _Busy As Boolean)
         If _Busy Then
             StatusBar.Panels("ProgramStatus").Style = UltraWinStatusBar.PanelStyle.Marquee
             StatusBar.Panels("ProgramStatus").MarqueeInfo.Start()
         End If
     End Sub
 
-    Private Sub OnDiagnosticsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFrameReadButton.Click
+    Private Sub OnFreezeFrameReadClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreezeFrameReadButton.Click
         ReadFreezeFrame()
     End Sub
 

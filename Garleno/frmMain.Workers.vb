@@ -75,7 +75,7 @@ Partial Public Class frmMain
             Dim lVehicleDistance As Single = 0
             Dim lPidData As ScaledPid = Nothing
             Dim lVehicleSpeed As Single = 0
-            Dim lVehicleSpeedOffset As Integer = 0
+            Dim lElapsedInterval As Integer = 0
             Dim lTimeOffset As Integer = 0
             Dim l60Recorded As Boolean = False
             ' These flags make each split be written once, on the first sample that crosses its
@@ -90,7 +90,7 @@ Partial Public Class frmMain
                 'Service the request
                 SyncLock AppUtilities.ActiveReader
                     lPidData = CType(AppUtilities.ActiveReader.ReadCurrentPid(13S), ScaledPid)
-                    lVehicleSpeed = UnitConverter.ConvertValue(lPidData.UnitOfMeasureDefault, CSng(CType(lPidData, ObdRequest).Value), lPidData.ConversionType)
+                    lVehicleSpeed = UnitConverter.ConvertValue(lPidData.UnitOfMeasureDefault, CSng(lPidData.Value), lPidData.ConversionType)
                 End SyncLock
 
                 'Start the stop watch immediately upon the vehicle moving
@@ -106,7 +106,7 @@ Partial Public Class frmMain
 
                 'Determine the ellapsed time since the last given program
                 'cycle.
-                lVehicleSpeedOffset = lStopwatch.ElapsedMilliseconds - lTimeOffset
+                lElapsedInterval = lStopwatch.ElapsedMilliseconds - lTimeOffset
 
                 'Log the time-offset 
                 lTimeOffset = lStopwatch.ElapsedMilliseconds
@@ -114,7 +114,7 @@ Partial Public Class frmMain
                 'Accumulate the distance traveled. The accuracy of the quarter mile
                 'timer will improve with more accurate speed PID readings from the
                 'ECU.
-                lVehicleDistance += UnitConverter.ConvertDistance(lVehicleSpeed, lPidData.UnitOfMeasureDefault, lVehicleSpeedOffset)
+                lVehicleDistance += UnitConverter.ConvertDistance(lVehicleSpeed, lPidData.UnitOfMeasureDefault, lElapsedInterval)
 
                 'Determine if a speed of 60 was reached
                 If l60Recorded = False AndAlso _
@@ -249,7 +249,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Bound to DynoStartButton; each click either starts a dyno run or cancels the running one.
     ''' </summary>
-    Private Sub OnQuarterMileStartClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles DynoStartButton.Click
+    Private Sub OnDynoStartClick(ByVal _sender As Object, ByVal _e As EventArgs) Handles DynoStartButton.Click
 
         ToggleDynoTest()
 
@@ -329,8 +329,7 @@ Partial Public Class frmMain
 
             ' The sender of DoWork is the worker that raised it, which RunDynoTest polls for
             ' cancellation.
-            Dim lBw As BackgroundWorker = CType(_Sender, BackgroundWorker)
-            RunDynoTest(lBw, _Event)
+            RunDynoTest(CType(_Sender, BackgroundWorker), _Event)
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.64", True)
         End Try
@@ -370,10 +369,10 @@ Partial Public Class frmMain
     Private Sub RunDynoTest(ByVal _Worker As BackgroundWorker, ByVal _Event As System.ComponentModel.DoWorkEventArgs)
 
         Dim lStopwatch As New Stopwatch
-        Dim lVehicleHorsepowerOffset As Single = 0
-        Dim lHorsepowerOffset As Integer
+        Dim lLastVehicleSpeed As Single = 0
+        Dim lElapsedInterval As Integer
         Dim lTimeOffset As Integer = 0
-        Dim lVehicleHorsepower As Single = 0
+        Dim lVehicleDistance As Single = 0
         Dim lEngineRpm As Double
         Dim lRecordedEngineRpm As Double = 0
         Dim lVehicleSpeedMeasurements As UnitConverter.UnitSystem
@@ -409,7 +408,7 @@ Partial Public Class frmMain
                 SyncLock AppUtilities.ActiveReader
 
                     ' Only compared with zero, so the raw value is used without unit conversion.
-                    lVehicleSpeed = CSng(CType(AppUtilities.ActiveReader.ReadCurrentPid(13S), ObdRequest).Value)
+                    lVehicleSpeed = CSng(AppUtilities.ActiveReader.ReadCurrentPid(13S).Value)
                 End SyncLock
 
                 If lVehicleSpeed = 0 Then
@@ -438,7 +437,7 @@ Partial Public Class frmMain
                     'Service the request
                     SyncLock AppUtilities.ActiveReader
 
-                        lEngineRpm = CDbl(CType(AppUtilities.ActiveReader.ReadCurrentPid(12S), ObdRequest).Value)
+                        lEngineRpm = CDbl(AppUtilities.ActiveReader.ReadCurrentPid(12S).Value)
                     End SyncLock
 
                     ' lRecordedEngineRpm only ever rises. A zero or lower reading keeps the
@@ -453,28 +452,28 @@ Partial Public Class frmMain
                     'Service the request
                     SyncLock AppUtilities.ActiveReader
 
-                        lVehicleSpeed = UnitConverter.ConvertValue(UnitConverter.UnitSystem.Standard, CSng(CType(AppUtilities.ActiveReader.ReadCurrentPid(13S), ObdRequest).Value), UnitConverter.MeasureKind.Speed)
+                        lVehicleSpeed = UnitConverter.ConvertValue(UnitConverter.UnitSystem.Standard, CSng(AppUtilities.ActiveReader.ReadCurrentPid(13S).Value), UnitConverter.MeasureKind.Speed)
                     End SyncLock
 
                     ' A sample is used only if speed has not dropped below the last accepted one.
                     ' Equal speed continues, and any drop sets speed to 0, which ends the loop.
-                    If lVehicleSpeed >= lVehicleHorsepowerOffset Then
+                    If lVehicleSpeed >= lLastVehicleSpeed Then
 
                         'Determine the ellapsed time since the last given program
                         'cycle.
-                        lHorsepowerOffset = lStopwatch.ElapsedMilliseconds - lTimeOffset
+                        lElapsedInterval = lStopwatch.ElapsedMilliseconds - lTimeOffset
 
                         'Log the time-offset 
                         lTimeOffset = lStopwatch.ElapsedMilliseconds
 
                         'Update last speed measurement
-                        lVehicleHorsepowerOffset = lVehicleSpeed
+                        lLastVehicleSpeed = lVehicleSpeed
 
                         'Accumulate the distance traveled (the speed is in MPH here).
-                        lVehicleHorsepower += UnitConverter.ConvertDistance(lVehicleSpeed, UnitConverter.UnitSystem.Standard, lHorsepowerOffset)
+                        lVehicleDistance += UnitConverter.ConvertDistance(lVehicleSpeed, UnitConverter.UnitSystem.Standard, lElapsedInterval)
 
                         'Calculate dyno measurement
-                        Dim lDyno As UnitConverter.TorqueResult = UnitConverter.CalculateTorque(lVehicleHorsepower, _
+                        Dim lDyno As UnitConverter.TorqueResult = UnitConverter.CalculateTorque(lVehicleDistance, _
                                                                                         lTimeOffset / 1000, _
                                                                                         lVehicleWeight, _
                                                                                         lTireWidthInMillimeters, _
@@ -584,13 +583,13 @@ Partial Public Class frmMain
     Private Sub LoadVehicleData()
 
         ' Without a loaded profile the dyno fields keep their current values.
-        If SessionInfo IsNot Nothing Then
+        If Vehicle IsNot Nothing Then
 
-            DynoWeightEditor.Value = SessionInfo.VehicleWeight
-            DynoWeightUnitCombo.Text = SessionInfo.VehicleWeightMeasurement
-            TireWidthTextBox.Text = CStr(SessionInfo.VehicleTireWidth)
-            AspectRatioTextBox.Text = CStr(SessionInfo.VehicleAspectRatio)
-            WheelDiameterTextBox.Text = CStr(SessionInfo.VehicleTireDiameter)
+            DynoWeightEditor.Value = Vehicle.VehicleWeight
+            DynoWeightUnitCombo.Text = Vehicle.VehicleWeightMeasurement
+            TireWidthTextBox.Text = CStr(Vehicle.VehicleTireWidth)
+            AspectRatioTextBox.Text = CStr(Vehicle.VehicleAspectRatio)
+            WheelDiameterTextBox.Text = CStr(Vehicle.VehicleTireDiameter)
         End If
 
     End Sub
@@ -605,8 +604,8 @@ Partial Public Class frmMain
 
             ' CInt of an empty editor (Nothing) gives 0, so clearing the field saves a weight of
             ' 0.
-            SessionInfo.VehicleWeight = CInt(DynoWeightEditor.Value)
-            SessionInfo.SaveToXml()
+            Vehicle.VehicleWeight = CInt(DynoWeightEditor.Value)
+            Vehicle.SaveToXml()
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.67", True)
         End Try
@@ -621,8 +620,8 @@ Partial Public Class frmMain
 
         Try
 
-            SessionInfo.VehicleWeightMeasurement = DynoWeightUnitCombo.Text
-            SessionInfo.SaveToXml()
+            Vehicle.VehicleWeightMeasurement = DynoWeightUnitCombo.Text
+            Vehicle.SaveToXml()
         Catch ex As Exception
             AppUtilities.LogException(ex, "19.68", True)
         End Try
@@ -639,10 +638,10 @@ Partial Public Class frmMain
 
             ' Passing the property ByRef makes VB copy TryParse's result back. A failed parse
             ' therefore also sets VehicleTireWidth to 0, but that value is not saved here.
-            If Integer.TryParse(TireWidthTextBox.Text, SessionInfo.VehicleTireWidth) = True Then
+            If Integer.TryParse(TireWidthTextBox.Text, Vehicle.VehicleTireWidth) = True Then
 
                 'Save new tire width settings
-                SessionInfo.SaveToXml()
+                Vehicle.SaveToXml()
             Else
 
                 'Ignore entry and set to default
@@ -664,10 +663,10 @@ Partial Public Class frmMain
 
             ' As with tire width, a failed parse leaves VehicleAspectRatio at 0 in memory,
             ' unsaved.
-            If Integer.TryParse(AspectRatioTextBox.Text, SessionInfo.VehicleAspectRatio) = True Then
+            If Integer.TryParse(AspectRatioTextBox.Text, Vehicle.VehicleAspectRatio) = True Then
 
                 'Save new tire Ratio settings
-                SessionInfo.SaveToXml()
+                Vehicle.SaveToXml()
             Else
 
                 'Ignore entry and set to default
@@ -689,10 +688,10 @@ Partial Public Class frmMain
 
             ' As with tire width, a failed parse leaves VehicleTireDiameter at 0 in memory,
             ' unsaved.
-            If Integer.TryParse(WheelDiameterTextBox.Text, SessionInfo.VehicleTireDiameter) = True Then
+            If Integer.TryParse(WheelDiameterTextBox.Text, Vehicle.VehicleTireDiameter) = True Then
 
                 'Save new tire diameter settings
-                SessionInfo.SaveToXml()
+                Vehicle.SaveToXml()
             Else
 
                 'Ignore entry and set to default
@@ -829,30 +828,30 @@ Partial Public Class frmMain
             Dim lTicks As Long
             Dim lTimeStamp As String
 
-            ' Index 1 gives the raw file time, 2 the file-time ticks since ElapsedTicks, and 3 the
+            ' Index 1 gives the raw file time, 2 the file-time ticks since DataLogStartTime, and 3 the
             ' same interval in seconds. Any other index gives the local date/time text.
             Select Case DataLogTimeStampCombo.SelectedIndex
 
-                Case 1
+                Case UnitConverter.TimeStampMode.FileDateTime
 
                     lTs = Now
                     lTicks = lTs.ToFileTime
                     lTimeStamp = lTicks.ToString
                     Exit Select
 
-                Case 2
+                Case UnitConverter.TimeStampMode.TickOffset100ns
 
                     lTs = Now
-                    lTimeStamp = CStr(lTs.ToFileTime - ElapsedTicks)
+                    lTimeStamp = CStr(lTs.ToFileTime - DataLogStartTime)
                     Exit Select
 
-                Case 3
+                Case UnitConverter.TimeStampMode.TickOffset1s
 
                     'File times are measured in 100-nanosecond intervals.
                     'This equates to 1/10,000,000th of one second 
                     lTs = Now
                     ' For example, a difference of 25,000,000 ticks is written as 2.5.
-                    lTimeStamp = CStr((lTs.ToFileTime - ElapsedTicks) / 10000000.0)
+                    lTimeStamp = CStr((lTs.ToFileTime - DataLogStartTime) / 10000000.0)
                     Exit Select
 
                 Case Else
@@ -900,7 +899,7 @@ Partial Public Class frmMain
     '''
     Private Sub OnDataLogDirectFileChanged(ByVal _Sender As Object, ByVal _Event As System.EventArgs) Handles DirectFileCheck.CheckedChanged
 
-        IsDataLogging = DirectFileCheck.Checked
+        IsDirectFileLog = DirectFileCheck.Checked
 
     End Sub
 
@@ -1091,9 +1090,9 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub g_o2SensorUpdateValue(ByVal _Cell As UltraGridCell, ByVal _Value As String)
+    Private Sub SetGridCellText(ByVal _Cell As UltraGridCell, ByVal _Value As String)
         If Me.InvokeRequired Then
-            Me.Invoke(New GridCellTextHandler(AddressOf g_o2SensorUpdateValue), _Cell, _Value)
+            Me.Invoke(New GridCellTextHandler(AddressOf SetGridCellText), _Cell, _Value)
         Else
             _Cell.Value = _Value
         End If
@@ -1109,7 +1108,7 @@ Partial Public Class frmMain
     ''' reading on the window's thread. A paused scan waits; any other state (ready, a quarter-mile,
     ''' dyno or O2 run, a connection closing, exit) ends it.
     ''' </summary>
-    Private Sub m_backgroundWorkerDisplayPort_DoWork(ByVal _Sender As Object, ByVal _Event As DoWorkEventArgs)
+    Private Sub RunPidScan(ByVal _Sender As Object, ByVal _Event As DoWorkEventArgs)
 
         Dim lWorker As BackgroundWorker = CType(_Sender, BackgroundWorker)
         Try
@@ -1151,7 +1150,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' A log written straight to a file is closed once the scan has ended.
     ''' </summary>
-    Private Sub m_backgroundWorkerDisplayPort_RunWorkerCompleted(ByVal _Sender As Object, ByVal _Event As RunWorkerCompletedEventArgs)
+    Private Sub OnPidScanCompleted(ByVal _Sender As Object, ByVal _Event As RunWorkerCompletedEventArgs)
 
         CloseDataLog()
 
@@ -1244,8 +1243,8 @@ Partial Public Class frmMain
                     If Not lLogging Then
                         ' A new log: its time stamps count from now, and one written straight to
                         ' a file asks for the file first.
-                        ElapsedTicks = Now.ToFileTime
-                        If IsDataLogging Then ConnectToDataLog()
+                        DataLogStartTime = Now.ToFileTime
+                        If IsDirectFileLog Then ConnectToDataLog()
                     End If
                     ProgramStatus = AppUtilities.AppState.ScanningPIDsDataLog
                 Case "mnuScanPause"

@@ -169,9 +169,9 @@ Partial Public Class frmMain
     ''' </summary>
     Private OpenTabPages As List(Of UltraTabPageControl) = New List(Of UltraTabPageControl)()
 
-    Private PrimaryConnection As TabView
-    Private SecondaryConnection As TabView
-    Private SessionInfo As VehicleProfile
+    Private GaugesLayout As TabView
+    Private ChartsLayout As TabView
+    Private Vehicle As VehicleProfile
 
     ''' <summary>
     ''' Created at declaration, so lines can be appended without first checking for Nothing.
@@ -189,21 +189,21 @@ Partial Public Class frmMain
 
     Private LogWriter As StreamWriter
 
-    Private ElapsedTicks As Long
+    Private DataLogStartTime As Long
 
-    Private DeviceAdapter As New RectTracker
+    Private SelectionTracker As New RectTracker
 
     ''' <summary>
     ''' These flags all start False. Each one must be set and cleared by the code that starts
     ''' and stops the matching activity.
     ''' </summary>
-    Private IsDataLogging As Boolean = False
+    Private IsDirectFileLog As Boolean = False
     Private IsClosing As Boolean = False
     Private IsOpening As Boolean = False
     ''' <summary>
     ''' Starts at Unknown until a unit system is chosen.
     ''' </summary>
-    Private OperatingState As UnitConverter.UnitSystem = UnitConverter.UnitSystem.Unknown
+    Private CurrentUnitSystem As UnitConverter.UnitSystem = UnitConverter.UnitSystem.Unknown
     Private IsQuarterMileRunning As Boolean = False
     ''' <summary>
     ''' Defaults to True, so all PIDs are shown unless this is cleared.
@@ -221,7 +221,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Starts at Unknown until a time-stamp mode is chosen.
     ''' </summary>
-    Private ActiveScanMode As UnitConverter.TimeStampMode = UnitConverter.TimeStampMode.Unknown
+    Private CurrentTimeStampMode As UnitConverter.TimeStampMode = UnitConverter.TimeStampMode.Unknown
 
 #End Region
 
