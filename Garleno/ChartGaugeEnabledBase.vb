@@ -30,7 +30,7 @@ Friend Class ChartGaugeEnabledBase
 #Region "Variables"
 
     Private _FileName As String = String.Empty
-    Private _Appearance As UnitConverter.UnitSystem
+    Private _MeasurementType As UnitConverter.UnitSystem
     ''' <summary>
     ''' Keys are kept sorted, so Values and PIDsList follow key order. Adding a key that is
     ''' already present throws.
@@ -142,7 +142,7 @@ Friend Class ChartGaugeEnabledBase
             If _FileName = String.Empty Then
                 ' {0} is filled in by String.Format below, so LayoutFileNameBase must not
                 ' contain braces or Format throws.
-                Dim layoutFileName As String = AppUtilities.GetDataPath("Templates", Me.LayoutFileNameBase & "_{0}" & ".dmt")
+                Dim layoutFileName As String = AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, Me.LayoutFileNameBase & "_{0}" & AppUtilities.DmtFileExtension)
                 Dim i As Integer = 1
                 While File.Exists(String.Format(layoutFileName, i))
                     i += 1
@@ -161,10 +161,10 @@ Friend Class ChartGaugeEnabledBase
 
     Friend Property MeasurementType() As UnitConverter.UnitSystem
         Get
-            Return _Appearance
+            Return _MeasurementType
         End Get
         Set(ByVal value As UnitConverter.UnitSystem)
-            _Appearance = value
+            _MeasurementType = value
         End Set
     End Property
 
@@ -318,10 +318,10 @@ Friend Class ChartGaugeEnabledBase
         ''' </summary>
         Friend Shared Function IsMatchingTemplate(ByVal _Template As String, ByVal _ItemType As String) As Boolean
 
-            If _Template.ToLower.EndsWith(".dmt") AndAlso IO.File.Exists(_Template) Then
-                Dim tpltmptinfo As New TemplateInfo(_Template)
-                If tpltmptinfo.ItemType.Length > 0 Then
-                    If tpltmptinfo.ItemType = _ItemType Then
+            If _Template.ToLower.EndsWith(AppUtilities.DmtFileExtension) AndAlso IO.File.Exists(_Template) Then
+                Dim info As New TemplateInfo(_Template)
+                If info.ItemType.Length > 0 Then
+                    If info.ItemType = _ItemType Then
                         Return True
                     Else
                         Return False
@@ -353,7 +353,7 @@ Friend Class ChartGaugeEnabledBase
     ''' <summary>
     ''' Also fires when SetItemEnabled sets Checked from code.
     ''' </summary>
-    Private Sub EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkEnabled.CheckedChanged
+    Private Sub chkEnabled_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkEnabled.CheckedChanged
 
         Me.ItemEnabled = Me.chkEnabled.Checked
 

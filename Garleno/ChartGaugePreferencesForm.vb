@@ -36,13 +36,13 @@ Partial Friend Class ChartGaugePreferencesForm
         ' back through outputControl. A control that is neither ucChart nor ucGauge gets neither tab set
         ' up.
         If TypeOf _Control Is ucChart Then
-            AddHandlers()
+            ShowChart()
             tcMain.Tabs("Gauge").Enabled = False
             tcMain.Tabs("Gauge").Visible = False
             tcMain.SelectedTab = tcMain.Tabs("Chart")
         ElseIf TypeOf _Control Is ucGauge Then
             ' Only the first circular gauge is editable, so a gauge without one is turned away.
-            If CType(mControl, ucGauge).Appearance.CircularGauges.Count > 0 Then
+            If CType(mControl, ucGauge).GaugeControl.CircularGauges.Count > 0 Then
                 ShowGauge()
                 tcMain.Tabs("Chart").Enabled = False
                 tcMain.Tabs("Chart").Visible = False
@@ -72,7 +72,7 @@ Partial Friend Class ChartGaugePreferencesForm
     Private ReadOnly Property Chart() As Dundas.Charting.WinControl.Chart
         Get
             If TypeOf mControl Is ucChart Then
-                Return CType(mControl, ucChart).Appearance
+                Return CType(mControl, ucChart).ChartControl
             End If
             Return Nothing
         End Get
@@ -81,7 +81,7 @@ Partial Friend Class ChartGaugePreferencesForm
     Private ReadOnly Property Gauge() As Dundas.Gauges.WinControl.GaugeContainer
         Get
             If TypeOf mControl Is ucGauge Then
-                Return CType(mControl, ucGauge).Appearance
+                Return CType(mControl, ucGauge).GaugeControl
             End If
             Return Nothing
         End Get
@@ -94,8 +94,8 @@ Partial Friend Class ChartGaugePreferencesForm
     Private ReadOnly Property CircularGauge() As Dundas.Gauges.WinControl.CircularGauge
         Get
             If TypeOf mControl Is ucGauge Then
-                If CType(mControl, ucGauge).Appearance.CircularGauges.Count > 0 Then
-                    Return CType(mControl, ucGauge).Appearance.CircularGauges.Item(0)
+                If CType(mControl, ucGauge).GaugeControl.CircularGauges.Count > 0 Then
+                    Return CType(mControl, ucGauge).GaugeControl.CircularGauges.Item(0)
                 End If
             End If
             Return Nothing
@@ -105,8 +105,8 @@ Partial Friend Class ChartGaugePreferencesForm
     Private ReadOnly Property NumericIndicator() As Dundas.Gauges.WinControl.NumericIndicator
         Get
             If TypeOf mControl Is ucGauge Then
-                If CType(mControl, ucGauge).Appearance.NumericIndicators.Count > 0 Then
-                    Return CType(mControl, ucGauge).Appearance.NumericIndicators.Item(0)
+                If CType(mControl, ucGauge).GaugeControl.NumericIndicators.Count > 0 Then
+                    Return CType(mControl, ucGauge).GaugeControl.NumericIndicators.Item(0)
                 End If
             End If
             Return Nothing
@@ -159,7 +159,7 @@ Partial Friend Class ChartGaugePreferencesForm
 
     End Sub
 
-    Private Sub cbShowNotSupported_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMainShowNotSupported.CheckedChanged
+    Private Sub chkMainShowNotSupported_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMainShowNotSupported.CheckedChanged
         Using PIDTable As DataTable = ObdDevice.CreatePidTable()
             AppUtilities.ActiveReader.LoadSupportedPIDsIntoDataTable(PIDTable, Me.chkMainShowNotSupported.Checked, Nothing)
             ' Same copy rule as in LoadPIDs, since PIDTable is disposed on exit.
@@ -180,11 +180,11 @@ Partial Friend Class ChartGaugePreferencesForm
 #Region "General"
 
     ''' <summary>
-    ''' Despite its name, this loads the clone's chart settings into the chart tabs. Setting each
+    ''' Hosts the clone as the live preview and loads its chart settings into the chart tabs. Setting each
     ''' control raises its changed event, whose handler writes the same value back to the chart, so
     ''' the clone must already be in mControl.
     ''' </summary>
-    Private Sub AddHandlers()
+    Private Sub ShowChart()
 
         Try
 
@@ -199,7 +199,7 @@ Partial Friend Class ChartGaugePreferencesForm
             Me.ucChartTitleAlignment.EnumType = GetType(System.Drawing.ContentAlignment)
 
             ' The clone is hosted here as the live preview, so every handler change shows at once.
-            Me.pnlChart.Controls.Add(CType(Me.mControl, Global.System.Windows.Forms.Control))
+            Me.pnlChart.Controls.Add(Me.mControl)
             Me.mControl.Dock = DockStyle.Fill
 
             With Me.Chart
@@ -279,7 +279,7 @@ Partial Friend Class ChartGaugePreferencesForm
 
     End Sub
 
-    Private Sub ColorChanges(ByVal _Color As System.Drawing.Color) Handles UcColorChartSeries.ColorChanged
+    Private Sub UcColorChartSeries_ColorSelected(ByVal _Color As System.Drawing.Color) Handles UcColorChartSeries.ColorChanged
         Me.Chart.Series.Item(0).Color = _Color
     End Sub
 
@@ -458,7 +458,7 @@ Partial Friend Class ChartGaugePreferencesForm
             Me.ucGaugeBackFrameHatching.EnumType = GetType(Dundas.Gauges.WinControl.GaugeHatchStyle)
 
             ' The clone is hosted here as the live preview.
-            Me.pnlGauge.Controls.Add(CType(Me.mControl, Global.System.Windows.Forms.Control))
+            Me.pnlGauge.Controls.Add(Me.mControl)
             Me.mControl.Location = New System.Drawing.Point(0, 0)
 
             ' Widens the form by however much the gauge exceeds the preview panel. A 400-wide
@@ -606,7 +606,7 @@ Partial Friend Class ChartGaugePreferencesForm
     ''' Bound to the back-frame End Color picker; it sets the frame gradient end colour, not the
     ''' border.
     ''' </summary>
-    Private Sub ucBorderColor_ColorSelected(ByVal _color As System.Drawing.Color) Handles ucGaugeBackFrameEndColor.ColorChanged
+    Private Sub ucGaugeBackFrameEndColor_ColorSelected(ByVal _color As System.Drawing.Color) Handles ucGaugeBackFrameEndColor.ColorChanged
         Me.CircularGauge.BackFrame.FrameGradientEndColor = _color
     End Sub
 

@@ -527,8 +527,7 @@ Friend Class ElmAdapter
         Loop While (buffer Is Nothing OrElse buffer = String.Empty OrElse buffer.Contains("?")) AndAlso count <= 3
         If buffer Is Nothing OrElse buffer = String.Empty OrElse buffer.Contains("?") Then
           AppUtilities.LogMessage(String.Format("Invalid Response '{0}'.  Command: {1}  ExpectedBytes: {2}  PIDOffset: {3}", buffer, _Command, _ExpectedDataBytes, _PIDOffsetZB), "114.7.1", False)
-          parsePacket = Nothing
-          Exit Function
+          Return Nothing
         End If
       End If
 
@@ -958,13 +957,11 @@ Friend Class ElmAdapter
     ' _ByteNum is 1-indexed
     ' Return 0 on error.
     Try
-      Dim returnValue As Byte = 0
       ' Group n starts at character (n-1)*3, e.g. byte 3 is Substring(6, 2). A line too short
       ' for the group gives 0. When a parse fails, the function ends without a Return and so
       ' also gives 0.
       If StringSource.Length >= _ByteNum * 3 - 1 Then
-        returnValue = Convert.ToByte(StringSource.ToUpper.Substring((_ByteNum * 3) - 3, 2).Trim, 16)
-        Return returnValue
+        Return Convert.ToByte(StringSource.ToUpper.Substring((_ByteNum * 3) - 3, 2).Trim, 16)
       Else
         AppUtilities.LogMessage(String.Format("   **** Unexpected ELM data: ('{0}')  ByteNo: {1}", StringSource, _ByteNum), "114.13.1", False)
         Return 0

@@ -19,7 +19,7 @@ Partial Class FontPickerControl
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
-        Me.btnChartPointFont = New Infragistics.Win.Misc.UltraButton
+        Me.btnFont = New Infragistics.Win.Misc.UltraButton
         Me.txtFont = New Infragistics.Win.UltraWinEditors.UltraTextEditor
         Me.FontDialog1 = New System.Windows.Forms.FontDialog
         Me.gbFont = New Infragistics.Win.Misc.UltraGroupBox
@@ -28,17 +28,17 @@ Partial Class FontPickerControl
         Me.gbFont.SuspendLayout()
         Me.SuspendLayout()
         '
-        'btnChartPointFont
+        'btnFont
         '
         Appearance1.FontData.BoldAsString = "True"
         Appearance1.TextVAlignAsString = "Middle"
-        Me.btnChartPointFont.Appearance = Appearance1
-        Me.btnChartPointFont.Dock = System.Windows.Forms.DockStyle.Right
-        Me.btnChartPointFont.Location = New System.Drawing.Point(205, 16)
-        Me.btnChartPointFont.Name = "btnChartPointFont"
-        Me.btnChartPointFont.Size = New System.Drawing.Size(40, 22)
-        Me.btnChartPointFont.TabIndex = 1
-        Me.btnChartPointFont.Text = "..."
+        Me.btnFont.Appearance = Appearance1
+        Me.btnFont.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnFont.Location = New System.Drawing.Point(205, 16)
+        Me.btnFont.Name = "btnFont"
+        Me.btnFont.Size = New System.Drawing.Size(40, 22)
+        Me.btnFont.TabIndex = 1
+        Me.btnFont.Text = "..."
         '
         'txtFont
         '
@@ -52,7 +52,7 @@ Partial Class FontPickerControl
         'gbFont
         '
         Me.gbFont.Controls.Add(Me.txtFont)
-        Me.gbFont.Controls.Add(Me.btnChartPointFont)
+        Me.gbFont.Controls.Add(Me.btnFont)
         Me.gbFont.Dock = System.Windows.Forms.DockStyle.Fill
         Me.gbFont.Location = New System.Drawing.Point(0, 0)
         Me.gbFont.Margin = New System.Windows.Forms.Padding(0)
@@ -75,7 +75,7 @@ Partial Class FontPickerControl
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents btnChartPointFont As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnFont As Infragistics.Win.Misc.UltraButton
     Friend WithEvents txtFont As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents FontDialog1 As System.Windows.Forms.FontDialog
     Friend WithEvents gbFont As Infragistics.Win.Misc.UltraGroupBox

@@ -39,7 +39,7 @@ Friend Class FontPickerControl
 
 #Region "Event Handlers"
 
-    Private Sub btnChartPointFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChartPointFont.Click
+    Private Sub btnFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFont.Click
 
         ' Opens the dialog on the current font. Without one, the dialog keeps whatever font it
         ' last had.
@@ -69,12 +69,12 @@ Friend Class FontPickerControl
 
 #Region "UserControl_Load"
 
-    Private Sub ucFont_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FontPickerControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Fixes the docked button to the text box height so it does not stretch to the group box
         ' height.
-        Me.btnChartPointFont.MaximumSize = New System.Drawing.Size(Me.btnChartPointFont.Width, Me.txtFont.Height)
-        Me.btnChartPointFont.MinimumSize = Me.btnChartPointFont.MaximumSize
+        Me.btnFont.MaximumSize = New System.Drawing.Size(Me.btnFont.Width, Me.txtFont.Height)
+        Me.btnFont.MinimumSize = Me.btnFont.MaximumSize
 
     End Sub
 

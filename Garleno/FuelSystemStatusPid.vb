@@ -40,7 +40,7 @@ Partial Friend Class FuelSystemStatusPid
         myIndex = CByte(8 - myReturn.IndexOf("1"))
 
         ' Indices beyond the end of the array, such as 9 for b = 0, fall back to entry 0.
-        If myIndex < CByte(0) Or myIndex > FuelStatusStrings.Length - 1 Then
+        If myIndex < 0 Or myIndex > FuelStatusStrings.Length - 1 Then
             Return FuelStatusStrings(0) ' In the event of unmapped status
         Else
             Return FuelStatusStrings(myIndex)

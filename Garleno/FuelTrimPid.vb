@@ -128,7 +128,7 @@ Friend Class FuelTrimPid
                             ' A Byte minus the Integer 128 is computed as Integer, so bytes below
                             ' 128 give negative trims. Example: 0x80 gives 0, 0x00 gives -100,
                             ' 0xFF gives 99.22.
-                            CType(myPID, ScaledPid).Value = CSng((_Value(1) - 128) * (CSng(100) / CSng(128)))
+                            myPID.Value = CSng((_Value(1) - 128) * (CSng(100) / CSng(128)))
                         End If
                     Next
                 End If

@@ -96,20 +96,20 @@ Friend Class MidaToForm
                     udtFilePath = AppUtilities.LogWriter.LogFileName
                 Case eSessionUploadType.DataLog
                     udtFileDescription = "Data Log"
-                    udtFileExtension = ".csv"
-                    udtFolderPath = AppUtilities.GetDataPath("DataLogs", "")
+                    udtFileExtension = AppUtilities.CsvFileExtension
+                    udtFolderPath = AppUtilities.GetDataPath(AppUtilities.DataLogsFolder, "")
                 Case eSessionUploadType.Gauge
                     udtFileDescription = "Gauge"
-                    udtFileExtension = ".dmt"
-                    udtFolderPath = AppUtilities.GetDataPath("Templates", "")
+                    udtFileExtension = AppUtilities.DmtFileExtension
+                    udtFolderPath = AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, "")
                 Case eSessionUploadType.Chart
                     udtFileDescription = "Chart"
-                    udtFileExtension = ".dmt"
-                    udtFolderPath = AppUtilities.GetDataPath("Templates", "")
+                    udtFileExtension = AppUtilities.DmtFileExtension
+                    udtFolderPath = AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, "")
                 Case eSessionUploadType.SnapShot
                     udtFileDescription = "Snapshot"
-                    udtFileExtension = ".xml"
-                    udtFolderPath = AppUtilities.GetDataPath("SnapShots", "")
+                    udtFileExtension = AppUtilities.XmlFileExtension
+                    udtFolderPath = AppUtilities.GetDataPath(AppUtilities.SnapShotsFolder, "")
             End Select
             ' Every type except the application log picks its file here. Cancelling returns False,
             ' which the caller reports as a failed upload.
@@ -118,7 +118,7 @@ Friend Class MidaToForm
                     With ofd
                         .DefaultExt = udtFileExtension
                         ' For a data log this gives "Data Log (.csv)|*.csv".
-                        .Filter = String.Format("{0} ({1})|*{1}", udtFileDescription, udtFileExtension)
+                        .Filter = String.Format(AppUtilities.FileFilterFormat, udtFileDescription, udtFileExtension)
                         .InitialDirectory = udtFolderPath
                         .CheckFileExists = True
                         If .ShowDialog <> DialogResult.OK Then
@@ -133,12 +133,12 @@ Friend Class MidaToForm
             ' them apart.
             Select Case CInt(cboUploadType.Value)
                 Case eSessionUploadType.Chart
-                    If Not ChartGaugeEnabledBase.TemplateInfo.IsMatchingTemplate(udtFilePath, "ucChart") Then
+                    If Not ChartGaugeEnabledBase.TemplateInfo.IsMatchingTemplate(udtFilePath, AppUtilities.ChartControlName) Then
                         MessageBox.Show(String.Format("The selected File ({0}) does not appear to be the correct type.  Please try again.", udtFilePath), "Incorrect File Type", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End If
                 Case eSessionUploadType.Gauge
-                    If Not ChartGaugeEnabledBase.TemplateInfo.IsMatchingTemplate(udtFilePath, "ucGauge") Then
+                    If Not ChartGaugeEnabledBase.TemplateInfo.IsMatchingTemplate(udtFilePath, AppUtilities.GaugeControlName) Then
                         MessageBox.Show(String.Format("The selected File ({0}) does not appear to be the correct type.  Please try again.", udtFilePath), "Incorrect File Type", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End If

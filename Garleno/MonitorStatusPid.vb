@@ -319,7 +319,7 @@ Friend Class MonitorStatusPid
         Try
             ' First byte (A7 / DTC_CNT)
             ' Off/On bit is the MSB of The first byte
-            Me.MilOn = If(_Value(0) > 127, True, False)
+            Me.MilOn = _Value(0) > 127
 
             ' Number of DTCs stored is the 7 LSBs of the first byte
             Me.NumberOfFaults = CByte(_Value(0) + CInt(Me.MilOn) * 128)

@@ -169,7 +169,7 @@ Class ObdAdapter
                        ' 4 data bytes. An exception leaves whichever status was reached last.
                        If WriteCommand(CommandCode.Read_chip_ident_of_mOByDic) Then
                            strReturn = String.Format("{0} found and OBDII communication NOT established.", DisplayName)
-                           Dim bytesReceived() As Byte = ExecuteCommand(ScanCommand.RequestCurrentDiagnosticData, CByte(&H0), CByte(&H4))
+                           Dim bytesReceived() As Byte = ExecuteCommand(ScanCommand.RequestCurrentDiagnosticData, 0, 4)
                            If bytesReceived IsNot Nothing AndAlso bytesReceived.Length > 0 Then strReturn = String.Format("{0} found and working.", DisplayName)
                        End If
                    Catch ex As Exception
@@ -633,8 +633,8 @@ Class ObdAdapter
                                       ExpectedDataBytes.ToString, _
                                       PIDOffset.ToString), _
                         ModuleCode & ".6", _
-                        CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
-                                  m_SerialReader.IsOpen, 1, 0)))
+                        Not m_SerialReader Is Nothing AndAlso _
+                                  m_SerialReader.IsOpen)
            End Try
 
            Return bytesDataOnly
@@ -842,8 +842,8 @@ Class ObdAdapter
                                       UnitConverter.FormatHexBytes(b, True), _
                                       UnitConverter.FormatHexBytes(b1, True)), _
                         ModuleCode & ".7", _
-                        CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
-                                  m_SerialReader.IsOpen, 1, 0)))
+                        Not m_SerialReader Is Nothing AndAlso _
+                                  m_SerialReader.IsOpen)
            End Try
 
            Return Nothing
@@ -855,10 +855,8 @@ Class ObdAdapter
 
            Try
                'Create some bytes to send to our connection.
-               Dim bytesToSend() As Byte = New Byte() {CByte(b)}
-
                'Use the helper function to send the bytes, and expect the proper output...
-               b1 = Me.m_SerialReader.SendData(bytesToSend, mReplyLengths(b))
+               b1 = Me.m_SerialReader.SendData(New Byte() {CByte(b)}, mReplyLengths(b))
 
                Return Me.ProcessCommandReturn(b, b1)
            Catch ex As Exception
@@ -871,8 +869,8 @@ Class ObdAdapter
                                           ex.ToString, b, _
                                           UnitConverter.FormatHexBytes(b1, True)), _
                             ModuleCode & ".8", _
-                             CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
-                                       m_SerialReader.IsOpen, 1, 0)))
+                             Not m_SerialReader Is Nothing AndAlso _
+                                       m_SerialReader.IsOpen)
                End If
            End Try
 
@@ -978,8 +976,8 @@ Class ObdAdapter
                                        ex.ToString, b, _
                                        UnitConverter.FormatHexBytes(b1, True)), _
                          ModuleCode & ".9", _
-                          CBool(IIf(Not m_SerialReader Is Nothing AndAlso _
-                                    m_SerialReader.IsOpen, 1, 0)))
+                          Not m_SerialReader Is Nothing AndAlso _
+                                    m_SerialReader.IsOpen)
            End Try
        End Function
 

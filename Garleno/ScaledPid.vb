@@ -240,7 +240,7 @@ Friend Class ScaledPid
     Public Overrides Function ToString() As String
         ' A Value of Nothing before the first reply renders as empty, so only the unit label, if
         ' any, is shown.
-        Return String.Format(Me.FormatString(Me.UnitOfMeasureDefault), CObj(Me.Value)) & Me.GetConcatUnitOfMeasure
+        Return String.Format(Me.FormatString(Me.UnitOfMeasureDefault), Me.Value) & Me.GetConcatUnitOfMeasure
     End Function
 
 

@@ -4,17 +4,15 @@ Friend Class StandardMessageDialog
     ''' Blocks until closed; with no form given, no explicit owner is passed.
     ''' </summary>
     Friend Shared Sub ShowMessage(ByVal _Message As String, ByVal _Location As String, Optional ByVal _Form As Form = Nothing)
-        Dim msgbox As New StandardMessageDialog(_Message, _Location)
-        msgbox.ShowDialog(_Form)
-        msgbox.Dispose()
-        msgbox = Nothing
+        Dim dialog As New StandardMessageDialog(_Message, _Location)
+        dialog.ShowDialog(_Form)
+        dialog.Dispose()
     End Sub
 
     Friend Shared Sub ShowException(ByVal _Ex As Exception, ByVal _Location As String, Optional ByVal _Form As Form = Nothing)
-        Dim msgbox As New StandardMessageDialog(_Ex, _Location)
-        msgbox.ShowDialog(_Form)
-        msgbox.Dispose()
-        msgbox = Nothing
+        Dim dialog As New StandardMessageDialog(_Ex, _Location)
+        dialog.ShowDialog(_Form)
+        dialog.Dispose()
     End Sub
 
 

@@ -14,13 +14,13 @@ Friend Class UploadClient
     Friend Event Progress As ProgressHandler
     Friend Event StatusChanged As StatusHandler
 
-    Private mobj_DWS As MidaTo.clsGarlenoWS
+    Private mobj_WebService As MidaTo.clsGarlenoWS
 
     Friend Sub New()
         Try
-            ' If this fails, the error is only logged and mobj_DWS stays Nothing, so each
+            ' If this fails, the error is only logged and mobj_WebService stays Nothing, so each
             ' later call fails inside its own error handling.
-            Me.mobj_DWS = New MidaTo.clsGarlenoWS
+            Me.mobj_WebService = New MidaTo.clsGarlenoWS
         Catch ex As Exception
             AppUtilities.LogException(ex, ModuleCode & ".2", True)
         End Try
@@ -32,7 +32,7 @@ Friend Class UploadClient
     ''' </summary>
     Private Function BeginSessionUpload(ByVal px_SessionUploadType As MidaTo.eSessionUploadType, ByVal ppnt_SessionInfo As MidaTo.PackageInfo, ByVal pint_SessionID As Integer, ByVal pstr_VIN As String, ByVal pstr_VehMake As String, ByVal pstr_VehYear As String) As Guid
         Try
-            Return Me.mobj_DWS.BeginSessionUpload( _
+            Return Me.mobj_WebService.BeginSessionUpload( _
                 px_SessionUploadType, _
                 pstr_VIN, _
                 pstr_VehMake, _
@@ -46,7 +46,7 @@ Friend Class UploadClient
 
     Private Sub EndSessionUpload(ByVal ppt_UploadID As Guid)
         Try
-            Me.mobj_DWS.EndSessionUpload(ppt_UploadID)
+            Me.mobj_WebService.EndSessionUpload(ppt_UploadID)
         Catch ex As Exception
             AppUtilities.LogException(ex, ModuleCode & ".3", True)
         End Try
@@ -54,7 +54,7 @@ Friend Class UploadClient
 
     Friend Function TestConnection() As Boolean
         Try
-            Me.mobj_DWS.Ping()
+            Me.mobj_WebService.Ping()
             Return True
         Catch ex As Exception
             AppUtilities.LogException(ex, ModuleCode & ".1", True)
@@ -114,7 +114,7 @@ Friend Class UploadClient
                 ppbtA_FileChunk = ReadChunk(pstr_FileName, pint_ChunkOffset, pint_Chunk)
                 ' The length sent is the requested one, not the array length. The two agree
                 ' only when ReadChunk read every byte asked for.
-                mobj_DWS.AppendChunk(pptID_Upload, ppbtA_FileChunk, pint_ChunkOffset, pint_Chunk)
+                mobj_WebService.AppendChunk(pptID_Upload, ppbtA_FileChunk, pint_ChunkOffset, pint_Chunk)
 
                 pint_ChunkOffset += pint_Chunk
             End While
@@ -122,7 +122,7 @@ Friend Class UploadClient
             ' Both sides are compared as BitConverter text: uppercase hex pairs joined by
             ' dashes. EndSessionUpload runs on a match and on a mismatch, but not after an
             ' exception.
-            If CreateHash16(pstr_FileName) = mobj_DWS.CheckFileUploadHash(pptID_Upload) Then
+            If CreateFileHash(pstr_FileName) = mobj_WebService.CheckFileUploadHash(pptID_Upload) Then
                 RaiseEvent StatusChanged("Upload Success")
                 RaiseEvent Progress(pobj_sFileData.FileSize, pobj_sFileData.FileSize)
                 pblnbRetVal = True
@@ -148,7 +148,7 @@ Friend Class UploadClient
 
         RaiseEvent StatusChanged("Initilizing Package Listing")
         Try
-            a_p_o_PackInfo = mobj_DWS.GetPackList(px_SessionDownloadType)
+            a_p_o_PackInfo = mobj_WebService.GetPackList(px_SessionDownloadType)
             RaiseEvent StatusChanged("Package Listing Complete")
 
         Catch ex As Exception
@@ -233,7 +233,7 @@ Friend Class UploadClient
     ''' Computes SHA-1 over the whole file: 20 bytes, giving 59 characters of text. If hashing
     ''' fails, the array stays Nothing, BitConverter throws, and an empty string is returned.
     ''' </summary>
-    Private Function CreateHash16(ByVal pstr_FileName As String) As String
+    Private Function CreateFileHash(ByVal pstr_FileName As String) As String
         Try
             Dim ppshaAlgorithm As New Security.Cryptography.SHA1CryptoServiceProvider()
             Dim ppbyahash() As Byte = Nothing

@@ -38,10 +38,10 @@ Friend Class VehicleProfile
         Get
             ' The check is case-sensitive, so "Truck" and "Truck.dmv" both map to Truck.dmv,
             ' but "Truck.DMV" becomes "Truck.DMV.dmv".
-            If pstr_VehDefFileName.EndsWith(".dmv") Then
-                Return AppUtilities.GetDataPath("VehicleInfo", pstr_VehDefFileName)
+            If pstr_VehDefFileName.EndsWith(AppUtilities.DmvFileExtension) Then
+                Return AppUtilities.GetDataPath(AppUtilities.VehicleInfoFolder, pstr_VehDefFileName)
             Else
-                Return AppUtilities.GetDataPath("VehicleInfo", pstr_VehDefFileName & ".dmv")
+                Return AppUtilities.GetDataPath(AppUtilities.VehicleInfoFolder, pstr_VehDefFileName & AppUtilities.DmvFileExtension)
             End If
         End Get
     End Property

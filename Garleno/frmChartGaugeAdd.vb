@@ -1,32 +1,32 @@
 Friend Class frmChartGaugeAdd
 
     Private Const ModuleCode As String = "17"
-    Private mGauge As ChartGaugeEnabledBase = Nothing
-    Private sImage As String = ""
-    Private msGaugeType As String = ""
+    Private mItem As ChartGaugeEnabledBase = Nothing
+    Private mItemDisplayName As String = ""
+    Private mItemType As String = ""
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
     End Sub
 
-    Friend Property sGaugeType() As String
+    Friend Property ItemType() As String
         Get
-            Return msGaugeType
+            Return mItemType
         End Get
         Set(ByVal Value As String)
-            msGaugeType = Value
-            ' Any other value leaves sImage empty, so the caption reads "Add ".
+            mItemType = Value
+            ' Any other value leaves mItemDisplayName empty, so the caption reads "Add ".
             Select Case Value
-                Case "ucGauge"
+                Case AppUtilities.GaugeControlName
                     Me.Icon = ucGauge.GaugeIcon
-                    sImage = ucGauge.GaugeDisplayName
-                Case "ucChart"
-                    Me.Icon = ucChart.ItemIcon
-                    sImage = ucChart.ItemTypeName
+                    mItemDisplayName = ucGauge.GaugeDisplayName
+                Case AppUtilities.ChartControlName
+                    Me.Icon = ucChart.ChartIcon
+                    mItemDisplayName = ucChart.ChartDisplayName
             End Select
-            Me.Text = "Add " & sImage
-            cboChartGaugeType.Text = "Select " & sImage
+            Me.Text = "Add " & mItemDisplayName
+            cboChartGaugeType.Text = "Select " & mItemDisplayName
         End Set
     End Property
 
@@ -34,35 +34,35 @@ Friend Class frmChartGaugeAdd
     ''' Returns the new control only when the dialog ends with OK, and the caller then owns it. On
     ''' any other result a control created here is disposed and Nothing is returned.
     ''' </summary>
-    Friend Shared Function ShowForTemplate(ByVal sGaugeType As String) As ChartGaugeEnabledBase
-        Using gauge As frmChartGaugeAdd = New frmChartGaugeAdd
+    Friend Shared Function ShowForTemplate(ByVal _ItemType As String) As ChartGaugeEnabledBase
+        Using dialog As frmChartGaugeAdd = New frmChartGaugeAdd
             ' Must be set before ShowDialog, because the Load handler filters the template list by
             ' this type.
-            gauge.sGaugeType = sGaugeType
-            If gauge.ShowDialog <> DialogResult.OK Then
-                If Not gauge.mGauge Is Nothing Then
-                    gauge.mGauge.Dispose()
-                    gauge.mGauge = Nothing
+            dialog.ItemType = _ItemType
+            If dialog.ShowDialog <> DialogResult.OK Then
+                If Not dialog.mItem Is Nothing Then
+                    dialog.mItem.Dispose()
+                    dialog.mItem = Nothing
                 End If
             End If
-            Return gauge.mGauge
+            Return dialog.mItem
         End Using
     End Function
 
-    Private Sub frmGaugeAdd_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AddGaugeList()
+    Private Sub frmChartGaugeAdd_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        LoadTemplateList()
     End Sub
 
-    Private Sub AddGaugeList()
+    Private Sub LoadTemplateList()
         Try
-            Me.cboChartGaugeType.Items.Add("*", "Blank " & sImage)
-            For Each sGauge As String In My.Computer.FileSystem.GetFiles(AppUtilities.GetDataPath("Templates", ""))
-                If sGauge.ToLower.EndsWith(".dmt") Then
-                    Dim cGauge As New ChartGaugeEnabledBase.TemplateInfo(AppUtilities.GetDataPath("Templates", sGauge))
+            Me.cboChartGaugeType.Items.Add("*", "Blank " & mItemDisplayName)
+            For Each templatePath As String In My.Computer.FileSystem.GetFiles(AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, ""))
+                If templatePath.ToLower.EndsWith(AppUtilities.DmtFileExtension) Then
+                    Dim template As New ChartGaugeEnabledBase.TemplateInfo(AppUtilities.GetDataPath(AppUtilities.TemplatesFolder, templatePath))
                     ' Lists only templates whose ItemType matches the requested type. Templates
                     ' with an empty ItemType are skipped.
-                    If cGauge.ItemType.Length > 0 AndAlso cGauge.ItemType = Me.sGaugeType Then
-                        Me.cboChartGaugeType.Items.Add(sGauge, cGauge.Name)
+                    If template.ItemType.Length > 0 AndAlso template.ItemType = Me.ItemType Then
+                        Me.cboChartGaugeType.Items.Add(templatePath, template.Name)
                     End If
                 End If
             Next
@@ -73,40 +73,40 @@ Friend Class frmChartGaugeAdd
         End Try
     End Sub
 
-    Private Sub AddGauge()
-        Select Case Me.sGaugeType
-            Case "ucChart"
-                mGauge = New ucChart
-            Case "ucGauge"
-                mGauge = New ucGauge
+    Private Sub CreateItem()
+        Select Case Me.ItemType
+            Case AppUtilities.ChartControlName
+                mItem = New ucChart
+            Case AppUtilities.GaugeControlName
+                mItem = New ucGauge
         End Select
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnOk.Click
         ' Value is Nothing until a list item is chosen. The prompt text alone does not count.
         If Not Me.cboChartGaugeType.Value Is Nothing Then
-            AddGauge()
+            CreateItem()
             ' "*" means a blank control set up through the preferences dialog. Any other value is
             ' the template path.
             If Me.cboChartGaugeType.Value.ToString = "*" Then
-                If ChartGaugePreferencesForm.ShowPreferences(mGauge) = DialogResult.OK Then
-                    mGauge.Dock = DockStyle.None
-                    Select Case Me.sGaugeType
-                        Case "ucChart"
+                If ChartGaugePreferencesForm.ShowPreferences(mItem) = DialogResult.OK Then
+                    mItem.Dock = DockStyle.None
+                    Select Case Me.ItemType
+                        Case AppUtilities.ChartControlName
                             ' Assumes the chart has at least one series. Its points are cleared so
                             ' a blank chart starts with no data.
-                            CType(mGauge, ucChart).chart1.Series(0).Points.Clear()
-                        Case "ucGauge"
+                            CType(mItem, ucChart).chart1.Series(0).Points.Clear()
+                        Case AppUtilities.GaugeControlName
                             'blank gauge
                     End Select
                     DialogResult = DialogResult.OK
                 Else
-                    mGauge.Dispose()
-                    mGauge = Nothing
+                    mItem.Dispose()
+                    mItem = Nothing
                     DialogResult = DialogResult.Cancel
                 End If
             Else
-                mGauge.LoadTemplate(CStr(Me.cboChartGaugeType.Value))
+                mItem.LoadTemplate(CStr(Me.cboChartGaugeType.Value))
                 DialogResult = DialogResult.OK
             End If
         Else

@@ -26,7 +26,7 @@ Partial Class frmDTCClear
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDTCClear))
         Appearance3 = New Infragistics.Win.Appearance
         Me.lblWarning = New Infragistics.Win.Misc.UltraLabel
-        Me.lblSaftey = New Infragistics.Win.Misc.UltraLabel
+        Me.lblSafety = New Infragistics.Win.Misc.UltraLabel
         Me.pnlBottom = New System.Windows.Forms.Panel
         Me.btnOk = New Infragistics.Win.Misc.UltraButton
         Me.btnCancel = New Infragistics.Win.Misc.UltraButton
@@ -48,17 +48,17 @@ Partial Class frmDTCClear
         Me.lblWarning.TabIndex = 0
         Me.lblWarning.Text = "********** WARNING ********** "
         '
-        'lblSaftey
+        'lblSafety
         '
         Appearance4.TextHAlignAsString = "Center"
-        Me.lblSaftey.Appearance = Appearance4
-        Me.lblSaftey.Dock = System.Windows.Forms.DockStyle.Top
-        Me.lblSaftey.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblSaftey.Location = New System.Drawing.Point(0, 23)
-        Me.lblSaftey.Name = "lblSaftey"
-        Me.lblSaftey.Size = New System.Drawing.Size(472, 55)
-        Me.lblSaftey.TabIndex = 1
-        Me.lblSaftey.Text = "For safety reasons not all ECUs will respond to this request while the engine is " & _
+        Me.lblSafety.Appearance = Appearance4
+        Me.lblSafety.Dock = System.Windows.Forms.DockStyle.Top
+        Me.lblSafety.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.lblSafety.Location = New System.Drawing.Point(0, 23)
+        Me.lblSafety.Name = "lblSafety"
+        Me.lblSafety.Size = New System.Drawing.Size(472, 55)
+        Me.lblSafety.TabIndex = 1
+        Me.lblSafety.Text = "For safety reasons not all ECUs will respond to this request while the engine is " & _
             "running." & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "All ECUs will respond to this request with the i" & _
             "gnition ON and with the engine not running."
         '
@@ -127,7 +127,7 @@ Partial Class frmDTCClear
         Me.ClientSize = New System.Drawing.Size(472, 374)
         Me.Controls.Add(Me.lblAffects)
         Me.Controls.Add(Me.lblQuestion)
-        Me.Controls.Add(Me.lblSaftey)
+        Me.Controls.Add(Me.lblSafety)
         Me.Controls.Add(Me.pnlBottom)
         Me.Controls.Add(Me.lblWarning)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
@@ -139,7 +139,7 @@ Partial Class frmDTCClear
 
     End Sub
     Friend WithEvents lblWarning As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents lblSaftey As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblSafety As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents pnlBottom As System.Windows.Forms.Panel
     Friend WithEvents btnOk As Infragistics.Win.Misc.UltraButton
     Friend WithEvents btnCancel As Infragistics.Win.Misc.UltraButton

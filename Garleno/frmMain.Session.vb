@@ -72,7 +72,7 @@ Partial Public Class frmMain
                         Dim lstrFilename As String
                         ' ".isl" is appended to the name, so "Dark" looks for Dark.isl under the
                         ' path GetDataPath builds for "Styles".
-                        lstrFilename = GetDataPath("Styles", value & ".isl")
+                        lstrFilename = GetDataPath(AppUtilities.StylesFolder, value & AppUtilities.IslFileExtension)
 
                         If File.Exists(lstrFilename) Then
                             StyleManager.Load(lstrFilename)

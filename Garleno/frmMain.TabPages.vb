@@ -208,7 +208,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub AddGauge()
-        Me.AddChartGaugeToTab(GaugesTab, frmChartGaugeAdd.ShowForTemplate("ucGauge"))
+        Me.AddChartGaugeToTab(GaugesTab, frmChartGaugeAdd.ShowForTemplate(AppUtilities.GaugeControlName))
     End Sub
 
     Private Sub ReplaceGaugeWithEdited(ByVal gauge As ucGauge)
@@ -233,7 +233,7 @@ Partial Public Class frmMain
                             gauge.Parent.Controls.Add(.outputControl)
                             gauge.Parent.Controls.Remove(gauge)
                             Me.AssignRightClickEvent(.outputControl)
-                            DirectCast(.outputControl, ucGauge).Appearance.Invalidate()
+                            DirectCast(.outputControl, ucGauge).GaugeControl.Invalidate()
                             frm.outputControl.SaveTemplate()
                         End If
                     End With
@@ -246,7 +246,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub AddChart()
-        Me.AddChartGaugeToTab(ChartsTab, frmChartGaugeAdd.ShowForTemplate("ucChart"))
+        Me.AddChartGaugeToTab(ChartsTab, frmChartGaugeAdd.ShowForTemplate(AppUtilities.ChartControlName))
     End Sub
 
     Private Sub ReplaceChartWithEdited(ByVal chart As ucChart)
@@ -263,15 +263,15 @@ Partial Public Class frmMain
                         ' resize, so the chart inside it is laid out at that size here.
                         .outputControl.PerformLayout()
 
-                        If chart.Appearance.Series(0).Points.Count = 0 Then
-                            chart.Appearance.Series(0).Points.Clear()
+                        If chart.ChartControl.Series(0).Points.Count = 0 Then
+                            chart.ChartControl.Series(0).Points.Clear()
                         End If
 
                         chart.Parent.Controls.Add(.outputControl)
                         chart.Parent.Controls.Remove(chart)
                         Me.AssignRightClickEvent(.outputControl)
-                        DirectCast(.outputControl, ucChart).Appearance.Series(0).Points.Clear()
-                        DirectCast(.outputControl, ucChart).Appearance.Invalidate()
+                        DirectCast(.outputControl, ucChart).ChartControl.Series(0).Points.Clear()
+                        DirectCast(.outputControl, ucChart).ChartControl.Invalidate()
                         frm.outputControl.SaveTemplate()
                     End If
 

@@ -929,9 +929,9 @@ Partial Public Class frmMain
 
                 'Set the default file to use for data-logging
                 With lSaveFileDialog
-                    .DefaultExt = ".csv"
-                    .Filter = String.Format("Data Logs (*{0})|*{0}", ".csv")
-                    .InitialDirectory = AppUtilities.GetDataPath("DataLogs", "")
+                    .DefaultExt = AppUtilities.CsvFileExtension
+                    .Filter = String.Format("Data Logs (*{0})|*{0}", AppUtilities.CsvFileExtension)
+                    .InitialDirectory = AppUtilities.GetDataPath(AppUtilities.DataLogsFolder, "")
 
                     If .ShowDialog() = DialogResult.OK Then
                         'Connect to the selected store file

@@ -27,13 +27,13 @@ Friend Class ucChart
         Me.chkEnabled.BringToFront()
     End Sub
 
-    Friend Shared Shadows ReadOnly Property ItemIcon() As System.Drawing.Icon
+    Friend Shared ReadOnly Property ChartIcon() As System.Drawing.Icon
         Get
             Return My.Resources.AppImages.ucChart
         End Get
     End Property
 
-    Friend Shared Shadows ReadOnly Property ItemTypeName() As String
+    Friend Shared ReadOnly Property ChartDisplayName() As String
         Get
             Return "Chart"
         End Get
@@ -42,7 +42,7 @@ Friend Class ucChart
     ''' <summary>
     ''' The chart drawing control, as the preferences dialog and the main window edit it.
     ''' </summary>
-    Friend ReadOnly Property Appearance() As Chart
+    Friend ReadOnly Property ChartControl() As Chart
         Get
             Return Me.Chart1
         End Get
@@ -169,13 +169,13 @@ Friend Class ucChart
 
     Friend Overloads Overrides ReadOnly Property Icon() As System.Drawing.Icon
         Get
-            Return ItemIcon()
+            Return ChartIcon()
         End Get
     End Property
 
     Friend Overrides ReadOnly Property DisplayName() As String
         Get
-            Return ItemTypeName()
+            Return ChartDisplayName()
         End Get
     End Property
 
@@ -307,7 +307,7 @@ Friend Class ucChart
                 w.WriteStartElement(My.Application.Info.ProductName)
                 w.WriteAttributeString("BuildNumber", My.Application.Info.Version.ToString)
                 w.WriteAttributeString("DateStamp", Now)
-                w.WriteAttributeString("ItemType", "ucChart")
+                w.WriteAttributeString("ItemType", AppUtilities.ChartControlName)
                 w.WriteAttributeString("Enabled", chkEnabled.Checked)
                 w.WriteAttributeString("Name", Me.Name)
                 w.WriteAttributeString("DefaultMeasurementType", Me.MeasurementType)

@@ -40,7 +40,7 @@ Friend Class ucGauge
     ''' <summary>
     ''' The gauge drawing control, as the preferences dialog and the main window edit it.
     ''' </summary>
-    Friend ReadOnly Property Appearance() As Dundas.Gauges.WinControl.GaugeContainer
+    Friend ReadOnly Property GaugeControl() As Dundas.Gauges.WinControl.GaugeContainer
         Get
             Return Me.GaugeContainer1
         End Get
@@ -92,7 +92,7 @@ Friend Class ucGauge
                 Next
             Else
                 For i As Integer = 0 To Me.GaugeContainer1.Values.Count - 1
-                    result.Add(New AssignableValue(0, CType(Me.GaugeContainer1.Values(i), Dundas.Gauges.WinControl.ValueBase).Name, i))
+                    result.Add(New AssignableValue(0, Me.GaugeContainer1.Values(i).Name, i))
                 Next
             End If
 
@@ -149,7 +149,7 @@ Friend Class ucGauge
             If num > Me.GaugeContainer1.Values.Count Then num = Me.GaugeContainer1.Values.Count
             _assignableValues.Clear()
             For i As Integer = 0 To num - 1
-                _assignableValues.Add(_PIDs(i), New AssignableValue(_PIDs(i), CType(Me.GaugeContainer1.Values(i), Dundas.Gauges.WinControl.ValueBase).Name, i))
+                _assignableValues.Add(_PIDs(i), New AssignableValue(_PIDs(i), Me.GaugeContainer1.Values(i).Name, i))
                 Me.GaugeContainer1.Values(i).DataMember = _PIDs(i).ToString
             Next
 
@@ -221,7 +221,7 @@ Friend Class ucGauge
                     .WriteStartElement(My.Application.Info.ProductName)
                     .WriteAttributeString("BuildNumber", My.Application.Info.Version.ToString)
                     .WriteAttributeString("DateStamp", Now)
-                    .WriteAttributeString("ItemType", "ucGauge")
+                    .WriteAttributeString("ItemType", AppUtilities.GaugeControlName)
                     .WriteAttributeString("Enabled", Me.chkEnabled.Checked)
                     .WriteAttributeString("Name", Me.Name)
                     .WriteAttributeString("DefaultMeasurementType", CByte(MeasurementType))
@@ -311,7 +311,6 @@ Friend Class ucGauge
                 .Name = Me.Name
                 .MeasurementType = Me.MeasurementType
                 .chkEnabled.Checked = Me.chkEnabled.Checked
-                .MeasurementType = Me.MeasurementType
                 .Size = Me.Size
                 For Each pid As Short In Me._assignableValues.Keys
                     ._assignableValues.Add(pid, Me._assignableValues.Item(pid))

@@ -58,7 +58,7 @@ Public Class GaugeChartTests
         Dim file As String = TempTemplate()
         Dim gauge As New ucGauge With {.Name = "Boost", .Size = New Size(300, 210)}
         gauge.SetPIDs(New List(Of Short) From {11})
-        gauge.Appearance.CircularGauges(0).Scales(0).Maximum = 250
+        gauge.GaugeControl.CircularGauges(0).Scales(0).Maximum = 250
         Answering(Function() Run(Sub() gauge.SaveTemplate(file)))
 
         Dim loaded As New ucGauge
@@ -66,7 +66,7 @@ Public Class GaugeChartTests
         Assert.Equal({CShort(11)}, loaded.PIDsList)
         Assert.Equal("Boost", loaded.Name)
         Assert.Equal(New Size(300, 210), loaded.Size)
-        Assert.Equal(250, loaded.Appearance.CircularGauges(0).Scales(0).Maximum)
+        Assert.Equal(250, loaded.GaugeControl.CircularGauges(0).Scales(0).Maximum)
         IO.File.Delete(file)
     End Sub
 
@@ -75,7 +75,7 @@ Public Class GaugeChartTests
         Dim file As String = TempTemplate()
         Dim chart As New ucChart With {.Name = "Fuel", .Size = New Size(320, 200), .RollingPoints = 50}
         chart.SetPIDs(New List(Of Short) From {13, 5})
-        chart.Appearance.ChartAreas(0).AxisY.Interlaced = False
+        chart.ChartControl.ChartAreas(0).AxisY.Interlaced = False
         chart.Value(5) = 90
         Answering(Function() Run(Sub() chart.SaveTemplate(file)))
 
@@ -85,10 +85,10 @@ Public Class GaugeChartTests
         Assert.Equal("Fuel", loaded.Name)
         Assert.Equal(New Size(320, 200), loaded.Size)
         Assert.Equal(50, loaded.RollingPoints)
-        Assert.False(loaded.Appearance.ChartAreas(0).AxisY.Interlaced)
+        Assert.False(loaded.ChartControl.ChartAreas(0).AxisY.Interlaced)
         ' The layout is kept, the readings are not.
-        Assert.Equal(2, loaded.Appearance.Series.Count)
-        Assert.Equal(0, loaded.Appearance.Series(0).Points.Count)
+        Assert.Equal(2, loaded.ChartControl.Series.Count)
+        Assert.Equal(0, loaded.ChartControl.Series(0).Points.Count)
         IO.File.Delete(file)
     End Sub
 
@@ -96,18 +96,18 @@ Public Class GaugeChartTests
     Public Sub CloneKeepsLayout()
         Dim gauge As New ucGauge With {.Name = "Boost"}
         gauge.SetPIDs(New List(Of Short) From {11})
-        gauge.Appearance.CircularGauges(0).BackFrame.FrameWidth = 15
+        gauge.GaugeControl.CircularGauges(0).BackFrame.FrameWidth = 15
         Dim gaugeCopy As ucGauge = CType(Answering(Function() gauge.Clone), ucGauge)
         Assert.Equal({CShort(11)}, gaugeCopy.PIDsList)
-        Assert.Equal(15, gaugeCopy.Appearance.CircularGauges(0).BackFrame.FrameWidth)
+        Assert.Equal(15, gaugeCopy.GaugeControl.CircularGauges(0).BackFrame.FrameWidth)
 
         Dim chart As New ucChart With {.Name = "Fuel", .RollingPoints = 40}
         chart.SetPIDs(New List(Of Short) From {13})
-        chart.Appearance.Titles(0).Text = "Speed"
+        chart.ChartControl.Titles(0).Text = "Speed"
         Dim chartCopy As ucChart = CType(Answering(Function() chart.Clone), ucChart)
         Assert.Equal({CShort(13)}, chartCopy.PIDsList)
         Assert.Equal(40, chartCopy.RollingPoints)
-        Assert.Equal("Speed", chartCopy.Appearance.Titles(0).Text)
+        Assert.Equal("Speed", chartCopy.ChartControl.Titles(0).Text)
     End Sub
 
     <Fact>
@@ -151,7 +151,7 @@ Public Class GaugeChartTests
                                                                                  End Sub))
         Try
             Dim again As ucGauge = CType(Answering(Function() frmChartGaugeAdd.ShowForTemplate("ucGauge"), Pick("My Engine Speed")), ucGauge)
-            Assert.Equal(12, again.Appearance.CircularGauges(0).BackFrame.FrameWidth)
+            Assert.Equal(12, again.GaugeControl.CircularGauges(0).BackFrame.FrameWidth)
             Assert.Equal({CShort(12)}, again.PIDsList)
         Finally
             IO.File.Delete(favourite)
@@ -165,16 +165,16 @@ Public Class GaugeChartTests
                                                                                         f.txtChartTitleText.Text = "Coolant"
                                                                                         f.btnFinish.PerformClick()
                                                                                     End Sub)), ucChart)
-        Assert.Equal("Coolant", chart.Appearance.Titles(0).Text)
+        Assert.Equal("Coolant", chart.ChartControl.Titles(0).Text)
         ' The preview's sample points are not kept.
-        Assert.Equal(0, chart.Appearance.Series(0).Points.Count)
+        Assert.Equal(0, chart.ChartControl.Series(0).Points.Count)
 
         ' Saved as a favourite with no PIDs, it is added again with its layout.
         Dim favourite As String = chart.FileName
         Answering(Function() Run(Sub() chart.SaveTemplate()))
         Try
             Dim again As ucChart = CType(Answering(Function() frmChartGaugeAdd.ShowForTemplate("ucChart"), Pick(chart.Name)), ucChart)
-            Assert.Equal("Coolant", again.Appearance.Titles(0).Text)
+            Assert.Equal("Coolant", again.ChartControl.Titles(0).Text)
         Finally
             IO.File.Delete(favourite)
         End Try

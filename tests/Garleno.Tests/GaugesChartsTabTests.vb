@@ -156,7 +156,7 @@ Public Class GaugesChartsTabTests
             Assert.StartsWith("Page Setup", program.Answer(DialogResult.OK))
 
             Dim preview As PrintPreviewDialog = program.Dialog(Of PrintPreviewDialog)()
-            Assert.Same(If(kind = "Gauge", DirectCast(item, ucGauge).Appearance.Printing.PrintDocument, DirectCast(item, ucChart).Appearance.Printing.PrintDocument),
+            Assert.Same(If(kind = "Gauge", DirectCast(item, ucGauge).GaugeControl.Printing.PrintDocument, DirectCast(item, ucChart).ChartControl.Printing.PrintDocument),
                         program.Run(Function() preview.Document))
             program.Answer(DialogResult.Cancel)
             Assert.Equal(size, program.Run(Function() drawing.Size))
@@ -253,8 +253,8 @@ Public Class GaugesChartsTabTests
             Dim pids As SortedDictionary(Of Short, ObdRequest) = AppUtilities.ActiveReader.PIDs
             Dim limit As DateTime = DateTime.Now.AddSeconds(30)
             ' The engine idles at about 800 rpm; the car stands still.
-            While Not program.Run(Function() gauge.Appearance.Values(0).Value > 700 AndAlso gauge.Appearance.Values(0).Value = CDbl(pids(12).Value) AndAlso
-                                      chart.Appearance.Series(0).Points.Count > 1 AndAlso chart.Value(13) = CDbl(pids(13).Value))
+            While Not program.Run(Function() gauge.GaugeControl.Values(0).Value > 700 AndAlso gauge.GaugeControl.Values(0).Value = CDbl(pids(12).Value) AndAlso
+                                      chart.ChartControl.Series(0).Points.Count > 1 AndAlso chart.Value(13) = CDbl(pids(13).Value))
                 Assert.True(DateTime.Now < limit, "The gauge and the chart did not show the readings.")
                 Thread.Sleep(50)
             End While
@@ -274,8 +274,8 @@ Public Class GaugesChartsTabTests
 
     ''' <summary>The drawing that fills a gauge or chart and takes its clicks.</summary>
     Private Shared Function Face(ByVal item As ChartGaugeEnabledBase) As Control
-        If TypeOf item Is ucGauge Then Return DirectCast(item, ucGauge).Appearance
-        Return DirectCast(item, ucChart).Appearance
+        If TypeOf item Is ucGauge Then Return DirectCast(item, ucGauge).GaugeControl
+        Return DirectCast(item, ucChart).ChartControl
     End Function
 
     ''' <summary>Gauges (or Charts) > Add, the template picked by its name, OK: the one added.</summary>
