@@ -237,31 +237,31 @@ Module AppUtilities
     Friend TraceEnabled As Boolean = False
 
     Friend Sub LogException(ByVal ex As Exception, _
-                            ByVal moduleRevision As String, _
+                            ByVal location As String, _
                             Optional ByVal showMessage As Boolean = False)
         ' Nothing is logged while closing, and ThreadAbortException is ignored.
         If ProgramState <> AppState.Closing AndAlso Not (TypeOf (ex) Is System.Threading.ThreadAbortException) Then
             ' The lock serializes writes from different threads; the dialog is shown after it is
             ' released.
             SyncLock LogWriter
-                LogWriter.WriteException(ex, moduleRevision)
+                LogWriter.WriteException(ex, location)
             End SyncLock
             If showMessage = True Then
-                StandardMessageDialog.ShowException(ex, moduleRevision, Nothing)
+                StandardMessageDialog.ShowException(ex, location, Nothing)
             End If
         End If
     End Sub
 
     Friend Sub LogMessage(ByVal message As String, _
-                          ByVal moduleRevision As String, _
+                          ByVal location As String, _
                           Optional ByVal showMessage As Boolean = False)
         ' Empty messages are ignored.
         If ProgramState <> AppState.Closing AndAlso message.Length > 0 Then
             SyncLock LogWriter
-                LogWriter.WriteEntry(message, moduleRevision)
+                LogWriter.WriteEntry(message, location)
             End SyncLock
             If showMessage = True Then
-                StandardMessageDialog.ShowMessage(message, moduleRevision, Nothing)
+                StandardMessageDialog.ShowMessage(message, location, Nothing)
             End If
         End If
     End Sub
